@@ -1,0 +1,75 @@
+Namespace SolveDor
+Partial Class MainFrm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkAutoResolution As System.Windows.Forms.CheckBox
+    Friend WithEvents grpSetting As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdFrmSize As System.Windows.Forms.Button
+    Friend WithEvents cmdGo As System.Windows.Forms.Button
+    Friend WithEvents cmdCancelProcesses As System.Windows.Forms.Button
+    Friend WithEvents cmdSelAll As System.Windows.Forms.Button
+    Friend WithEvents cmdSelNone As System.Windows.Forms.Button
+    Friend WithEvents btnSrcPath As System.Windows.Forms.Button
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents lblVideoSize As System.Windows.Forms.Label
+    Friend WithEvents lblVideoFormat As System.Windows.Forms.Label
+    Friend WithEvents lblVideoLength As System.Windows.Forms.Label
+    Friend WithEvents lblVideoBitrate As System.Windows.Forms.Label
+    Friend WithEvents lblAudioCHs As System.Windows.Forms.Label
+    Friend WithEvents lblAudioFormat As System.Windows.Forms.Label
+    Friend WithEvents lblAudioLength As System.Windows.Forms.Label
+    Friend WithEvents lblAudioBitrate As System.Windows.Forms.Label
+    Friend WithEvents cmdAdd As System.Windows.Forms.Button
+    Friend WithEvents chkSearchSub As System.Windows.Forms.CheckBox
+    Friend WithEvents btnRefresh As System.Windows.Forms.Button
+    Friend WithEvents grpBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdOutputDir As System.Windows.Forms.Button
+    Friend WithEvents cmdMoveUp As System.Windows.Forms.Button
+    Friend WithEvents cmdMoveDn As System.Windows.Forms.Button
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents grpOutput As System.Windows.Forms.GroupBox
+    Friend WithEvents tpAudio As TabPage
+    Friend WithEvents Label12 As Label
+    Friend WithEvents cmbAudioCodec As ComboBox
+    Friend WithEvents Label9 As Label
+    Friend WithEvents cmbAudioBitrate As ComboBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents cmbCHs As ComboBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents cmbSamplingFreq As ComboBox
+    Friend WithEvents Label23 As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents MoInfo As TextBox
+    Friend WithEvents tpaVideoB As TabPage
+    Friend WithEvents grpCrop As GroupBox
+    Friend WithEvents chkCrop As CheckBox
+    Friend WithEvents chkSyncCrop As CheckBox
+    Friend WithEvents upDnCropRight As NumericUpDown
+    Friend WithEvents upDnCropBtm As NumericUpDown
+    Friend WithEvents upDnCropLeft As NumericUpDown
+    Friend WithEvents upDnCropTop As NumericUpDown
+    Friend WithEvents tpVideoA As TabPage
+    Friend WithEvents lblClipDurationSecs As Label
+    Friend WithEvents lblFrameRateFPS As Label
+    Friend WithEvents txtFrameRate As TextBox
+    Friend WithEvents Label24 As Label
+    Friend WithEvents txtCustHeight As TextBox
+    Friend WithEvents txtCustWidth As TextBox
+    Friend WithEvents lblGOP_Size As Label
+    Friend WithEvents cmbGOP_Size As ComboBox
+    Friend WithEvents cmbFieldOrder As ComboBox
+    Friend WithEvents chkDnrlce As CheckBox
+    Friend WithEvents chkTwoPass As CheckBox
+    Friend WithEvents chkHighQuality As CheckBox
+    Friend WithEvents lblStandard As Label
+End Class
+End Namespace
