@@ -113,12 +113,12 @@ Partial Class MainFrm
         Try
             Dim infilepath As String = fname.ToString
             Select Case WhereIsThisFile(infilepath)
-                Case LinkType.C_Local 'not an online video
+                Case LinkType.D_LocalFile 'not an online video
                     Dim cinfo As New ffmpegInfo(infilepath)
                     ' This runs on a worker thread, so labels are only touched through Invoke.
                     ' Invoke throws if the label has no window handle yet, hence the check.
                     If (lblVideoFormat.IsHandleCreated) Then lblVideoFormat.Invoke(New mediaInfo_Change_Invoker(AddressOf mediaInfo_Change), cinfo)
-                Case LinkType.U_Unknown
+                Case LinkType.E_Unknown
                     Exit Sub
                 Case Else 'web video downloaded last time
                     If lblVideoFormat.IsHandleCreated Then lblVideoFormat.Invoke(New DownloadedMediaInfo_Invoker(AddressOf DownloadedMediaInfo))

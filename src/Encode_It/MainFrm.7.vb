@@ -128,47 +128,6 @@ Partial Class MainFrm
         AboutBox.ShowDialog(Me)
     End Sub
 
-    Private Sub SelectFilePlayerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
-    Handles mnuDefaultScriptEditor.Click, mnuDefaultMediaPlayer.Click, _
-    tsMnuFilePlayer.Click, tsMnuDefaultEditor.Click
-
-
-        Dim mnuText As ToolStripMenuItem
-        ' The toolstrip items are mapped onto the matching main menu items, so the settings and
-        ' the menu text below are handled once for both.
-        Select Case sender.name
-            Case tsMnuDefaultEditor.Name
-                mnuText = mnuDefaultScriptEditor
-            Case tsMnuFilePlayer.Name
-                mnuText = mnuDefaultMediaPlayer
-            Case Else
-                mnuText = sender
-        End Select
-
-        With oFileDialog
-            .Filter = "Programs(*.exe)|*.exe"
-            .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.ProgramFiles
-            ' Cleared so that a cancelled dialog leaves FileName empty and nothing below is
-            ' changed.
-            .FileName = ""
-            If mnuText.Name = mnuDefaultMediaPlayer.Name Then .Title = "Select Default File Player"
-            If mnuText.Name = mnuDefaultScriptEditor.Name Then .Title = "Select Default Script Editor"
-
-            .ShowDialog(Me)
-            If .CheckFileExists And (.FileName <> "") Then
-                If mnuText.Name = mnuDefaultMediaPlayer.Name Then
-                    MediaPlayer = .FileName
-                    My.Settings.sMediaPlayer = .FileName
-                End If
-                If mnuText.Name = mnuDefaultScriptEditor.Name Then
-                    ScriptEditor = .FileName
-                    My.Settings.sScriptEditor = .FileName
-                End If
-                mnuText.Text = changeMenuText(mnuText.Text, .FileName)
-            End If
-        End With
-
-    End Sub
 
     Private Function changeMenuText(ByVal currentMenuText As String, ByVal newMenuText As String) As String
 

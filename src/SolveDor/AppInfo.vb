@@ -1,4 +1,4 @@
-Namespace SolveDor
+Namespace Encode_It
 Public Module AppInfo
     Public ReadOnly Property GUID() As String
         Get

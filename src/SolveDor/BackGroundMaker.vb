@@ -1,6 +1,6 @@
 Imports System.Drawing.Imaging
 
-Namespace SolveDor
+Namespace Encode_It
 ''' <summary>
 ''' Draws on a bitmap shrunk by the scale factor and keeps its Graphics open until Dispose.
 ''' </summary>

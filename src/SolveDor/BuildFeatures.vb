@@ -1,6 +1,6 @@
-Imports SolveDor.Data
+Imports Encode_It.Data
 
-Namespace SolveDor
+Namespace Encode_It
 Public Module BuildFeatures
     Public Features As List(Of Feature)
     ''' <summary>

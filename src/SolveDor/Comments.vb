@@ -2,9 +2,9 @@ Imports System.Net
 Imports System.IO
 Imports System.Text
 Imports System.Management
-Imports SolveDor.Data
+Imports Encode_It.Data
 
-Namespace SolveDor
+Namespace Encode_It
 Public Module ShowFiles
     Private FilesNeeded As ArrayList = New ArrayList(New String() { _
         "ffmpeg.exe", "comskip.exe", "WMDMCMD.exe", "pthreadGC2.dll"})

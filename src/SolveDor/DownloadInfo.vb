@@ -4,7 +4,7 @@ Imports System.IO
 Imports System.Text
 Imports System.Net
 
-Namespace SolveDor
+Namespace Encode_It
 
     ''' <summary>
     ''' Fills all four values once in the constructor. Each starts empty, so an unmatched link type,

@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-Namespace SolveDor
+Namespace Encode_It
 ''' <summary>
 ''' Writes or removes the shell association for one extension under HKEY_CLASSES_ROOT. All the work
 ''' happens in the constructor.

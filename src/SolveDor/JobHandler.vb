@@ -1,6 +1,6 @@
 Imports System.IO
 
-Namespace SolveDor
+Namespace Encode_It
 Public Class JobHandler
     Dim filenameOrStringData As String
     Dim MyDataGrid As DataGridView

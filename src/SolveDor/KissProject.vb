@@ -1,4 +1,4 @@
-Namespace SolveDor
+Namespace Encode_It
 ''' <summary>
 ''' Each project is a menu item under the projects menu whose Tag holds that project's own grid.
 ''' </summary>
@@ -25,7 +25,7 @@ Public Class KissProject
         tsmItem = MainFrm.tsmiProjects
         Dim thisDG As DataGridView = New MyDataGridView
         fName = getNewName(DefaultName, Nothing, tsmItem.DropDownItems)
-        Dim NewItem As ToolStripItem = tsmItem.DropDownItems.Add(fName, Nothing, AddressOf SolveDor.ProjectItemClicked)
+        Dim NewItem As ToolStripItem = tsmItem.DropDownItems.Add(fName, Nothing, AddressOf Encode_It.ProjectItemClicked)
         NewItem.Tag = thisDG ' set tag to datagridview that we want to switch too when this menu item is clicked.
         ' Switches to the new project right away, as if its menu item had been clicked.
         ProjectItemClicked(NewItem, Nothing)
@@ -42,7 +42,7 @@ Public Class KissProject
             versionStr = "<FileVersion=" & version & ">"
         End With
         Dim thisDG As DataGridView = New MyDataGridView
-        Dim NewItem As ToolStripItem = tsmItem.DropDownItems.Add(fName, Nothing, AddressOf SolveDor.ProjectItemClicked)
+        Dim NewItem As ToolStripItem = tsmItem.DropDownItems.Add(fName, Nothing, AddressOf Encode_It.ProjectItemClicked)
         Dim ImportHandler As New JobHandler(fileContents, thisDG)
         ' The handler is attached only while the file is imported, so rows added later are not
         ' routed to it.

@@ -1,4 +1,4 @@
-Namespace SolveDor
+Namespace Encode_It
 Partial Class MainFrm
     Inherits System.Windows.Forms.Form
 

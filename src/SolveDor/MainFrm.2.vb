@@ -5,7 +5,7 @@ Option Infer Off
 Imports KissEncSup
 Imports System.Web
 
-Namespace SolveDor
+Namespace Encode_It
 Partial Class MainFrm
 
 #Region "Windows Form Designer generated code "

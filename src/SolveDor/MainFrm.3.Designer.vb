@@ -1,4 +1,4 @@
-Namespace SolveDor
+Namespace Encode_It
 Partial Class MainFrm
     Inherits System.Windows.Forms.Form
 
@@ -52,7 +52,7 @@ Partial Class MainFrm
     Friend WithEvents txtOffset As System.Windows.Forms.TextBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents btnAddPreset As System.Windows.Forms.Button
-    Friend WithEvents WaitControl As SolveDor.WaitCtrl
+    Friend WithEvents WaitControl As Encode_It.WaitCtrl
     Friend WithEvents CmbSrcPath As System.Windows.Forms.ComboBox
     Friend WithEvents cmbOutputPath As System.Windows.Forms.ComboBox
     Friend WithEvents tsBtnDownloadURI As System.Windows.Forms.ToolStripButton

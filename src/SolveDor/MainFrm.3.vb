@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 Option Infer On
 
-Imports SolveDor.YouTube
+Imports Encode_It.YouTube
 Imports System.IO
 Imports System.Threading
 Imports System.Timers
@@ -11,7 +11,7 @@ Imports System.Management
 Imports System.Xml
 
 
-Namespace SolveDor
+Namespace Encode_It
 Partial Friend Class MainFrm
     Inherits Form
 
@@ -307,16 +307,6 @@ Partial Friend Class MainFrm
             .Visible = True
         End With
     End Sub
-    Private Function EndWait() As Boolean
-        Cursor.Current = Cursors.Default
-        CmbSrcPath.Enabled = True
-        btnRefresh.Enabled = True
-        With WaitControl
-            .Visible = False
-            .Text = ""
-        End With
-        Return True
-    End Function
 
     ' -------------------------------------------------------------------------------
     ' SrcOutputDir

@@ -1,5 +1,5 @@
 Imports System.IO
-Namespace SolveDor
+Namespace Encode_It
 Partial Friend Class MainFrm
     Inherits System.Windows.Forms.Form
 

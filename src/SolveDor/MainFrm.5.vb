@@ -3,7 +3,7 @@ Imports System.Xml.XPath
 Imports System.Management
 Imports System.ComponentModel
 
-Namespace SolveDor
+Namespace Encode_It
 Partial Friend Class MainFrm
     Inherits System.Windows.Forms.Form
 
@@ -134,9 +134,6 @@ Partial Friend Class MainFrm
         End If
     End Sub
 
-    Private Sub MainFrm_BackColorChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        Panel1.BackColor = Me.BackColor
-    End Sub
 
 #Region "Trim, Crop,Pad"
 

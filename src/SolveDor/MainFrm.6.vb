@@ -4,12 +4,12 @@ Imports System.IO
 Imports System.Threading
 Imports System.Management
 Imports System.Xml
-Imports SolveDor.Data
-Imports SolveDor.CdSubs
+Imports Encode_It.Data
+Imports Encode_It.CdSubs
 
 #End Region
 
-Namespace SolveDor
+Namespace Encode_It
 Partial Class MainFrm
     Inherits System.Windows.Forms.Form
 
@@ -607,20 +607,6 @@ ShowMsg:
         End Select
     End Sub
 
-    Private Sub chkDemux_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        If MyConst.FormNotLoaded Then Exit Sub
-        If PresetChangeInProgress Then Exit Sub
-        Dim chk As CheckBox = CType(sender, CheckBox)
-        ' At least one of demux, remove-ad and re-code must stay on. If this click cleared the
-        ' last one, it is re-checked. That raises this handler again, and the second pass finds a
-        ' nonzero value.
-        If BinaryToByte(chkDemux.Checked, chkRemoveAd.Checked, chkReCode.Checked) <= 0 Then
-            chk.Checked = True
-        End If
-        If IsPresetsListFilled Then
-            Presets.EditSettings(ActivePreset, chk.Checked.ToString, chk.Name)
-        End If
-    End Sub
 
     Private Sub cmdSelNone_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSelNone.Click
     End Sub

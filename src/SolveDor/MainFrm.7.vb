@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Namespace SolveDor
+Namespace Encode_It
 Partial Class MainFrm
     Inherits System.Windows.Forms.Form
 

@@ -1,9 +1,9 @@
-Imports SolveDor.MyConst
-Imports System.Configuration, System.ComponentModel, System.IO, SolveDor.Methods
-Imports SolveDor.YouTube, SolveDor.FileDownloader
+Imports Encode_It.MyConst
+Imports System.Configuration, System.ComponentModel, System.IO, Encode_It.Methods
+Imports Encode_It.YouTube, Encode_It.FileDownloader
 Imports System.Net, System.Net.Security, System.Security.Cryptography.X509Certificates
 
-Namespace SolveDor
+Namespace Encode_It
 Partial Class MainFrm
     Inherits Form
 

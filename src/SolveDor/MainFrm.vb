@@ -15,7 +15,7 @@ Imports System.Net.Mime.MediaTypeNames
 
 #End Region
 
-Namespace SolveDor
+Namespace Encode_It
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class MainFrm
     Inherits System.Windows.Forms.Form
@@ -155,13 +155,6 @@ Partial Class MainFrm
     Friend WithEvents durationProgresslTimer As System.Timers.Timer
     Friend WithEvents demuxProgressTimer As System.Timers.Timer
     Friend WithEvents encodeProgressTimer As System.Timers.Timer
-    ''' <summary>
-    ''' DoWork runs on a thread-pool thread and must not touch controls. ProgressChanged and
-    ''' RunWorkerCompleted are raised on the synchronization context that called RunWorkerAsync,
-    ''' which is the UI thread when started from the form. Calling RunWorkerAsync while IsBusy is
-    ''' True throws InvalidOperationException.
-    ''' </summary>
-    Friend WithEvents RunJobsBGW As System.ComponentModel.BackgroundWorker
 #End Region
 
     ''' <summary>
@@ -171,41 +164,18 @@ Partial Class MainFrm
     ''' </summary>
     Dim DG1 As System.Windows.Forms.DataGridView
     Private PassVideoInfo As DvdAuthorFw
-    Dim EP1 As ErrorProvider
     Dim Job As System.Windows.Forms.DataGridViewRow
-    Dim addDotL As String
-    Dim addDotR As String
     Private programDataRate As String
     Private AudioDataRate As String
-    Private SecondPass As Boolean
     Private DemuxedVideoPath As String
     Private DemuxedAudioPath As String
-    Private cmbItem1 As ComboBox
-    Private cmbItem2 As ComboBox
 
     Private dgCellClicked As DataGridViewCell
-    Private BGW1_IsWorking As Boolean
-    Private processStoppedByUser As Boolean
-    Private encodeSw As Stopwatch
-    Private demuxSw As Stopwatch
-
-    Private TotalTimeSw As Stopwatch
-    ''' <summary>
-    ''' List(Of T) is not thread-safe. If it is read or changed from both the worker thread and
-    ''' timer threads, every access needs a shared lock.
-    ''' </summary>
-    Private processesRunning As List(Of Integer)
     ''' <summary>
     ''' The RowIndex and ColumnIndex of a HitTestInfo are -1 when the point falls on a header or
     ''' outside any cell, so check them before indexing the grid's Rows or Cells.
     ''' </summary>
     Private dgTestInfo As System.Windows.Forms.DataGridView.HitTestInfo
-    ''' <summary>
-    ''' This stays 0 until a source length is stored. Dividing a Double by 0 gives Infinity or NaN
-    ''' instead of raising an error, so any ratio taken from it needs a zero check first. For
-    ''' example, 30 / 0.0 gives Infinity, and 0 / 0.0 gives NaN.
-    ''' </summary>
-    Private SrcLengthInSecs As Double
     ''' <summary>
     ''' This stays Nothing until assigned. Reading Length or looping with For Each over it before
     ''' then throws NullReferenceException.
@@ -213,13 +183,7 @@ Partial Class MainFrm
     Private listFiles() As String
     Private MovieOutputDir As String
 
-    Private JobQueDone As Boolean
-    Private JobsCompleted As Integer
-    Private postDeleteFiles As List(Of String)
-    Private postDeleteFilesDesc As List(Of String)
-    Private postDeleteFilesChecked As List(Of Boolean)
     Private LstFileNames As MyListView
-    Private cmiDG1 As ContextMenuStrip
     Private tsmiDG1 As ToolStripMenuItem
 
     Private frmConsole As ProcessConsole

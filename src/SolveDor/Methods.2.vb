@@ -1,4 +1,4 @@
-Namespace SolveDor
+Namespace Encode_It
 Partial Module Methods
 
     Friend Enum TempDirType As Byte

@@ -5,10 +5,10 @@ Imports System.Management
 Imports System.Net
 Imports System.Text
 Imports System.Text.RegularExpressions
-Imports SolveDor.Data.KissData
+Imports Encode_It.Data.KissData
 Imports KissMethods.KissMethods
 
-Namespace SolveDor
+Namespace Encode_It
 Public Module Methods
 
 #Region "Class Level Declarations"

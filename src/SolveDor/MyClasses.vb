@@ -4,7 +4,7 @@ Imports System.Media
 Imports System.Runtime.InteropServices
 Imports System.ComponentModel
 
-Namespace SolveDor
+Namespace Encode_It
 
 ''' <summary>
 ''' Owner-drawn single-column list: the header is hidden and OnResize keeps column 0 as wide as the

@@ -1,4 +1,4 @@
-Namespace SolveDor
+Namespace Encode_It
 Module MyConst
     ''' <summary>
     ''' Each value is the index of its switch in CommandLnLst, so "/ShowCPR" sits at index 3 for

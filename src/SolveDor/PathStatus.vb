@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Text.RegularExpressions
 
-Namespace SolveDor
+Namespace Encode_It
 Public Module PathStatus
     Public Function InvalidFileNameChars() As List(Of Char)
         Return New List(Of Char)(Path.GetInvalidFileNameChars)

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Xml
 Imports System.Text.RegularExpressions
 
-Namespace SolveDor
+Namespace Encode_It
 ''' <summary>
 ''' The whole XML text of both preset stores is kept in UserPresets and StaticPresets. Edits change
 ''' these strings only, and SavePresets writes them to disk.

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Security
 Imports System.Text
 Imports System.Security.Cryptography
-Namespace SolveDor
+Namespace Encode_It
 Module Secure
     ' symetric key
     Dim eKey As String

@@ -1,6 +1,6 @@
-Imports SolveDor.Methods.TempDirType
+Imports Encode_It.Methods.TempDirType
 Imports System.IO
-Namespace SolveDor
+Namespace Encode_It
 Public Class Settings
 
     Private WriteOnly Property iTempDirectory() As String

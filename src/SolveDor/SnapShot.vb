@@ -9,7 +9,7 @@ Imports System.String
 Imports System.Threading
 
 
-Namespace SolveDor
+Namespace Encode_It
     Public Class SnapShot
 
 #Region "variables"

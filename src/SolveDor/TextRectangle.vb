@@ -1,4 +1,4 @@
-Namespace SolveDor
+Namespace Encode_It
 ''' <summary>
 ''' Holds a caption's text, font, colors and position, plus a bounding rectangle sized to the
 ''' measured text. Setters that change appearance raise TextChanged so listeners can redraw. The

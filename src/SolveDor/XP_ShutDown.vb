@@ -1,4 +1,4 @@
-Namespace SolveDor
+Namespace Encode_It
 Module XP_ShutDown
     Public Sub ShutDnSystem(ByVal frmSender As Form)
         ' The form closes before WMI is asked to shut down. Flag 1 requests a shutdown, which

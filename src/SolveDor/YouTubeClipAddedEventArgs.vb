@@ -1,4 +1,4 @@
-Namespace SolveDor
+Namespace Encode_It
 Public Class YouTubeClipAddedEventArgs
     Private iTitle As String
     Private iDescription As String

@@ -1,6 +1,6 @@
 Imports System.Text.RegularExpressions
 
-Namespace SolveDor
+Namespace Encode_It
 ''' <summary>
 ''' Runs ffmpeg once, from the constructor, and caches its stream description; every getter below
 ''' parses these cached lines.

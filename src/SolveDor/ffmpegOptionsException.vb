@@ -1,4 +1,4 @@
-Namespace SolveDor
+Namespace Encode_It
 ''' <summary>
 ''' The exception that is thrown when a ffmpeg option error occurs.
 ''' </summary>

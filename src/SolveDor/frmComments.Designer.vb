@@ -1,4 +1,4 @@
-Namespace SolveDor
+Namespace Encode_It
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmComments
     Inherits System.Windows.Forms.Form
@@ -18,7 +18,7 @@ Partial Public Class frmComments
     Friend WithEvents rbComment As System.Windows.Forms.RadioButton
     Friend WithEvents panelReason As System.Windows.Forms.Panel
     Friend WithEvents lblCharsLeft As System.Windows.Forms.Label
-    Friend WithEvents WaitCtrl1 As SolveDor.WaitCtrl
+    Friend WithEvents WaitCtrl1 As Encode_It.WaitCtrl
 
     Public Sub New()
         MyBase.New()
@@ -60,7 +60,7 @@ Partial Public Class frmComments
         Me.rbComment = New System.Windows.Forms.RadioButton
         Me.panelReason = New System.Windows.Forms.Panel
         Me.lblCharsLeft = New System.Windows.Forms.Label
-        Me.WaitCtrl1 = New SolveDor.WaitCtrl
+        Me.WaitCtrl1 = New Encode_It.WaitCtrl
         Me.panelReason.SuspendLayout()
         Me.SuspendLayout()
         '

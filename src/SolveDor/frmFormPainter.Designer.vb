@@ -1,4 +1,4 @@
-Namespace SolveDor
+Namespace Encode_It
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmFormPainter
     Inherits System.Windows.Forms.Form

@@ -1,4 +1,4 @@
-Namespace SolveDor
+Namespace Encode_It
 Public NotInheritable Class frmSetup
     Public Sub New()
         InitializeComponent()

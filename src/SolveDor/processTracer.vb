@@ -4,7 +4,7 @@ Imports System.Windows.Forms.VisualStyles
 Imports System.IO.Compression
 Imports System.Management
 
-Namespace SolveDor
+Namespace Encode_It
 ''' <summary>
 ''' Tracks the ReadTransferCount of one process through WMI modification events, to show progress
 ''' against the source file length.

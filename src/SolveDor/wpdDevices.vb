@@ -1,6 +1,6 @@
 Imports System.IO
 
-Namespace SolveDor
+Namespace Encode_It
 Module wpdDevices
 
     ''' <summary>

@@ -2,7 +2,7 @@ Imports System.Xml
 Imports System.Security.AccessControl
 Imports System.IO
 
-Namespace SolveDor.Data
+Namespace Encode_It.Data
 ''' <summary>
 ''' One XmlDocument is shared by all instances and the provider classes. It is loaded once, and the
 ''' file pData.dto holds it as an encrypted string.
