@@ -204,6 +204,42 @@ ByVal iBackGroundColor As Color, _
 
     End Function
 
+    ''' <summary>
+    ''' Makes a new bitmap for the screen type (720x480 NTSC, 720x576 PAL, divided by the scale) and
+    ''' sets both TV-safe rectangles. With DrawText the safe-area frame and the text rectangles are
+    ''' drawn on it (the editor preview); without, it stays a plain background, as saved for the
+    ''' menu, whose labels go into the project file instead.
+    ''' </summary>
+    Public Sub Draw(ByVal sType As ScreenType, ByVal DrawText As Boolean)
+
+        Dim corners() As Point
+        Select Case sType
+            Case ScreenType.NTSC43
+                bgSize = New Size(720, 480) : corners = fNTSC43
+            Case ScreenType.NTSC169
+                bgSize = New Size(720, 480) : corners = fNTSC169
+            Case ScreenType.PAL43
+                bgSize = New Size(720, 576) : corners = fPAL43
+            Case ScreenType.PAL169
+                bgSize = New Size(720, 576) : corners = fPAL169
+            Case Else
+                Throw New ArgumentException("No screen type to draw")
+        End Select
+
+        ' F is full size (label positions in the saved menu), S fits the scaled bitmap.
+        drawnRectF = New Rectangle(corners(0), New Size(corners(1).X - corners(0).X, corners(1).Y - corners(0).Y))
+        Dim sc() As Point = ScaledPt(corners)
+        drawnRectS = New Rectangle(sc(0), New Size(sc(1).X - sc(0).X, sc(1).Y - sc(0).Y))
+
+        ' The old bitmap is released before the new one is made.
+        If Not IsNothing(g) Then g.Dispose()
+        If Not IsNothing(bmp) Then bmp.Dispose()
+        DrawBackGround()
+
+        If DrawText Then DrawTextOnBackGround()
+
+    End Sub
+
     Public Sub DrawTextOnBackGround(Optional ByVal SelectedRect As TextRectangle = Nothing)
 
         ' Each call redraws the whole image: clear, the dashed yellow safe-area frame, then the

@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 Option Infer Off
 
-Namespace Encode_It
+Namespace Encode_It.Data
 Public Module ImageScaleHolder
    ''' <summary>
    ''' Shared module-wide value; as a Byte it holds only 0 to 255.

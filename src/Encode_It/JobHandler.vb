@@ -17,7 +17,7 @@ Public Class JobHandler
             Dim newFile As System.IO.StreamWriter = Nothing
             ' CreateText overwrites any existing file.
             newFile = File.CreateText(filenameOrStringData)
-            Dim ver As Integer = getIntVer()
+            Dim ver As String = AppInfo.version.ToString
             ' The first line is the version header; the reader strips it, leaving a blank line
             ' that is skipped.
             Dim tmp = "<FileVersion=" & ver & ">"

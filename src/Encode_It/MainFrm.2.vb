@@ -51,7 +51,7 @@ Partial Class MainFrm
     ''' Read from My.Settings once at construction; a later settings change does not update this
     ''' field or ScriptEditor.
     ''' </summary>
-    Private MediaPlayer As String = My.Settings.sMediaPlayer
+    Private MediaPlayer As String = My.Settings.sFilePlayer
     Private ScriptEditor As String = My.Settings.sScriptEditor
     Private SecondPass As Boolean = False
     Private cmbItem1 As New ComboBox
@@ -79,6 +79,8 @@ Partial Class MainFrm
     Private postDeleteFilesDesc As New List(Of String)
     Private postDeleteFilesChecked As New List(Of Boolean)
     Private cmiDG1 As New ContextMenuStrip
+    Private testInfo As ListViewHitTestInfo
+    Private ffmpegInfoThrd As System.Threading.Thread
 
 #End Region
 

@@ -51,13 +51,84 @@ Partial Friend Class MainFrm
     End Sub
 #End Region
 
+#Region " Preset Lists "
+    ' The NTSC and PAL lists line up item for item, so cmbStandard can swap one for the other.
+    Private Function NTSC_Resolutions() As String()
+        Return New String() {"720 x 480", "704 x 480", "352 x 480", "352 x 240"}
+    End Function
+
+    Private Function PAL_Resolutions() As String()
+        Return New String() {"720 x 576", "704 x 576", "352 x 576", "352 x 288"}
+    End Function
+
+    Private Function CustomResolution() As String()
+        Return New String() {MyConst.CustomStr, MyConst.ResNoChange, "176 x 144", "320 x 240", "352 x 288", _
+                             "640 x 480", "720 x 480", "720 x 576", "1280 x 720", "1920 x 1080"}
+    End Function
+
+    Private Function aac_SamplingFreqs() As String()
+        Return New String() {"22050", "32000", "44100", "48000"}
+    End Function
+
+    Private Sub setDvdAudioComboBoxItems()
+        setLimit(cmbAudioBitrate, New String() {"1:1 Copy", 128, 192, 224, 256, 384, 448})
+        setLimit(cmbAudioCodec, New String() {"AC3", "MP2"})
+        setLimit(cmbCHs, New String() {2, 6})
+        setLimit(cmbSamplingFreq, New String() {"48000"})
+    End Sub
+
+    Private Sub SetMPEG2_AV_ComboBoxItems()
+        setLimit(cmbAudioBitrate, New String() {"1:1 Copy", 64, 96, 128, 160, 192, 224, 256, 320, 384})
+        setLimit(cmbAudioCodec, New String() {"MP2", "AC3"})
+        setLimit(cmbCHs, New String() {1, 2, 6})
+        setLimit(cmbSamplingFreq, New String() {"32000", "44100", "48000"})
+        setLimit(cmbResolution, CustomResolution)
+    End Sub
+
+    Private Sub SetMPEG4_AV_ComboBoxItems()
+        setLimit(cmbAudioBitrate, aac_AudioBitrates)
+        setLimit(cmbAudioCodec, New String() {"AAC", "MP3", "AC3"})
+        setLimit(cmbCHs, AAC_CHs)
+        setLimit(cmbSamplingFreq, aac_SamplingFreqs)
+        setLimit(cmbResolution, CustomResolution)
+    End Sub
+
+    Private Sub setFlv_AV_ComboBoxItems()
+        setLimit(cmbAudioBitrate, New String() {"1:1 Copy", 32, 48, 56, 64, 96, 128})
+        setLimit(cmbAudioCodec, New String() {"MP3"})
+        setLimit(cmbCHs, New String() {1, 2})
+        setLimit(cmbSamplingFreq, New String() {"11025", "22050", "44100"})
+        setLimit(cmbResolution, CustomResolution)
+    End Sub
+
+    Private Sub SetMP3_ComboBoxItems()
+        setLimit(cmbAudioBitrate, New String() {"1:1 Copy", 32, 64, 96, 128, 160, 192, 256, 320})
+        setLimit(cmbAudioCodec, New String() {"MP3"})
+        setLimit(cmbCHs, New String() {1, 2})
+        setLimit(cmbSamplingFreq, New String() {"22050", "32000", "44100", "48000"})
+        setLimit(cmbResolution, CustomResolution)
+    End Sub
+
+    Private Sub setSamsung_AV_ComboBoxItems()
+        setLimit(cmbAudioBitrate, New String() {"1:1 Copy", 64, 96, 128})
+        setLimit(cmbAudioCodec, New String() {"MP3"})
+        setLimit(cmbCHs, New String() {1, 2})
+        setLimit(cmbSamplingFreq, New String() {"44100"})
+        setLimit(cmbResolution, New String() {"320 x 240", "176 x 144"})
+    End Sub
+#End Region
+
 #Region " Daily Use Properties "
 
-    Private ReadOnly Property ActivePreset() As String
+    Private Property ActivePreset() As String
         Get
             ' Throws NullReferenceException when no preset is selected.
             Return cmbPresets.SelectedItem.ToString
         End Get
+        Set(ByVal value As String)
+            ' A name that is not listed leaves the selection as it was.
+            If cmbPresets.Items.Contains(value) Then cmbPresets.SelectedItem = value
+        End Set
     End Property
 
     Private Property ActivePresetIndex() As frameJobType
@@ -168,30 +239,12 @@ Partial Friend Class MainFrm
     End Sub
 
     Private Sub Configure_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim cmdLinePrjType, cmdLineNewPrj As String
 
         ' Fixed starting size; it overrides the designer size every time the form loads.
         Me.Size = New Size(800, 600)
 
-        cmdLinePrjType = MyConst.claLst(1)
-
-        cmdLineNewPrj = MyConst.claLst(0)
-
-        ' Contains matches a whole argument only, so the switch must be passed exactly as held in
-        ' claLst.
-        If My.Application.CommandLineArgs.Contains(cmdLinePrjType) Then
-            Dim NewFileAssocation As FileAssocation = New FileAssocation(".kdp", "", "", "", True)
-            ' Reset discards saved user settings before the later steps read the hidden columns,
-            ' delete-file list and MRU lists, so those steps all see defaults.
-            My.Settings.Reset()
-
-            UpdateTitle(cmdLinePrjType)
-        ElseIf My.Application.CommandLineArgs.Contains(cmdLineNewPrj) Then
-
-            My.Settings.Reset()
-
-            UpdateTitle(cmdLineNewPrj)
-        End If
+        ' Every switch is read in one place, before the presets and the columns are set up.
+        CommandLineAnalyzer()
 
         ' Must be set before any CancelAsync call; BackgroundWorker throws
         ' InvalidOperationException on cancel when this is False.
@@ -230,7 +283,7 @@ Partial Friend Class MainFrm
 
     Private Sub AddNewProject(ByVal NewProjectType As ProjectType, Optional ByVal CommanLineArgs As String = "")
         Select Case NewProjectType
-            Case ProjectType.ClearDG
+            Case ProjectType.UserAddNew
                 Dim ClearDG As KissProject = New KissProject
 
             Case ProjectType.FirstInstance

@@ -399,7 +399,7 @@ Partial Class MainFrm
             'Adjust because CDbl of 6.66 = 6.6001? (rounding errors...)
             Dim decDur As Double = Math.Round(CDbl(txtClipDuration.Value), 1, MidpointRounding.AwayFromZero)
 
-            Dim vSettings As String = VideoSettings()
+            Dim vSettings As String = ResolutionToString()
             Dim sFrameRate As String = txtFrameRate.Text
             Dim sAspectRatio As String = getText(cmbAspectRatio)
             Dim cpr As String

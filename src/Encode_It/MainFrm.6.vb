@@ -422,9 +422,9 @@ Partial Friend Class MainFrm
                     jt = row.Cells("JobType").Value
                     Select Case jt
                         ' DVD and MPEG2 job types keep their resolution.
-                        Case frameJobType.E_DVD, frameJobType.M_DVD, frameJobType.TV_DVD, frameJobType.E_MPEG2
+                        Case frameJobType.A_NTSC_Wide To frameJobType.E_MPEG2
 
-                        Case frameJobType.CUST_Res, frameJobType.Conv_ToDV, frameJobType.Conv_FromDV
+                        Case Else
 
                             Dim dgCellCSV As String = row.Cells("CropPadSize").Value.ToString
                             Dim tbWidth As String = CType(frm.Controls("widthbox"), TextBox).Text
@@ -450,9 +450,9 @@ Partial Friend Class MainFrm
                     Dim tb As String = CType(frm.Controls("Textbox1"), TextBox).Text
                     Dim jt2 As frameJobType = row.Cells("JobType").Value
                     Select Case jt2
-                        ' DV conversions keep their resolution and store the typed rate as a
+                        ' Presets other than DVD keep their resolution and store the typed rate as a
                         ' Single.
-                        Case frameJobType.Conv_ToDV, frameJobType.Conv_FromDV 'don't change resolution
+                        Case Is > frameJobType.D_PAL_Full 'don't change resolution
                             row.Cells(dgColName).Value = CSng(tb)
                         Case Else
                             ' newValue comes from cmbItem1, not from the frame rate text box.

@@ -173,7 +173,7 @@ Partial Class MainFrm
 
         End Try
 
-        My.Settings.sMediaPlayer = MediaPlayer
+        My.Settings.sFilePlayer = MediaPlayer
 
         SaveHiddenColsMemoryStr(False)
 
@@ -450,8 +450,8 @@ Partial Class MainFrm
             If Not TotalTimeSw.IsRunning Then Exit Sub
 
             Select Case MyConst.ActiveJobType
-                ' HQ FLV runs report progress in seconds, all other jobs in frames and fps.
-                Case frameJobType.FLV_HQ_Run1, frameJobType.FLV_HQ_Run2
+                ' FLV runs report progress in seconds, all other jobs in frames and fps.
+                Case frameJobType.J_FLV, frameJobType.K_YouTube_Up
                     ' Skip ticks until the output has been parsed to a positive value.
                     If strToSeconds() <= 0 Then Exit Sub
                     lblProgramData.Text = String.Format("Saving Frame:  @ {0} secs of {1} secs", _

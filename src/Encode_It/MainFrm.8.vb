@@ -84,7 +84,7 @@ Partial Friend Class MainFrm
     Private Sub cmbPresets_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
 
         Select Case ActivePresetIndex
-            Case frameJobType.N_OutputPlgn, frameJobType.O_DvdDir
+            Case frameJobType.Q_Demutiplex, frameJobType.R_AdScan
                 tsMnuPresetSave.Enabled = False
             Case Else
                 tsMnuPresetSave.Enabled = True
@@ -92,16 +92,16 @@ Partial Friend Class MainFrm
 
         Select Case ActivePresetIndex
             ' This range uses the numeric order of frameJobType, so every value from A_NTSC_Wide
-            ' to O_DvdDir counts as a preset that cannot be deleted. Reordering the enum changes
+            ' to R_AdScan counts as a preset that cannot be deleted. Reordering the enum changes
             ' which presets these are.
-            Case frameJobType.A_NTSC_Wide To frameJobType.O_DvdDir
+            Case frameJobType.A_NTSC_Wide To frameJobType.R_AdScan
                 tsMnuPresetDelete.Enabled = False
             Case Else
                 tsMnuPresetDelete.Enabled = True
         End Select
 
         Select Case ActivePresetIndex
-            Case frameJobType.E_MPEG2_AV, frameJobType.F_MPEG4_AV
+            Case frameJobType.E_MPEG2, frameJobType.F_MPEG4
                 btnAddPreset.Enabled = True
                 tsMnuPresetAddNew.Enabled = True
             Case Else
@@ -120,23 +120,23 @@ Partial Friend Class MainFrm
                 setLimit(cmbResolution, NTSC_Resolutions)
             Case frameJobType.C_PAL_Wide, frameJobType.D_PAL_Full
                 setLimit(cmbResolution, PAL_Resolutions)
-            Case frameJobType.E_MPEG2_AV
+            Case frameJobType.E_MPEG2
                 SetMPEG2_AV_ComboBoxItems()
-            Case frameJobType.F_MPEG4_AV
+            Case frameJobType.F_MPEG4
                 SetMPEG4_AV_ComboBoxItems()
 
-            Case frameJobType.J_Flv_AV
+            Case frameJobType.J_FLV
                 setFlv_AV_ComboBoxItems()
-            Case frameJobType.K_GIF
+            Case frameJobType.N_GIF
                 setLimit(cmbResolution, CustomResolution)
-            Case frameJobType.L_MP3_ONLY
+            Case frameJobType.O_MP3
                 SetMP3_ComboBoxItems()
-            Case frameJobType.M_AAC_ONLY
+            Case frameJobType.P_AAC
                 SetAAC_ComboBoxItems()
 
-            Case frameJobType.G_SamsungSP
+            Case frameJobType.G_SamsungSVI
                 setSamsung_AV_ComboBoxItems()
-            Case frameJobType.N_OutputPlgn, frameJobType.O_DvdDir
+            Case frameJobType.Q_Demutiplex, frameJobType.R_AdScan
                 cmbResolution.SelectedItem = "Custom Resolution"
                 CustResEnabled = False
                 cmbResolution.Enabled = False
@@ -258,17 +258,6 @@ Partial Friend Class MainFrm
 
 
 
-    Private Sub hlCrop_LinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs)
-        Dim hlc As LinkLabel = DirectCast(sender, LinkLabel)
-
-        tabCtrlSettings.SelectTab(tpaVideoB)
-        Select Case hlc.Name
-            Case hlCrop.Name
-                chkCrop.Checked = True
-            Case hlPad.Name
-                chkPad.Checked = True
-        End Select
-    End Sub
 
 
 

@@ -4,7 +4,7 @@ Namespace Encode_It
 Public Class ProcessViewer
 
     Private Sub ProcessViewer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        MyConstants.pViewersFrms.Add(Me)
+        MyConst.pViewersFrms.Add(Me)
     End Sub
 
     Private Sub ProcessViewer_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -19,7 +19,7 @@ Public Class ProcessViewer
 
     Private Sub CloseAllWindows_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseAllWindows.Click
         ' Windows whose process is still running cancel their own Close, so they stay open.
-        For Each runningWindow As Form In MyConstants.pViewersFrms
+        For Each runningWindow As Form In MyConst.pViewersFrms
             runningWindow.Close()
         Next
     End Sub
@@ -40,7 +40,7 @@ Public Class pView
         ' lookup.
         RichTextBox1 = pFrm.Controls("RichTextBox1")
         btn1 = pFrm.Controls("btn1")
-        pFrm.Text = name & " Console Output - " & MyConstants.ActiveProjectName & " - Clip# " & MyConstants.ActiveClipNum & " (" & MyConstants.ActiveClipName & ")"
+        pFrm.Text = name & " Console Output - " & MyConst.ActiveProjectName & " - Clip# " & MyConst.ActiveClipNum & " (" & MyConst.ActiveClipName & ")"
         pFrm.StartPosition = FormStartPosition.Manual
         pFrm.Location = New Point(mFrm.Location.X + 20, mFrm.Location.Y + 20)
         pFrm.Show(mFrm)
@@ -64,7 +64,7 @@ Public Class pView
                 ' window is shown.
                 If IsNothing(mFrm) = False Then mFrm.Invoke(New ShowFrm_Invoker(AddressOf ShowFrm), New Object() {proCess.ProcessName})
                 AddHandler proCess.ErrorDataReceived, AddressOf SortOutputHandler
-                consoleStr = String.Empty
+                SetConsoleStr = String.Empty
                 proCess.BeginErrorReadLine()
 
             ElseIf proCess.ProcessName = "comskip" Then
@@ -89,7 +89,7 @@ Public Class pView
         Dim outstr As String = outLine.Data
         ' At end of stream, Data is Nothing, which appends an empty line.
         If IsNothing(mFrm) = False Then RichTextBox1.Invoke(New MoInfo_Change_Invoker(AddressOf MoInfo_Change), New Object() {outstr})
-        consoleStr = outstr
+        SetConsoleStr = outstr
     End Sub
 
     Private Sub MoInfo_Change(ByVal str As String)

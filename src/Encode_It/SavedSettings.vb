@@ -64,7 +64,7 @@ Public Class SavedSettings
         ' The string keys let callers fetch a label by name from the Collection.
         Items.Add(New MyLabel("Play", PlayText, PlayLocation, PlayFont, PlayRectangle, PlayRGB), "Play")
         Items.Add(New MyLabel("Movie", MovieTitle, MovieLocation, MovieFont, MovieRectangle(MovieTitle), MovieRGB), "Movie")
-        Items.Add(New MyLabel("ExtraInfo", Me.ExtraInfoText(), ExtraInfoLocation, ExtraInfoFont, ExtraInfoRectangle, ExtraInfoRGB), "ExtraInfo")
+        Items.Add(New MyLabel("ExtraInfo", Me.ExtraInfoText(255), ExtraInfoLocation, ExtraInfoFont, ExtraInfoRectangle, ExtraInfoRGB), "ExtraInfo")
     End Sub
     ''' <summary>
     ''' Returns the title unchanged if it fits the TV-safe width. Otherwise the first line is the
@@ -183,7 +183,11 @@ Public Class SavedSettings
             Return sGet(Label_Text.Item(lblText.txtPlayText))
         End Get
     End Property
-    Public ReadOnly Property ExtraInfoText(Optional ByVal ScreenNo As Byte = 255) As String
+    ''' <summary>
+    ''' The default property, so an instance indexed by screen number gives that screen's custom
+    ''' text; 255 means the current MyScreen.Type.
+    ''' </summary>
+    Default Public ReadOnly Property ExtraInfoText(ByVal ScreenNo As Byte) As String
         Get
             Dim tmpStr = sGet(Label_Text.Item(lblText.txtExtraInfoText), ScreenNo)
             ' A missing or empty setting falls back to the product name.
@@ -341,7 +345,7 @@ Public Class SavedSettings
     End Property
     Private ReadOnly Property ExtraInfoRectangle() As Rectangle
         Get
-            Dim Str As String = ExtraInfoText()
+            Dim Str As String = ExtraInfoText(255)
             Dim f As Font = ExtraInfoFont()
             Dim s As Size = TextRenderer.MeasureText(Str, f)
             Dim p As New Point(0, 0)
@@ -359,7 +363,7 @@ Public Class SavedSettings
         Dim Rectangles() As Rectangle = {Rect, ActiveTvSafeRectF()}
         If IsNumeric(str) Then
             ' The value is scaled to the image, for example "100" with ImageScale 1.5 gives 150.
-            Return str * ImageScaleHolder.ImageScale
+            Return str * Data.ImageScaleHolder.ImageScale
         Else
             Select Case str
                 Case "Center"

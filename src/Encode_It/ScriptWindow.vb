@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 Option Infer Off
-Imports Encode_It.Modules
+Imports Encode_It.Methods
 Imports System.IO
 Imports System.Windows.Forms
 
@@ -40,9 +40,9 @@ Public Class ScriptWindow
             ' already False, no event fires and the box stays read-only.
             .rbUserDefinedTemp.Checked = Not My.Settings.schkSystemTmp
             If .rbUserDefinedTemp.Checked = True Then
-                .txtTempPath.Text = GetAppTempDir(tempDirType.UserDefined, False)
+                .txtTempPath.Text = GetTempDirectory(TempDirType.UserDefined, False)
             ElseIf .rbSystemTemp.Checked Then
-                .txtTempPath.Text = GetAppTempDir(tempDirType.SystemDefault, False)
+                .txtTempPath.Text = GetTempDirectory(TempDirType.SystemDefault, False)
             End If
         End With
     End Sub
@@ -52,7 +52,7 @@ Public Class ScriptWindow
             ' On failure, the text reverts to the saved path and the dialog stays open.
             txtTempPath.Text = createTempDir(txtTempPath.Text)
         Catch ex As Exception
-            txtTempPath.Text = GetAppTempDir(tempDirType.SavedToMySettings, False)
+            txtTempPath.Text = GetTempDirectory(TempDirType.UserDefined, False)
             SendFoucusToTbox(txtTempPath)
             If TypeOf ex Is ArgumentException Then
                 MessageBox.Show(ex.Message, "Path error")
@@ -71,7 +71,7 @@ Public Class ScriptWindow
     ''' </summary>
     Private Sub rbUserDefinedTemp_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbUserDefinedTemp.CheckedChanged
         If rbSystemTemp.Checked = True Then
-            txtTempPath.Text = GetAppTempDir(tempDirType.SystemDefault, False)
+            txtTempPath.Text = GetTempDirectory(TempDirType.SystemDefault, False)
             txtTempPath.ReadOnly = True
         ElseIf rbUserDefinedTemp.Checked = True Then
             txtTempPath.ReadOnly = False
@@ -155,7 +155,7 @@ Public Class ScriptWindow
         If e.KeyChar = ChrW(Keys.Escape) Then
             rbSystemTemp.Checked = My.Settings.schkSystemTmp
             rbUserDefinedTemp.Checked = Not My.Settings.schkSystemTmp
-            txtTempPath.Text = GetAppTempDir(tempDirType.SavedToMySettings, False)
+            txtTempPath.Text = GetTempDirectory(TempDirType.UserDefined, False)
         End If
     End Sub
 

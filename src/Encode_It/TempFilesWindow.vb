@@ -29,9 +29,9 @@ Public Class TempFilesWindow
         rbUserDefinedTemp.Checked = Not My.Settings.schkSystemTmp
 
         If rbUserDefinedTemp.Checked Then
-            txtTempPath.Text = GetAppTempDir(tempDirType.UserDefined)
+            txtTempPath.Text = GetTempDirectory(TempDirType.UserDefined)
         ElseIf rbSystemTemp.Checked Then
-            txtTempPath.Text = GetAppTempDir(tempDirType.SystemDefault)
+            txtTempPath.Text = GetTempDirectory(TempDirType.SystemDefault)
         End If
     End Sub
 
@@ -56,7 +56,7 @@ Public Class TempFilesWindow
 
         Catch ex As System.Exception
             ' On any failure the box goes back to the saved path and the window stays open.
-            txtTempPath.Text = GetAppTempDir(tempDirType.SavedToMySettings)
+            txtTempPath.Text = GetTempDirectory(TempDirType.UserDefined)
             SendFoucusToTbox(txtTempPath)
             If TypeOf ex Is System.ArgumentException Then
                 MessageBox.Show(ex.Message, "Path error")
@@ -81,7 +81,7 @@ Public Class TempFilesWindow
     ''' </summary>
     Private Sub rbUserDefinedTemp_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbUserDefinedTemp.CheckedChanged
         If rbSystemTemp.Checked Then
-            txtTempPath.Text = GetAppTempDir(tempDirType.SystemDefault)
+            txtTempPath.Text = GetTempDirectory(TempDirType.SystemDefault)
             txtTempPath.ReadOnly = True
 
         ElseIf rbUserDefinedTemp.Checked Then
@@ -164,7 +164,7 @@ Public Class TempFilesWindow
         If e.KeyChar = CType(ChrW(Keys.Escape), Char) Then
             rbSystemTemp.Checked = My.Settings.schkSystemTmp
             rbUserDefinedTemp.Checked = Not My.Settings.schkSystemTmp
-            txtTempPath.Text = GetAppTempDir(tempDirType.SavedToMySettings)
+            txtTempPath.Text = GetTempDirectory(TempDirType.UserDefined)
         End If
     End Sub
 End Class

@@ -5,6 +5,24 @@ Namespace Encode_It
 ''' </summary>
 Public Class TextRectangle
     Public Event TextChanged()
+
+    ''' <summary>
+    ''' The name is the key in BackGroundMaker's collection and the prefix of the settings keys. The
+    ''' rectangle is sized to the text at once. Color.Empty as back colour leaves the background
+    ''' unfilled. The highlight colours start as the system selection colours.
+    ''' </summary>
+    Public Sub New(ByVal iName As String, ByVal iText As String, ByVal iBackColor As Color, ByVal iLocation As Point, ByVal iFont As Font, ByVal iFlags As TextFormatFlags)
+        vName = iName
+        vText = iText
+        vBackColor = iBackColor
+        vLocation = iLocation
+        vFont = iFont
+        vFlags = iFlags
+        hlBackColor = SystemColors.Highlight
+        hlForeColor = SystemColors.HighlightText
+        hlBorderColor = Color.Yellow
+        SetRectSize()
+    End Sub
     Public Property MouseDown() As Boolean
         Get
             Return vMouseDown

@@ -116,6 +116,20 @@ Class Theme
 
     End Sub
 
+    ''' <summary>
+    ''' Applies the colours of the theme named ThemeName to frm. An unknown name changes nothing,
+    ''' and an empty colour (Chameleon) leaves the form's own colour in place.
+    ''' </summary>
+    Public Sub Show(ByVal ThemeName As String, ByVal frm As Form)
+        For Each t As Theme In Themes
+            If t.Name = ThemeName Then
+                If Not t.ForeGroundColor.IsEmpty Then frm.ForeColor = t.ForeGroundColor
+                If Not t.BackGroundColor.IsEmpty Then frm.BackColor = t.BackGroundColor
+                Exit For
+            End If
+        Next
+    End Sub
+
     Private Sub New(ByVal tStyle As Style, ByVal t_Name As String, ByVal fg_Color As Color, ByVal bg_Color As Color)
         tName = t_Name
         bColor = bg_Color

@@ -75,7 +75,7 @@ Public Class clsProcessViewer
                 If Not IsNothing(mFrm) Then mFrm.Invoke(New ShowFrm_Invoker(AddressOf ShowFrm), proCess.ProcessName)
                 AddHandler proCess.ErrorDataReceived, New System.Diagnostics.DataReceivedEventHandler(AddressOf SortOutputHandler)
                 AddHandler proCess.Exited, New System.EventHandler(AddressOf stopffmpeg)
-                consoleStr = String.Empty
+                SetConsoleStr = String.Empty
                 ' Without this, Exited is never raised and the handlers are never removed.
                 proCess.EnableRaisingEvents = True
                 ' ffmpeg writes its console output to stderr. This needs RedirectStandardError on
@@ -102,7 +102,7 @@ Public Class clsProcessViewer
     Private Sub SortOutputHandler(ByVal sendingProcess As Object, ByVal outLine As DataReceivedEventArgs)
         Try
             ' Data is Nothing once the stream ends; that appends a blank line.
-            consoleStr = outLine.Data
+            SetConsoleStr = outLine.Data
             If Not IsNothing(consoleStr) Then
                 ' Any match stores an error for later instead of throwing here. A later match
                 ' replaces an earlier one.

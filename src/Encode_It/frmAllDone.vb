@@ -20,8 +20,8 @@ Public Class frmAllDone
 
       Me.Text = (String.Format("{0} - All Done!", My.Application.Info.ProductName))
 
-      For i As Integer = 0 To MyConst.flist.Count - 1
-         lstOutputDir.Items.Add(MyConst.flist(i))
+      For i As Integer = 0 To MyConst.DirLst.Count - 1
+         lstOutputDir.Items.Add(MyConst.DirLst(i))
       Next
    End Sub
 
@@ -30,15 +30,15 @@ Public Class frmAllDone
 
       ' Folders that no longer exist are skipped silently.
       If IO.Directory.Exists(SelectedItem) Then
-         Try : Modules.ProcessStarter(SelectedItem)
+         Try : Methods.ProcessStarter(SelectedItem)
          Catch ex As System.ComponentModel.Win32Exception
-            Modules.ErrorLogger(ex, "")
+            Methods.ErrorLogger(ex, "")
          End Try
       End If
    End Sub
 
    Private Sub Label1_Click(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblBtnHolder.MouseClick
-      Modules.btnDonationClicked(e)
+      Methods.btnDonationClicked(e.Button)
    End Sub
 
    Private ReadOnly Property SelectedItem() As String

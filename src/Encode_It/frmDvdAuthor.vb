@@ -29,11 +29,20 @@ Partial Public Class frmDvdAuthor
         End Set
     End Property
 
-    Public Sub StartDVDAuthor(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub StartDVDAuthor(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Dim TestTheme As New Theme()
 
-        ' CustomTextHolder must already be allocated, and RectSettings and BackGroundColorHolder
-        ' must be at least as long. The loop counter is a Byte.
+        ' One entry per tab.
+        sGet = New SavedSettings()
+        ReDim CustomTextHolder(tcBgSetup.TabPages.Count - 1)
+        ReDim RectSettings(CustomTextHolder.GetUpperBound(0))
+        ReDim BackGroundColorHolder(CustomTextHolder.GetUpperBound(0))
+        ' Only a start size: Draw sets the size of the selected tab's screen.
+        FullSizeBackGround = New Size(720, 480)
+        GUI_DVD_bgColor = My.Settings.sDVD_bgColor
+        GUI_DVD_fgColor = My.Settings.sDVD_txtColor
+
+        ' The loop counter is a Byte.
         For CurScreen As Byte = 0 To CustomTextHolder.GetUpperBound(0)
             CustomTextHolder(CurScreen) = sGet(CurScreen)
             RectSettings(CurScreen) = My.Settings.Item("TabSettings" & CurScreen)
@@ -41,7 +50,7 @@ Partial Public Class frmDvdAuthor
         Next
 
         BuildThemeList()
-        Me.bgm = New BackGroundMaker(FullSizeBackGround, Me.sGet.MyBackGroundColor(255), ImageScaleHolder.ImageScale)
+        Me.bgm = New BackGroundMaker(FullSizeBackGround, Me.sGet.MyBackGroundColor(255), Data.ImageScaleHolder.ImageScale)
         ' The tab Tag, not TabIndex, identifies the screen: 0 NTSC 4:3, 1 NTSC 16:9, 2 PAL 4:3, 3
         ' PAL 16:9.
         MyScreen.Type = CByte(tcBgSetup.SelectedTab.Tag)
@@ -104,13 +113,13 @@ Partial Public Class frmDvdAuthor
             My.Settings.TabSettings3 = RectSettings(CurScreen)
         Else
             Select Case TabPageID
-                Case BackGroundMaker.ScreenType.NTSC_4_3
+                Case BackGroundMaker.ScreenType.NTSC43
                     RectSettings(0) = SaveIt(RectSettings(0), 0)
-                Case BackGroundMaker.ScreenType.NTSC_16_9
+                Case BackGroundMaker.ScreenType.NTSC169
                     RectSettings(1) = SaveIt(RectSettings(1), 1)
-                Case BackGroundMaker.ScreenType.PAL_4_3
+                Case BackGroundMaker.ScreenType.PAL43
                     RectSettings(2) = SaveIt(RectSettings(2), 2)
-                Case BackGroundMaker.ScreenType.PAL_16_9
+                Case BackGroundMaker.ScreenType.PAL169
                     RectSettings(3) = SaveIt(RectSettings(3), 3)
             End Select
         End If
@@ -248,7 +257,7 @@ Partial Public Class frmDvdAuthor
     End Sub
 
 
-    Private Sub GUI_DVDAuthor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub GUI_DVDAuthor_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         bgm.Dispose()
         bgm = Nothing
     End Sub

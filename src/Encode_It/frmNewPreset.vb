@@ -52,9 +52,9 @@ Public Class frmNewPreset
         End With
 
         Select Case ActivePreset
-            Case frameJobType.NERO_MPG2_HD
+            Case frameJobType.E_MPEG2
                 cmbVideoFormat.Items.AddRange(MyConst.mpeg2Formats)
-            Case frameJobType.NERO_MPG4_HD
+            Case frameJobType.F_MPEG4
                 cmbVideoFormat.Items.AddRange(MyConst.mpeg4Formats)
         End Select
 
@@ -133,9 +133,9 @@ Public Class frmNewPreset
         Dim suffix As String = String.Empty
 
         Select Case ActivePreset
-            Case frameJobType.NERO_MPG2_HD
+            Case frameJobType.E_MPEG2
                 suffix = "(MPEG-2)"
-            Case frameJobType.NERO_MPG4_HD
+            Case frameJobType.F_MPEG4
                 suffix = "(MPEG-4)"
         End Select
 
@@ -512,7 +512,7 @@ Public Class frmNewPreset
     ''' The dialog is modal, so the handlers can be removed as soon as ShowDialog returns.
     ''' </summary>
     Private Sub CreateNewFolderDialog()
-        Dim dlg As New InputBox
+        Dim dlg As New MyInputBox
         Dim tbox As TextBox = dlg.txtNewWpdFolder
 
         AddHandler tbox.KeyPress, AddressOf supressKeys

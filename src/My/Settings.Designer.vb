@@ -426,6 +426,30 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://localhost:8081/update.xml")>  _
+        Public Property sUpdateUrl() As String
+            Get
+                Return CType(Me("sUpdateUrl"),String)
+            End Get
+            Set
+                Me("sUpdateUrl") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://localhost:8080/")>  _
+        Public Property sUploadService() As String
+            Get
+                Return CType(Me("sUploadService"),String)
+            End Get
+            Set
+                Me("sUploadService") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("")>  _
         Public Property sDefaultPreset() As String
             Get

@@ -270,7 +270,7 @@ Partial Friend Class MainFrm
         Try
             ' Runs on the "Download" thread. The list holds the link at index 0 and its LinkType
             ' at index 1, in the order FillList added them.
-            Dim ThreadInfo As New YouTubeInfo(LinkLst(0).ToString, CType(LinkLst(1), Methods.LinkType))
+            Dim ThreadInfo As New DownloadInfo(LinkLst(0).ToString, CType(LinkLst(1), Methods.LinkType))
 
             ' Invoke throws when the form has no window handle, e.g. after it closed while the
             ' lookup ran. The result is then dropped.

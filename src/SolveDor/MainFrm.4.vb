@@ -1033,9 +1033,7 @@ Partial Friend Class MainFrm
 
                 Case LinkType.D_LocalFile
 
-                    ' The ffmpegInfo object is built on the worker thread while the argument array
-                    ' is made. Only LocalMediaInfo runs on the UI thread.
-                    If Me.IsHandleCreated Then Me.Invoke(New LocalMediaInfo_Invoker(AddressOf LocalMediaInfo), New Object() {filename, New ffmpegInfo(filename)})
+                    If Me.IsHandleCreated Then Me.Invoke(New mediaInfo_Change_Invoker(AddressOf mediaInfo_Change), New ffmpegInfo(filename))
 
                 Case LinkType.E_Unknown
 
@@ -1044,7 +1042,7 @@ Partial Friend Class MainFrm
 
                 Case Else
 
-                    If Me.IsHandleCreated Then Me.Invoke(New RemoteMediaInfo_Invoker(AddressOf RemoteMediaInfo))
+                    If Me.IsHandleCreated Then Me.Invoke(New DownloadedMediaInfo_Invoker(AddressOf DownloadedMediaInfo))
 
             End Select
 

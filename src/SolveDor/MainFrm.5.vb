@@ -402,7 +402,7 @@ Partial Friend Class MainFrm
             dstFullFile = IO.Path.GetFileName(changeFileExt(dirExtractPath, ".avs"))
             newFile = IO.Path.GetFullPath(directoryPath & "\" & dstFullFile)
             WriteFile(newFile, details)
-            ItemsAdder(dstFullFile, newFile, Nothing)
+            ItemsAdder(dstFullFile, newFile)
         Next
         EndWait()
     End Sub

@@ -3,7 +3,7 @@ Namespace Encode_It
 Partial Class MainFrm
     Inherits System.Windows.Forms.Form
 
-    Private Function HasSameGUID(ByVal reader As Data.DataReader) As Boolean
+    Friend Function HasSameGUID(ByVal reader As Data.DataReader) As Boolean
         'This function checks if _data.MyGUID matchs the GUID attached to the application checking this function
         Dim GUIDtpe As Type
         Dim asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
@@ -14,7 +14,7 @@ Partial Class MainFrm
 
     End Function
 
-    Private Function OnlineVersionNewer(ByVal reader As Data.DataReader) As Boolean
+    Friend Function OnlineVersionNewer(ByVal reader As Data.DataReader) As Boolean
         ' The Version constructor throws if the online string is not a valid version.
         Dim onlinever As New Version(GetValue(reader, Data.DataItem.ItemIDs.ProductVersion))
         ' This is true only when the online version is strictly newer; an equal or older version
@@ -123,6 +123,16 @@ Partial Class MainFrm
 
         End If
         CmdLnArgs = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Makes the store in SavetoDir hold the video-download setting. Its value stays as it is: only a
+    ''' member's own address, which nothing here writes, passes Methods.uTubeDownloadEnabled.
+    ''' </summary>
+    Private Sub DoEnableDownload(ByVal SavetoDir As String)
+        If Data.KissData.GetSetting(Data.KissData.eSetting.YouTubeDownloadEmail).SettingName = "" Then
+            Data.KissData.AddSetting(Data.KissData.eSetting.YouTubeDownloadEmail, SavetoDir)
+        End If
     End Sub
 
     Private Sub ScreenShotToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

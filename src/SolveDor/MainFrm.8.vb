@@ -31,6 +31,20 @@ Partial Class MainFrm
         Disable = 1
     End Enum
 
+    ''' <summary>
+    ''' What a row asks for, as GetJobType reads it: Demux is bit 0, "- Ad(s)" bit 1 and Encode bit 2.
+    ''' </summary>
+    Private Enum JobEnct As SByte
+        A_No_Processing = 0
+        B_DemuxOnly = 1
+        C_Comskip_Only = 2
+        D_Comskip_Demux = 3
+        E_ReEncodeAllOptions = 4
+        F_ReEncodeNoCombo = 5
+        G_ReEncodeComskipOnly = 6
+        H_ReEncodeComskip_Demux = 7
+    End Enum
+
     Protected Class CertificateHandler
         Public Function HandleCertificationCheck(ByVal sender As Object, ByVal certificate As X509Certificate, ByVal chain As X509Chain, ByVal sslPolicyErrors As SslPolicyErrors) As Boolean
             ' Accepts a server certificate only when there are no SSL policy errors.

@@ -141,6 +141,31 @@ Module MyConst
 
     Friend DirLst As New List(Of String)
 
+    ''' <summary>
+    ''' Open ProcessViewer windows, so "Close All" can reach every one of them.
+    ''' </summary>
+    Friend pViewersFrms As New List(Of Form)
+
+    ' Shown when the user cancels, or closes the main window, while jobs are running.
+    Friend Function CancelMsg() As String
+        Return "Jobs are still being processed." & vbNewLine & "Stop all running processes?"
+    End Function
+
+    ' Shown when rows are to be removed while jobs are running.
+    Friend Const InProcessErrMsg As String = "Items cannot be removed while jobs are being processed."
+
+    ' Job type of the active clip; the run sets it from the row's JobType cell.
+    Private getActiveJobType As Methods.frameJobType
+
+    Public Property ActiveJobType() As Methods.frameJobType
+        Get
+            Return getActiveJobType
+        End Get
+        Set(ByVal value As Methods.frameJobType)
+            getActiveJobType = value
+        End Set
+    End Property
+
 
 End Module
 End Namespace

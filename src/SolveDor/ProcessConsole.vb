@@ -93,7 +93,10 @@ Public Module ConsoleData
             Return iConsoleStr
         End Get
     End Property
-    Private WriteOnly Property SetConsoleStr() As String
+    ''' <summary>
+    ''' The one writer of ConsoleStr; the older viewers (pView, clsProcessViewer) feed it too.
+    ''' </summary>
+    Friend WriteOnly Property SetConsoleStr() As String
         Set(ByVal value As String)
             iConsoleStr = value
             ' Raised on the caller's thread, not the UI thread.

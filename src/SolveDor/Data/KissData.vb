@@ -30,6 +30,7 @@ Public Class KissData
 
     Public Enum eSetting As Byte
         YouTubeKey
+        YouTubeDownloadEmail
     End Enum
 
     Public Enum eSettingProperty As Byte
