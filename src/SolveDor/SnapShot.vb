@@ -227,9 +227,9 @@ Namespace Encode_It
                     Case Sound.Beep
                         Microsoft.VisualBasic.Beep()
                     Case Sound.Click
-                        Using ms = My.Resources.Click
-                            My.Computer.Audio.Play(ms, AudioPlayMode.Background)
-                        End Using
+                        ' The stream stays open: background play reads it after this returns.
+                        Dim ms = My.Resources.Click
+                        My.Computer.Audio.Play(ms, AudioPlayMode.Background)
                 End Select
             End If
         End Sub
