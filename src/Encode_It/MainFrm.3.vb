@@ -254,6 +254,8 @@ Partial Friend Class MainFrm
 
         MyConst.hiddenColsStr = My.Settings.sHiddenCols
 
+        ' A project's title names the active preset, so the presets are read first.
+        SetupPresets()
         AddNewProject(ProjectType.FirstInstance)
 
         If IsNothing(DG1) Then

@@ -450,7 +450,7 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("DVD NTSC Wide (16:9)")>  _
         Public Property sDefaultPreset() As String
             Get
                 Return CType(Me("sDefaultPreset"),String)
