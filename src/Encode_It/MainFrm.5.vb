@@ -220,7 +220,7 @@ Partial Class MainFrm
         ' The IDs are cleared so a later cancel cannot target reused process IDs.
         processesRunning.Clear()
     End Sub
-    Private Sub cmbCodec_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbCodec_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbAudioCodec.SelectionChangeCommitted, cmbCHs.SelectionChangeCommitted
         ' MP2 is always set to 2 channels.
         If cmbAudioCodec.Text = "MP2" Then
             cmbCHs.Text = 2

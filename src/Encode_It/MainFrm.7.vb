@@ -139,7 +139,7 @@ Partial Class MainFrm
         changeMenuText = currentMenuText.Replace(removeText, "[" & UCase(IO.Path.GetFileName(newMenuText)) & "]")
     End Function
 
-    Private Sub chkDnrlce_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkDnrlce_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDnrlce.CheckedChanged, chkDnrlce.EnabledChanged
         cmbFieldOrder.Enabled = chkDnrlce.Checked
     End Sub
 
@@ -190,13 +190,15 @@ Partial Class MainFrm
 
 #Region "Video Audio - Events"
 
-    Private Sub cmbBitrate_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbBitrate_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbVideoBitrate.TextChanged, cmbVideoBitrate.SelectedIndexChanged
+        ' Mono raises no TextChanged when a drop-down list changes its selection, so the
+        ' selection change runs this too.
         Dim bitrate As Integer
         If Not (IsNumeric(cmbVideoBitrate.Text)) Then
-            ' Non-numeric choices map to sentinels: MaxValue for Same(VBR), MinValue for 1:1 Copy.
+            ' Non-numeric choices map to sentinels: MaxValue for Same Quality, MinValue for 1:1 Copy.
             ' Any other text leaves bitrate at 0, which no Case matches, so the label stays as it
             ' was.
-            If cmbVideoBitrate.Text.ToUpper = "Same(VBR)".ToUpper Then bitrate = Int32.MaxValue
+            If cmbVideoBitrate.Text.ToUpper = MyConst.sameQuality.ToUpper Then bitrate = Int32.MaxValue
             If cmbVideoBitrate.Text.ToUpper = "1:1 Copy".ToUpper Then bitrate = Int32.MinValue
 
         Else
@@ -229,7 +231,7 @@ Partial Class MainFrm
 
         End Select
     End Sub
-    Private Sub cmbAudioBitrate_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbAudioBitrate_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbAudioBitrate.SelectedValueChanged
         ' Copied audio keeps its own codec, channels and sampling rate, so those boxes are
         ' disabled.
         If Me.cmbAudioBitrate.Text = "1:1 Copy" Then
@@ -333,6 +335,10 @@ Partial Class MainFrm
         ProcessStarter("http://downloads.example/Donations.html")
     End Sub
 
+    Private Sub cmdDonate_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles cmdDonate.MouseDown
+        Methods.btnDonationClicked(e.Button)
+    End Sub
+
     Private Sub setProcessPriority(ByVal sender As System.Object, _
                                   ByVal e As System.EventArgs) Handles NormalToolStripMenuItem.Click, HighToolStripMenuItem.Click, LowToolStripMenuItem.Click
 
@@ -394,7 +400,7 @@ Partial Class MainFrm
         End Get
     End Property
 
-    Private Sub comskipProgressTimer_Tick(ByVal sender As Object, ByVal e As ElapsedEventArgs)
+    Private Sub comskipProgressTimer_Tick(ByVal sender As Object, ByVal e As ElapsedEventArgs) Handles comskipProgressTimer.Elapsed
 
         If Not TotalTimeSw.IsRunning Then Exit Sub
 
@@ -408,7 +414,7 @@ Partial Class MainFrm
         lblComSkipV.Text = ellipses : lblComSkipA.Text = ellipses
     End Sub
 
-    Private Sub demuxProgressTimer_Tick(ByVal sender As Object, ByVal e As ElapsedEventArgs)
+    Private Sub demuxProgressTimer_Tick(ByVal sender As Object, ByVal e As ElapsedEventArgs) Handles demuxProgressTimer.Elapsed
         Dim aSize As Long
         Dim vSize As Long
         Dim avgVBitrate As Double
@@ -444,7 +450,7 @@ Partial Class MainFrm
 
     End Sub
 
-    Private Sub encodeTimer_Tick(ByVal sender As Object, ByVal e As ElapsedEventArgs)
+    Private Sub encodeTimer_Tick(ByVal sender As Object, ByVal e As ElapsedEventArgs) Handles encodeProgressTimer.Elapsed
 
         Try
             If Not TotalTimeSw.IsRunning Then Exit Sub
@@ -472,7 +478,7 @@ Partial Class MainFrm
 
     End Sub
 
-    Private Sub TimeElapsed_Tick(ByVal sender As System.Object, ByVal e As System.Timers.ElapsedEventArgs)
+    Private Sub TimeElapsed_Tick(ByVal sender As System.Object, ByVal e As System.Timers.ElapsedEventArgs) Handles durationProgresslTimer.Elapsed
         ' Rounded to whole seconds so the label shows no fraction, e.g. 83.6 secs shows 00:01:24.
         Dim clockTime As TimeSpan = TimeSpan.FromSeconds(Math.Round(TotalTimeSw.Elapsed.TotalSeconds, 0))
         lblDuration.Text = "Elapsed:  " & clockTime.ToString()
@@ -547,7 +553,7 @@ Partial Class MainFrm
 
 #Region "Crop and Pad Events and Functions"
 
-    Private Sub upDnCrop_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub upDnCrop_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles upDnCropTop.ValueChanged, upDnCropBtm.ValueChanged, upDnCropLeft.ValueChanged, upDnCropRight.ValueChanged
 
         If chkSyncCrop.Checked Then
             Dim crop As NumericUpDown = sender
@@ -581,7 +587,7 @@ Partial Class MainFrm
         Next
         Return outString
     End Function
-    Private Sub upDnCrop_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub upDnCrop_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles upDnCropTop.Validating, upDnCropBtm.Validating
         Dim crop As NumericUpDown = sender
 
         If crop.Value <= 0 Then e.Cancel = False
@@ -594,7 +600,7 @@ Partial Class MainFrm
 
     End Sub
 
-    Private Sub upDnCropClone_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub upDnCropClone_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles upDnCropLeft.Validating, upDnCropRight.Validating
         Dim crop As NumericUpDown = sender
 
         If crop.Value <= 0 Then e.Cancel = False
@@ -606,7 +612,7 @@ Partial Class MainFrm
 
     End Sub
 
-    Private Sub upDnPad_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub upDnPad_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles UpDnPadTop.ValueChanged, upDnPadBtm.ValueChanged, UpDnPadLeft.ValueChanged, upDnPadRight.ValueChanged
         If chkSyncPad.Checked Then
             Dim pad As NumericUpDown = sender
             Dim sender_Name As String = pad.Name
@@ -635,7 +641,7 @@ Partial Class MainFrm
         Return outString
     End Function
 
-    Private Sub upDnPad_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub upDnPad_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles UpDnPadTop.Validating, upDnPadBtm.Validating, UpDnPadLeft.Validating, upDnPadRight.Validating
         Dim pad As NumericUpDown = sender
         Dim bitCheck As Integer
 

@@ -81,7 +81,7 @@ Partial Friend Class MainFrm
 #End Region
 
 
-    Private Sub cmbPresets_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub cmbPresets_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmbPresets.SelectedIndexChanged
 
         Select Case ActivePresetIndex
             Case frameJobType.Q_Demutiplex, frameJobType.R_AdScan
@@ -192,7 +192,7 @@ Partial Friend Class MainFrm
         Next
     End Sub
 
-    Private Sub cmbStandard_SelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub cmbStandard_SelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs) Handles cmbStandard.SelectionChangeCommitted
         Select Case ActivePresetIndex
             Case frameJobType.A_NTSC_Wide, frameJobType.B_NTSC_Full, _
                 frameJobType.C_PAL_Wide, frameJobType.D_PAL_Full

@@ -148,17 +148,17 @@ Public Class SavedSettings
     End Sub
 
     ''' <summary>
-    ''' ScreenNo 255 means the current MyScreen.Type; any other value reads tabSettings for that
+    ''' ScreenNo 255 means the current MyScreen.Type; any other value reads TabSettings for that
     ''' screen. The key passed to getInfo is the setting name followed by ":=", with "±" as the
     ''' separator.
     ''' </summary>
     Private Function sGet(ByVal Setting As String, Optional ByVal ScreenNo As Byte = 255) As String
         Dim outValue As String = Nothing
         If ScreenNo = 255 Then
-            Dim dSettingsStr As String = My.Settings("tabSettings" & MyScreen.Type)
+            Dim dSettingsStr As String = My.Settings("TabSettings" & MyScreen.Type)
             outValue = getInfo(dSettingsStr, Setting & ":=", "±")
         ElseIf ScreenNo < 255 Then
-            Dim sit As String = My.Settings("tabSettings" & ScreenNo)
+            Dim sit As String = My.Settings("TabSettings" & ScreenNo)
             outValue = (getInfo(sit, Setting & ":=", "±"))
         End If
 

@@ -21,6 +21,9 @@ Public Class frmNewPreset
     Private Sub frmNewPreset_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Pairs with the AddHandler in Load so the handler is attached once per showing.
         RemoveHandler txtCustomFormat.KeyPress, AddressOf supressKeys
+        ' The hidden boxes Load put on the main form's page come off it again, so the page's own
+        ' txtVideoCodec and txtVideoFmt are the ones found by name afterwards.
+        tpVideoCtrls.Controls.Remove(txtVideoCodec) : tpVideoCtrls.Controls.Remove(txtVideoFmt)
     End Sub
 
     Private Sub frmNewPreset_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -346,6 +349,9 @@ Public Class frmNewPreset
             End Select
         End If
 
+        ' Mono disables the owner while this dialog is open, and UpdatePresetNode stores a
+        ' disabled control as "ControlOff", so the owner's pages are enabled again to be read.
+        Owner.Enabled = True
         ' When the preset is replaced, NewPreset is left as it was, so PresetAdded still returns
         ' an empty string. Only a brand-new name sets it.
         If PresetExists() Then

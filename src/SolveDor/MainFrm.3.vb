@@ -94,20 +94,6 @@ Partial Friend Class MainFrm
             AddHandler cboTmpThemes.SelectedIndexChanged, AddressOf pTheme
         End With
 
-        ' Order fixes the indexes: "Same Quality" is 0, "1:1 Copy" is 1, and values 2 to 31 sit at
-        ' the index equal to their value. Then 300 to 9000 step 50 adds 175 more items, 207 in
-        ' all.
-        With cmbVideoBitrate
-            .Items.Add("Same Quality")
-            .Items.Add("1:1 Copy")
-            For intCounter As Integer = 2 To 31
-                .Items.Add(intCounter.ToString)
-            Next intCounter
-            For intIdx As Integer = 300 To 9000 Step 50
-
-                .Items.Add(intIdx.ToString)
-            Next
-        End With
         Dim ssettings As New Settings
 
         ' The field-order box must already hold items at this point.
@@ -124,25 +110,42 @@ Partial Friend Class MainFrm
         ' listed ahead of user presets.
         Dim pStaticPresetPath As String = Presets.PresetFullPath(Presets.PresetTypes.xmlStaticPresets)
         Dim pUserPresetPath As String = Presets.PresetFullPath(Presets.PresetTypes.xmlUserPresets)
+        ' Order fixes the indexes: "Same Quality" is 0, "1:1 Copy" is 1, and values 2 to 31 sit at
+        ' the index equal to their value. Then 300 to 9000 step 50 adds 175 more items, 207 in
+        ' all. The list is filled before the default preset selects its bit rate in it.
+        With cmbVideoBitrate
+            .Items.Add("Same Quality")
+            .Items.Add("1:1 Copy")
+            For intCounter As Integer = 2 To 31
+                .Items.Add(intCounter.ToString)
+            Next intCounter
+            For intIdx As Integer = 300 To 9000 Step 50
+
+                .Items.Add(intIdx.ToString)
+            Next
+        End With
+        ' CreateNewPreset deletes both files, so an existing user file is read before a missing
+        ' static file is made.
+        Dim pUserThere As Boolean = File.Exists(pUserPresetPath)
+        If pUserThere Then Presets.UserPresets = My.Computer.FileSystem.ReadAllText(pUserPresetPath)
         If File.Exists(pStaticPresetPath) = True Then
             Presets.StaticPresets = My.Computer.FileSystem.ReadAllText(pStaticPresetPath)
         Else
             Presets.CreateNewPreset(Presets.PresetTypes.xmlStaticPresets)
         End If
 
-
-        If File.Exists(pUserPresetPath) = True Then
-            Presets.UserPresets = My.Computer.FileSystem.ReadAllText(pUserPresetPath)
-        Else
-            Presets.CreateNewPreset(Presets.PresetTypes.xmlUserPresets)
-        End If
+        If Not pUserThere Then Presets.CreateNewPreset(Presets.PresetTypes.xmlUserPresets)
 
         FindPresets(pStaticPresetPath, pUserPresetPath)
+        ' Writes back what was read, restored or made, so both files are on disk.
+        Presets.SavePresets()
         cmbPresets.Items.AddRange(MyConst.alStaticRW.ToArray)
         cmbPresets.Items.AddRange(MyConst.alUserRW.ToArray)
 
         ' Set after the combo is filled, so the saved default can match an item.
         ActivePreset = My.Settings.sDefaultPreset
+        ' A default no longer listed (a deleted user preset) selects the first preset instead.
+        If cmbPresets.SelectedIndex < 0 Then ActivePresetIndex = frameJobType.A_NTSC_Wide
     End Sub
 
     Private Function RestorePreset(ByVal filename As String) As DialogResult
@@ -614,7 +617,7 @@ Partial Friend Class MainFrm
 
     End Sub
 
-    Private Sub runJobsBGW_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub runJobsBGW_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles runJobsBGW.RunWorkerCompleted
         Dim stopProgress As Boolean = True
         preProcessClear()
         lblFileName.Text = "File Name:"

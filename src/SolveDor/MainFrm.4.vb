@@ -777,7 +777,7 @@ Partial Friend Class MainFrm
 
 #Region "Settings"
 
-    Private Sub ClearAllSettings_tsmItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ClearAllSettings_tsmItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearAllSettingsToolStripMenuItem.Click
 
         ' The preset is set back to the first entry before the settings reset. The paths and file
         ' list are then rebuilt from the default settings.
@@ -806,6 +806,7 @@ Partial Friend Class MainFrm
     Private Sub RestoreFiles(ByVal e As System.EventArgs)
 
         Presets.CreateNewPreset(Presets.PresetTypes.xmlStaticPresets)
+        Presets.SavePresets()
         Me.cmbPresets_SelectedIndexChanged(cmbPresets, e)
 
     End Sub

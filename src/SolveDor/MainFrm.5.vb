@@ -572,7 +572,7 @@ Partial Friend Class MainFrm
         frmNew.Close()
     End Sub
 
-    Private Sub btnAddPreset_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddPreset.Click
+    Private Sub btnAddPreset_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddPreset.Click, tsMnuPresetAddNew.Click
         Dim FrmPresetName As New frmNewPreset
         FrmPresetName.SelectedIndex = CByte(ActivePresetIndex)
         FrmPresetName.tpSettings = grpProcessing

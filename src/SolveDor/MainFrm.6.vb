@@ -124,16 +124,18 @@ Partial Class MainFrm
         Dim PresetName As String = ActivePreset
         Dim dr As DialogResult = MessageBox.Show(String.Format("Delete Preset '{0}'", PresetName), "Delete Preset", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         If dr = Windows.Forms.DialogResult.No Then Exit Sub
-        ' Removes the entry from the drop-down first, then from the user preset list, using the
-        ' value PresetDeleter returns.
+        ' Selection moves to the entry before the deleted one. Enum.Parse accepts the numeric
+        ' string, so idx - 1 becomes the frameJobType value with that number. It moves first:
+        ' Mono clears the selection of a removed selected entry, and the preset handler cannot
+        ' read an empty selection.
+        ActivePresetIndex = CType([Enum].Parse(GetType(Methods.frameJobType), CStr(idx - 1), True), Methods.frameJobType)
+        ' Removes the entry from the drop-down, then from the user preset list, using the value
+        ' PresetDeleter returns.
         cmbPresets.Items.RemoveAt(idx)
         MyConst.alUserRW.Remove(Presets.PresetDeleter(PresetName))
-        ' Selection moves to the entry before the deleted one. Enum.Parse accepts the numeric
-        ' string, so idx - 1 becomes the frameJobType value with that number.
-        ActivePresetIndex = CType([Enum].Parse(GetType(Methods.frameJobType), CStr(idx - 1), True), Methods.frameJobType)
     End Sub
 
-    Private Sub DeleteItem_Clicked(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DeleteItem_Clicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsMnuPresetDelete.Click
         Dim PresetName As String = ActivePreset
         If Methods.IsInArrayLst(PresetName, MyConst.alStaticRW) Then Exit Sub
         DelActivePreset()
@@ -332,13 +334,13 @@ Partial Class MainFrm
         End Select
     End Sub
 
-    Private Sub btnMtpSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnMtpSetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMtpSetup.Click
         ' Folders listed belong to the previously selected device.
         cmbDevDir.Items.Clear()      'clear dirs when refresh devices
         wpdDevices.FillDevComboBox(cmbDeviceList)
     End Sub
 
-    Private Sub cmbDeviceList_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbDeviceList_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbDeviceList.SelectionChangeCommitted
         cmbDevDir.Items.Clear()
         If DeviceSelected Then
             btnDeviceInfo.Enabled = True
@@ -353,7 +355,7 @@ Partial Class MainFrm
         cmbDevDir.Items.AddRange(wpdDevices.GetDirListing(DevID))
     End Sub
 
-    Private Sub btnNewWpdFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnNewWpdFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNewMtpFolder.Click
         If DeviceSelected Then
             CreateNewFolderDialog()
         Else : CtrlValueOk(cmbDeviceList)
@@ -481,7 +483,7 @@ ShowMsg:
         End Select
     End Sub
 
-    Private Sub btnDeviceInfo_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnDeviceInfo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnDeviceInfo.Click
         wpdDevices.ShowDeviceInfo(DevID)
     End Sub
 
@@ -504,7 +506,7 @@ ShowMsg:
 
 #Region " Preset Save Click Event "
 
-    Private Sub PresetSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveWpdSettings.Click
+    Private Sub PresetSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveWpdSettings.Click, tsMnuPresetSave.Click
 
         ' Device settings are checked only when sending to a device is on. OrElse stops at the
         ' first failing check, so only one message is shown.
@@ -569,7 +571,7 @@ ShowMsg:
         End If
     End Sub
 
-    Private Sub tsmiDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsmiDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiDelete.Click
         Dim d As String = Methods.GetTempDirectory(Methods.TempDirType.UserDefined, False)
         Dim Msg As String = String.Format("Delete all files in '{0}'", d)
         Dim m As DialogResult = MessageBox.Show(Msg, "Clear Temporary Directory", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -655,11 +657,11 @@ ShowMsg:
 
 #End Region
 
-    Private Sub tsmiAddNewUser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsmiAddNewUser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiAddNewUser.Click
         Methods.ShowUserMgr(Me)
     End Sub
 
-    Private Sub tsmiCheckUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsmiCheckUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiCheckUpdate.Click
         Try
             Dim u As New UpdateGui
             u.ShowDialog(Me)

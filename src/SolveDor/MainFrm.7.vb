@@ -22,7 +22,7 @@ Partial Class MainFrm
         Return Versioning.Info.CompareAtoB(onlinever, AppInfo.version) = Versioning.Info.VersionCompare.A_NewerThan_B
     End Function
 
-    Private Sub tsmiPresetDefault_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsmiPresetDefault_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiPresetDefault.Click
         Dim ActivePresetName As String = ActivePreset
         Dim msg As String = String.Format("Make '{0}' the default preset", ActivePresetName)
         Dim res As Windows.Forms.DialogResult = MessageBox.Show(msg, "Change Default Preset", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -73,7 +73,7 @@ Partial Class MainFrm
         FormNotLoaded = False
     End Sub
 
-    Private Sub SendFeedbackToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SendFeedbackToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendFeedbackToolStripMenuItem.Click
         Dim frm As New frmComments
 
         With frm
@@ -135,7 +135,7 @@ Partial Class MainFrm
         End If
     End Sub
 
-    Private Sub ScreenShotToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ScreenShotToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScreenShotToolStripMenuItem.Click, tsBtnSnapShot.Click
         ' The buttons stay disabled until Done fires, so only one snapshot can run at a time.
         SnapShotBtnsEnabled = False
         Dim ss As New SnapShot(Me, My.Settings.sScreenDelay, 1, My.Settings.sScreenSizePct)
@@ -162,7 +162,7 @@ Partial Class MainFrm
         ProjectItemClicked(dr, Nothing)
     End Sub
 
-    Private Sub runJobsBGW_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub runJobsBGW_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles runJobsBGW.DoWork
         ' e.Argument must be a string array holding the path first and the mode second; a mode
         ' other than "RunOne" or "RunAll" does nothing.
         Dim args() As String = CType(e.Argument, String())

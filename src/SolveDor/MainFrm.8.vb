@@ -134,6 +134,8 @@ Partial Class MainFrm
                 ' temp path for everything below.
                 Select Case src
                     Case LinkType.A_YouTube
+                        ' Video downloads stay behind the same check as the link lookup (DownloadInfo).
+                        If Not uTubeDownloadEnabled() Then Throw New UnauthorizedAccessException("Video download is not enabled.")
                         downloadTempDir = GetTempDirectory(TempDirType.UserDefined, False)
                         DG1.Invoke(New prgStatus_Invoker(AddressOf prgStatus), drow, "")
                         sFullFileName = fileDownload(sFullFileName, System.IO.Path.Combine(downloadTempDir, sFilename & ".flv"))

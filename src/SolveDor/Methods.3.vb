@@ -551,7 +551,10 @@ Public Module Methods
 
 #Region " Click Events "
     Friend Sub btnDonationClicked(ByVal e As MouseButtons)
-        ProcessStarter(My.Resources.Website)
+        If e = MouseButtons.Left Then
+            My.Computer.Audio.Play(My.Resources.MouseClick, AudioPlayMode.Background)
+            ProcessStarter(My.Resources.Website)
+        End If
     End Sub
 
 #End Region

@@ -4,8 +4,8 @@ Imports System.Text.RegularExpressions
 
 Namespace Encode_It
 ''' <summary>
-''' The whole XML text of both preset stores is kept in UserPresets and StaticPresets. Edits change
-''' these strings only, and SavePresets writes them to disk.
+''' The whole XML text of both preset stores is kept in UserPresets and StaticPresets. Each edit
+''' changes these strings, and SavePresets writes both of them to disk.
 ''' </summary>
 Module Presets
 
@@ -217,7 +217,7 @@ Module Presets
     ''' <summary>
     ''' The header comment tells which store xDoc came from. The match is case-insensitive, but only
     ''' the exact text "User Preset" or "Static Preset" updates a store. Anything else changes
-    ''' nothing.
+    ''' nothing. Both stores are then written to their files.
     ''' </summary>
     Private Sub SavePreset(ByVal xDoc As XmlDocument)
 
@@ -227,6 +227,7 @@ Module Presets
             Case "User Preset" : UserPresets = xDoc.InnerXml
             Case "Static Preset" : StaticPresets = xDoc.InnerXml
         End Select
+        SavePresets()
 
     End Sub
 

@@ -114,16 +114,18 @@ Public Module ConsoleData
 
         Public Sub ProcessScanner()
             Try
-                ' ProcessName has no extension. Any name other than these two gets no output
-                ' handling.
-                If iProcess.ProcessName = "ffmpeg" Then
+                ' The tool is told by the started file's name without its extension (Mono's
+                ' ProcessName may name an interpreter). Any name other than these two gets no
+                ' output handling.
+                Dim tool As String = IO.Path.GetFileNameWithoutExtension(iProcess.StartInfo.FileName).ToLower
+                If tool = "ffmpeg" Then
                     AddHandler iProcess.ErrorDataReceived, AddressOf ffmpegOutputHandler
                     AddHandler iProcess.Exited, AddressOf stopffmpeg
                     iProcess.EnableRaisingEvents = True
                     ' Needs RedirectStandardError on the caller's start info. If it is missing,
                     ' this throws, and the exception is logged below.
                     iProcess.BeginErrorReadLine()
-                ElseIf iProcess.ProcessName = "comskip" Then
+                ElseIf tool = "comskip" Then
                     AddHandler iProcess.Exited, AddressOf stopComskip
                     AddHandler logFSW.Changed, AddressOf ComskipOutputHandler
                     iProcess.EnableRaisingEvents = True
