@@ -48,8 +48,8 @@ Partial Class MainFrm
     Private WithEvents runJobsBGW As New System.ComponentModel.BackgroundWorker
     Private EP1 As System.Windows.Forms.ErrorProvider = New System.Windows.Forms.ErrorProvider(Me)
     ''' <summary>
-    ''' Read from My.Settings once at construction; a later settings change does not update this
-    ''' field or ScriptEditor.
+    ''' Read from My.Settings at construction and again when the Settings dialog closes, which
+    ''' updates this field and ScriptEditor.
     ''' </summary>
     Private MediaPlayer As String = My.Settings.sFilePlayer
     Private ScriptEditor As String = My.Settings.sScriptEditor

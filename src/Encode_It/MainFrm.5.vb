@@ -150,6 +150,9 @@ Partial Class MainFrm
         ' A Theme is only built when the combo has no Tag. "CancelEvent" suppresses it.
         If IsNothing(cbo.Tag) Then
             Dim changeth As New Theme
+            ' The chosen theme is kept in sActiveTheme and applied to the main window.
+            My.Settings.sActiveTheme = cbo.Text
+            changeth.Show(cbo.Text, Me)
         ElseIf cbo.Tag = "CancelEvent" Then
             Exit Sub
         End If

@@ -511,7 +511,7 @@ Partial Class MainFrm
         Dim frmFP As Form = frmFormPainter
         Dim defaultColors() As Color = {Me.ForeColor, Me.BackColor}
         frmFP.Tag = defaultColors
-        frmFP.ShowDialog()
+        frmFP.ShowDialog(Me)
 
     End Sub
 

@@ -417,6 +417,9 @@ Partial Friend Class MainFrm
             .ShowDialog(Me)
             RemoveHandler .btnShowFileTypes.Click, AddressOf ShowFiletypes
         End With
+        ' Playing and editing follow the paths the dialog saved, which closing the window writes back.
+        MediaPlayer = My.Settings.sFilePlayer
+        ScriptEditor = My.Settings.sScriptEditor
     End Sub
 
 #End Region

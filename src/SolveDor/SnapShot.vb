@@ -74,7 +74,7 @@ Namespace Encode_It
             Return CInt([Enum].Parse(GetType(SnapShot.Quality), EnumarationName, True))
         End Function
 
-        Protected Const ScreenshotDir = "Screenshots\"
+        Protected Const ScreenshotDir = "Screenshots"
         Protected Const FilePrefix = "shot"
 #End Region
 
@@ -237,8 +237,8 @@ Namespace Encode_It
         Private Sub ScreenShotTimer(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
             If Me.iSnapShotsTaken < Me.iSnapshotsRequested Then
                 If Me.iSecondsRamaining <= 0 Then
-                    'Change Focus globally and make the required form active
-                    Methods.SetForegroundWindow(MyHandle)
+                    ' Make the source form active; user32's SetForegroundWindow does not exist under Mono
+                    iSourceForm.Activate()
                     'reset the counter
                     Me.iSecondsRamaining = Me.IntervalBetweenSnaps
                     'Hide the counter form
@@ -248,7 +248,7 @@ Namespace Encode_It
 
                 Else
                     'Set focus to the Source Form
-                    Methods.SetForegroundWindow(MyHandle)
+                    iSourceForm.Activate()
 
                     Me.DoFormAction(FormAction.UnHide)
                     Me.DoFormAction(FormAction.UpdateText, Me.iSecondsRamaining.ToString)
