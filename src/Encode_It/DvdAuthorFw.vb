@@ -135,7 +135,8 @@ Public Class DvdAuthorFw
         ' getFileWithNewExt sets strPath as a side effect, so it must run before DvdAuthorFname is
         ' built from strPath.
         DvdAuthorConfigFileName = getFileWithNewExt(i.getFileName, "gfd")
-        DvdAuthorFname = strPath & "\default.jpg"
+        ' Combined, not joined with "\": the JPEG is saved by GDI+, which MONO_IOMAP does not reach.
+        DvdAuthorFname = Path.Combine(strPath, "default.jpg")
 
         DrawDVDAuthorBG(c.MyBackGroundColor(255))
 

@@ -44,11 +44,12 @@ Public Class JobHandler
     Public Function WriteFileOrMemoryToGrid() As Integer
         MyDataGrid.Rows.Clear()
         Dim inFile As System.IO.StreamReader
-        ' If no file exists at that path, the text itself is parsed as job data, read as ASCII.
+        ' If no file exists at that path, the text itself is parsed as job data, read as UTF-8 (the
+        ' writer's encoding), so the "±" of the Options survive.
         If System.IO.File.Exists(filenameOrStringData) Then
             inFile = New System.IO.StreamReader(System.IO.File.OpenText(filenameOrStringData).BaseStream)
         Else
-            inFile = New System.IO.StreamReader(New System.IO.MemoryStream(System.Text.ASCIIEncoding.ASCII.GetBytes(filenameOrStringData)))
+            inFile = New System.IO.StreamReader(New System.IO.MemoryStream(System.Text.Encoding.UTF8.GetBytes(filenameOrStringData)))
         End If
         Do Until inFile.EndOfStream
             Dim TempString As String = inFile.ReadLine
@@ -74,7 +75,10 @@ Public Class JobHandler
             ' Indexes 4 and 1 are positions in filterList, so reordering or adding columns changes
             ' which values the tooltip shows.
             Dim tip As String = "  Name: " & filterList(4).ToString & vbNewLine & "Source: " & filterList(1).ToString
-            MyDataGrid.Rows(MyDataGrid.Rows.Add(filterList.ToArray)).Cells("Filename").ToolTipText = tip
+            ' The row is filled before it joins the grid, so the RowsAdded handler can read its values.
+            Dim newRow As DataGridViewRow = CType(MyDataGrid.RowTemplate.Clone, DataGridViewRow)
+            newRow.CreateCells(MyDataGrid, filterList.ToArray)
+            MyDataGrid.Rows(MyDataGrid.Rows.Add(newRow)).Cells("Filename").ToolTipText = tip
         Loop
         inFile.Close()
         renumberRows(MyDataGrid)

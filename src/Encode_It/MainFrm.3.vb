@@ -404,6 +404,10 @@ Partial Friend Class MainFrm
             ' Double-click adds the item; keys go through the same handler as DG1.
             AddHandler .DoubleClick, AddressOf DG_AddItem
             AddHandler .KeyDown, AddressOf DG1_KeyDown
+            ' One, several or no selected items set the context menu and the Info controls.
+            AddHandler .OnOneItemSelected, AddressOf LstFileNames_OneItemSelected
+            AddHandler .OnMutipleItemsSelected, AddressOf LstFileNames_MutipleItemsSelected
+            AddHandler .OnNoItemsSelected, AddressOf LstFileNames_NoItemsSelected
         End With
         '############################
         '############################
@@ -446,7 +450,7 @@ Partial Friend Class MainFrm
         '############################
     End Sub
 
-    Private Sub cmbSrcPath_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbSrcPath_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSrcPath.SelectionChangeCommitted
 
         ClearInfo()                                                                         'Clear Infos
         FillList(cmbSrcPath.SelectedItem.ToString)                                'Add items from new path to list

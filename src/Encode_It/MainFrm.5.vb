@@ -271,6 +271,19 @@ Partial Class MainFrm
     End Sub
 
     ''' <summary>
+    ''' The source list drops its selection when it loses the focus. While the focus is on Add
+    ''' or Info (Enter comes before the list's LostFocus), the list keeps it, so the click finds
+    ''' the selected files.
+    ''' </summary>
+    Private Sub cmdAdd_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAdd.Enter, btnInfo.Enter
+        lstFileNames.ClearSelectedItems = False
+    End Sub
+
+    Private Sub cmdAdd_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdAdd.Leave, btnInfo.Leave
+        lstFileNames.ClearSelectedItems = True
+    End Sub
+
+    ''' <summary>
     ''' Returns True only for an even integer from 16 to 1920 for width, or to 1080 for height. For
     ''' example, 720 passes and 721 fails with the multiple-of-2 message. An empty value gets the
     ''' "valid integer" message. The failing box gets focus before the message is shown.
@@ -479,7 +492,11 @@ Partial Class MainFrm
             Application.DoEvents()
             ClearSelected()
             ' Rows.Add returns the new row's index, replacing the estimate made earlier.
-            myRowNumber = DG1.Rows.Add(itemToAdd)
+            ' The row is filled before it joins the grid, so the RowsAdded and SelectionChanged
+            ' handlers, which run inside Rows.Add, can read its values.
+            Dim newRow As DataGridViewRow = CType(DG1.RowTemplate.Clone, DataGridViewRow)
+            newRow.CreateCells(DG1, itemToAdd)
+            myRowNumber = DG1.Rows.Add(newRow)
             DG1.Rows(myRowNumber).Cells.Item("Filename").ToolTipText = "  Name: " & fileName & vbNewLine & _
                         "Source: " & fullPath
             DG1.Rows(myRowNumber).Cells.Item("DUR").ToolTipText = "Duration or   "" - "" (minus sign) for whole clip."

@@ -288,7 +288,8 @@ Partial Class MainFrm
             .FileName = MyConst.ActiveProjectName
             .AddExtension = True
             .DefaultExt = ".kdp"
-            .ShowDialog(Me)
+            ' Cancel keeps the preset name, so only OK may write the file.
+            If .ShowDialog(Me) <> DialogResult.OK Then Exit Sub
         End With
 
         If pjFileName.FileName <> "" Then

@@ -147,9 +147,10 @@ Partial Public Class frmDvdAuthor
         Next
 
         ' The ± terminator is part of the search, so a shorter value cannot match the start of a
-        ' longer one.
+        ' longer one. The text is stored trimmed, as gInfo reads it back, so that after a typed
+        ' space the next change still finds the stored value.
         Settings = Settings.Replace("BackGroundColor:=" & gInfo("BackGroundColor") & "±", "BackGroundColor:=" & BackGroundColorHolder(CurScreen).ToArgb & "±")
-        Settings = Settings.Replace("ExtraInfoText:=" & gInfo("ExtraInfoText") & "±", "ExtraInfoText:=" & CustomTextHolder(CurScreen) & "±")
+        Settings = Settings.Replace("ExtraInfoText:=" & gInfo("ExtraInfoText") & "±", "ExtraInfoText:=" & CustomTextHolder(CurScreen).Trim & "±")
 
         Return Settings
     End Function

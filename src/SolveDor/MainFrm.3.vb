@@ -37,9 +37,9 @@ Partial Friend Class MainFrm
                 cmbOutputPath.Focus()
                 Return True
             ElseIf uInDirText.Length >= 3 Then
-                ' Length is at least 3 here, so the first three characters, e.g. "D:\" from
-                ' "D:\Video", can be compared with the "X:\" entries from GetLogicalDrives.
-                Dim uGetDrive As String = uInDirText.Substring(0, 3)
+                ' The root of the path, e.g. "D:\" from "D:\Video" (or "/" on Linux), is compared with
+                ' the entries from GetLogicalDrives.
+                Dim uGetDrive As String = Path.GetPathRoot(uInDirText)
                 'If GetDrive is in drive list
                 Dim ValidDrive As Boolean = Methods.IsInArrayLst(uGetDrive, New ArrayList(Directory.GetLogicalDrives))
                 If ValidDrive = True Then
@@ -338,12 +338,13 @@ Partial Friend Class MainFrm
     ' -------------------------------------------------------------------------------
     ' cmdSelection
     ' -------------------------------------------------------------------------------
-    Private Sub cmdSelection(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSelAll.Click
-        ' The Tag holds "CancelEvent" only while the loop selects items one by one.
+    Private Sub cmdSelection(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSelAll.Click, cmdSelNone.Click
+        ' The Tag holds "CancelEvent" only while the loop selects items one by one. Select All
+        ' selects every item; Select None, and ClearSelected (which passes cmdAdd), clear them.
         cmdSelAll.Tag = "CancelEvent"
         LstFileNames.Focus()
         For Each lItem As ListViewItem In LstFileNames.Items
-            lItem.Selected = True
+            lItem.Selected = sender Is cmdSelAll
         Next
         cmdSelAll.Tag = Nothing
     End Sub

@@ -158,8 +158,9 @@ Partial Friend Class MainFrm
     ByVal sender As System.Object, _
     ByVal e As System.EventArgs)
 
-        ' The Using disposes the Process object, so nothing may touch it after this handler runs.
-        Using P As Process = sender
+        ' The Process object is not disposed here: Exited can fire while its starter is still in
+        ' HasExited or WaitForExit on the same object.
+        Dim P As Process = sender
 
             If Not P.HasExited Then
                 processesRunning.Remove(P.Id)
@@ -167,8 +168,6 @@ Partial Friend Class MainFrm
             End If
 
             RemoveHandler P.Exited, AddressOf killProcess
-
-        End Using 'p
 
     End Sub
 
@@ -320,8 +319,7 @@ Partial Friend Class MainFrm
                 .RedirectStandardError = True
             End With
 
-            ' Without this, Exited never fires and killProcess is never called to dispose the
-            ' process.
+            ' Without this, Exited never fires and killProcess is never called.
             .EnableRaisingEvents = True
 
             AddHandler .Exited, AddressOf killProcess
@@ -926,7 +924,7 @@ Partial Friend Class MainFrm
         btnInfo.Enabled = value
     End Sub
 
-    Private Sub btnInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInfo.Click, mnuInfo.Click
 
         ' This flag stops MnuItemsEnabled from re-enabling the info controls while the lookup
         ' runs.
@@ -960,9 +958,8 @@ Partial Friend Class MainFrm
 
         EndWait()
 
-        ' Clearing the selection leaves the info controls disabled again through the no-selection
-        ' handler.
-        LstFileNames.SelectedItems.Clear()
+        ' The selection is kept: clearing it would blank the labels again at once, since
+        ' lstFileNames_ItemSelectionChanged clears them on every change of selection.
 
         RetrievingInfo = False
 

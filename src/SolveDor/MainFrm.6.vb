@@ -610,9 +610,6 @@ ShowMsg:
     End Sub
 
 
-    Private Sub cmdSelNone_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSelNone.Click
-    End Sub
-
 #Region " Console Procedures "
 
     Private Sub ConsoleSetup()

@@ -123,6 +123,8 @@ Partial Class MainFrm
             ActiveClipNum = CInt(drow.Cells.Item("Clip").Value)
             ActiveClipName = sFilename
             ActiveJobType = CByte(drow.Cells.Item("JobType").Value.ToString)
+            ' Only a DVD preset row makes a DVD project; one left from an earlier row is dropped.
+            PassVideoInfo = Nothing
             ' The output folder is the base path, then the project name, then the grid file name,
             ' normalized by GetFullPath. It is computed before any download.
             MovieOutputDir = System.IO.Path.GetFullPath(sCustomArgs & "\" & ActiveProjectName & "\" & sFilename)
@@ -330,13 +332,14 @@ Cont:
 
                     Select Case startJobType
 
-                        Case frameJobType.A_NTSC_Wide, frameJobType.B_NTSC_Full
+                        Case frameJobType.A_NTSC_Wide, frameJobType.B_NTSC_Full, frameJobType.C_PAL_Wide, frameJobType.D_PAL_Full
                             ffmpeg_Video = VideoString(vTarget, fpsArg, aspectArg, vGop, vDeinterlace, vHiQuality, vPasses, vBitRateArg, vCrop, vDur, "")
                             ffmpeg_Audio = aCodec & aBitRate & aKhz & aChs & sArgs & " -y "
                             ' For a two-pass job the DVD info is built only on the second pass
                             ' ("P2"); single-pass jobs build it at once.
                             If ffmpegLogFileName = "" OrElse ffmpegLogFileName = "P2" Then
-                                PassVideoInfo = New DvdAuthorFw(sFilename, vResolution, vAspect, vFps)
+                                ' The last argument is the TV standard, "NTSC" or "PAL".
+                                PassVideoInfo = New DvdAuthorFw(sFilename, vResolution, vAspect, If(vTarget = "-target pal-dvd", "PAL", "NTSC"))
                             End If
 
                         Case frameJobType.E_MPEG2
@@ -371,8 +374,8 @@ Cont:
                             ffmpeg_Video = VideoString(avFormatString(outputFormat), fpsArg, "", "", "", vHiQuality, vPasses, vBitRateArg, vCrop, vDur, outputVcodecStr)
                             ffmpeg_Audio = aCodec & aBitRate & aKhz & aChs & sArgs & " -y "
 
-                        ' Demux needs only the source audio format; the ffmpeg strings stay empty.
-                        Case frameJobType.Q_Demutiplex  'Only Demux (Return original clip format file AudioOnly file.)
+                        ' Demux and the ad scan need only the source audio format; the ffmpeg strings stay empty.
+                        Case frameJobType.Q_Demutiplex, frameJobType.R_AdScan  'Only Demux (Return original clip format file AudioOnly file.)
                             outputIFrmAcodec = iFrm.GetAudioFormat(True).ToLower
 
                         ' If the codec string matches none of these, no video or audio arguments
@@ -442,7 +445,8 @@ Cont:
                             appendStr = ""
                             If FileTypeOk(sFullFileName, ComskipFileTypes) Then
                                 MakeSubDir(sFilename, False)
-                                runComSkip(sFullFileName, srcACodec)
+                                ' The Cuttermaran project names the audio the demux below writes.
+                                runComSkip(sFullFileName, outputIFrmAcodec)
                                 appendStr = saveAppend
 
                                 'AutoDemux under Comskip option

@@ -660,7 +660,11 @@ Public Module Methods
     End Function
 
     Friend Sub RefreshDeskTop()
-        SHChangeNotify(&H8000000, 0, 0, 0)
+        ' Mono has no Shell32.dll and no Explorer to tell, so there the refresh is skipped.
+        Try
+            SHChangeNotify(&H8000000, 0, 0, 0)
+        Catch ex As DllNotFoundException
+        End Try
     End Sub
 
     Friend Sub ShowInExplorer(ByVal ipath As String)
@@ -729,6 +733,8 @@ Public Module Methods
 #Region " DataGrid Applications "
 
     Friend Function GetColData(ByVal colName As String, ByVal rowData As String) As String
+        ' A name missing from the text, as in an empty or foreign project file, gives "".
+        If rowData.IndexOf(colName) < 0 Then Return ""
         Dim startIndex = rowData.IndexOf(colName) + colName.Length
         Dim endIndex = rowData.IndexOf(">", startIndex)
         Dim value As String = _

@@ -49,12 +49,13 @@ Public Class MyListView : Inherits ListView
             e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)
 
             ' DrawText paints with the item's own ForeColor, so it has to be set before the call.
-            ' The colour also stays stored on the item after painting.
-            e.Item.ForeColor = SystemColors.HighlightText
+            ' The colour also stays stored on the item after painting. It is set only when it
+            ' differs, because setting it repaints the item, which would call this again forever.
+            If e.Item.ForeColor <> SystemColors.HighlightText Then e.Item.ForeColor = SystemColors.HighlightText
             e.DrawText(TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPadding)
         Else
 
-            e.Item.ForeColor = SystemColors.WindowText
+            If e.Item.ForeColor <> SystemColors.WindowText Then e.Item.ForeColor = SystemColors.WindowText
             e.DrawText(TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPadding)
         End If
 

@@ -185,8 +185,11 @@ Public Module ConsoleData
             RemoveHandler iProcess.Exited, AddressOf stopComskip
             iProcess.EnableRaisingEvents = False
             logFSW.EnableRaisingEvents = False
+            ' The reader is opened by the log's first change; a short scan can end before that.
+            If Not IsNothing(comskipReader) Then
             comskipReader.Close()
             comskipReader.Dispose()
+            End If
             logFSW.Dispose()
             ' An exact string comparison. Identical paths leave the log where it is.
             If logOriginalPath <> logDestPath Then

@@ -97,7 +97,8 @@ Public Class frmFormPainter
             Dim colorRectangle As New Rectangle(e.Bounds.X + 2, e.Bounds.Y + 2, e.Bounds.Width / 7, e.Bounds.Height - 4)
             ' The swatch takes a seventh of the row width, inset 2 pixels. For example, a
             ' 168-pixel row gives a 24-pixel swatch, 4 pixels shorter than the row.
-            Using g As System.Drawing.Graphics = e.Graphics
+            ' The box's own Graphics is not disposed here: Mono paints the rest of the box with it.
+            Dim g As System.Drawing.Graphics = e.Graphics
                 g.FillRectangle(b, colorRectangle)
                 g.DrawRectangle(Pens.Black, colorRectangle)
                 ' The selected row's background is the highlight drawn by DrawBackground, so its
@@ -107,7 +108,6 @@ Public Class frmFormPainter
                 Else
                     g.DrawString(colorName, cBox.Font, Brushes.Black, colorRectangle.Right + 2, e.Bounds.Top)
                 End If
-            End Using
         End Using
     End Sub
 

@@ -4,10 +4,11 @@
 '    reads back what an upload sent;
 '  - the web server of the product's published data (update.xml, read by Help > Check for
 '    Update) and of remote media files (links in the Source box or the URL list): GET <name>
-'    answers the file of that name in the served folder.
+'    answers the file of that name in the served folder, whole or one byte range.
 ' It listens on this machine only, at the base addresses it is given.
 Imports System.Net
 Imports System.Text
+Imports System.Text.RegularExpressions
 Imports System.Threading
 
 Namespace StandIns
@@ -52,7 +53,8 @@ Public Class ServiceStandIn
             Catch ex As Exception When TypeOf ex Is HttpListenerException OrElse TypeOf ex Is ObjectDisposedException OrElse TypeOf ex Is InvalidOperationException
                 Return
             End Try
-            ThreadPool.QueueUserWorkItem(Sub(state) Answer(context))
+            Dim worker As New Thread(Sub() Answer(context)) With {.IsBackground = True}
+            worker.Start()
         Loop
     End Sub
 
@@ -73,7 +75,7 @@ Public Class ServiceStandIn
                 End SyncLock
                 If record Is Nothing Then Reply(res, 404, "No such video.") Else Reply(res, 200, record)
             ElseIf req.HttpMethod = "GET" OrElse req.HttpMethod = "HEAD" Then
-                SendFile(name, req.HttpMethod = "HEAD", res)
+                SendFile(name, req, res)
             Else
                 Reply(res, 405, "Not supported here.")
             End If
@@ -150,16 +152,36 @@ Public Class ServiceStandIn
         Reply(res, 200, req.Url.GetLeftPart(UriPartial.Authority) & "/watch?v=" & id)
     End Sub
 
-    Private Sub SendFile(ByVal name As String, ByVal headOnly As Boolean, ByVal res As HttpListenerResponse)
+    Private Sub SendFile(ByVal name As String, ByVal req As HttpListenerRequest, ByVal res As HttpListenerResponse)
+        Dim headOnly As Boolean = req.HttpMethod = "HEAD"
         Dim file As String = Path.Combine(servedFolder, name)
         If name = "" OrElse Not IO.File.Exists(file) Then
             Reply(res, 404, "Not found.")
             Return
         End If
         res.ContentType = If(name.EndsWith(".xml", StringComparison.OrdinalIgnoreCase), "text/xml", "application/octet-stream")
+        res.AddHeader("Accept-Ranges", "bytes")
         Using src As FileStream = IO.File.OpenRead(file)
-            res.ContentLength64 = src.Length
-            If Not headOnly Then src.CopyTo(res.OutputStream)
+            ' One range "bytes=first-[last]", as a web server answers a player that seeks.
+            Dim first As Long = 0, last As Long = src.Length - 1
+            Dim range As Match = Regex.Match(If(req.Headers("Range"), ""), "^bytes=(\d+)-(\d*)$")
+            If range.Success Then
+                first = Math.Min(CLng(range.Groups(1).Value), src.Length)
+                If range.Groups(2).Value <> "" Then last = Math.Min(CLng(range.Groups(2).Value), last)
+                res.StatusCode = 206
+                res.AddHeader("Content-Range", String.Format("bytes {0}-{1}/{2}", first, last, src.Length))
+            End If
+            res.ContentLength64 = Math.Max(0, last - first + 1)
+            If headOnly Then Return
+            src.Position = first
+            Dim buffer(65535) As Byte
+            Dim left As Long = res.ContentLength64
+            Do While left > 0
+                Dim count As Integer = src.Read(buffer, 0, CInt(Math.Min(buffer.Length, left)))
+                If count = 0 Then Exit Do
+                res.OutputStream.Write(buffer, 0, count)
+                left -= count
+            Loop
         End Using
     End Sub
 
