@@ -17,11 +17,22 @@ Public Class OptionsTests
         For Each n As String In settings : old(n) = My.Settings(n) : Next
         Try
             RunInFolder(Sub(dir)
+                            ' A dialog still open after two sweeps is one no test expected (a
+                            ' failure): it is closed, so the test fails instead of hanging.
+                            Dim seen As New HashSet(Of Form)
+                            Dim sweeper As New Timer With {.Interval = 3000}
+                            AddHandler sweeper.Tick, Sub()
+                                                         For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
+                                                             If Not seen.Add(f) Then f.Close()
+                                                         Next
+                                                     End Sub
+                            sweeper.Start()
                             Using frm As MainFrm = My.MyProject.Forms.MainFrm
                                 frm.Show()
                                 Application.DoEvents()
                                 work(frm, dir)
                             End Using
+                            sweeper.Stop()
                         End Sub)
         Finally
             For Each n As String In settings : My.Settings(n) = old(n) : Next
