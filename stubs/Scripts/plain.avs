@@ -1,0 +1,2 @@
+# AviSynth script template: %SourceFile% becomes the quoted path of the source clip.
+DirectShowSource(%SourceFile%)
