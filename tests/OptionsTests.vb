@@ -307,7 +307,7 @@ Public Class OptionsTests
                      themes.SelectedItem = "Desert"
                      Assert.Equal(Color.BurlyWood.ToArgb, frm.BackColor.ToArgb)
                      Assert.Equal("Desert", My.Settings.sActiveTheme)
-                 End Sub, "sActiveTheme")
+                 End Sub, "sActiveTheme", "sBackColor", "sForeColor")
     End Sub
 
     <Fact>
@@ -322,7 +322,9 @@ Public Class OptionsTests
                               End Sub)
                      frm.tsmi_Define.PerformClick()
                      Assert.Equal({Color.Silver.ToArgb, Color.Navy.ToArgb}, {frm.BackColor.ToArgb, frm.ForeColor.ToArgb})
-                 End Sub)
+                     ' The main window's colours are bound to the settings, so they are kept.
+                     Assert.Equal(Color.Silver.ToArgb, My.Settings.sBackColor.ToArgb)
+                 End Sub, "sBackColor", "sForeColor")
     End Sub
 
     ' ---- Job 58: users in the encrypted data store ----
