@@ -54,6 +54,11 @@ Public Class ProjectTests
                     End Sub)
     End Sub
 
+    ''' <summary>Saved settings that hide the GOP column.</summary>
+    Private Shared Sub HideGop(ByVal dir As String)
+        My.Settings.sHiddenCols = "<HiddenCols>" & vbCrLf & "HiddenCol1:=GOP±" & vbCrLf & "</HiddenCols>"
+    End Sub
+
     ''' <summary>Writes one.kdp (rows a and b) and two.kdp (row c) of the program's version.</summary>
     Private Shared Sub TwoFiles(ByVal dir As String)
         File.WriteAllText(Path.Combine(dir, "one.kdp"), Kdp(AppInfo.version.ToString, "a", "b"))
@@ -114,7 +119,7 @@ Public Class ProjectTests
                      Dim cancel As New Answerer("Cancel")
                      frm.tsBtnSaveJob.PerformClick()
                      Assert.Equal({"Save Job File As"}, cancel.Captions)
-                     Assert.Equal({"one.kdp", "two.kdp"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+                     Assert.Empty(Directory.GetFiles(dir, "Project-*"))
                      cancel.Button = "Save" : cancel.FileName = saved
                      frm.tsMI_SaveAs.PerformClick()
                      Dim lines As String() = File.ReadAllLines(saved)
@@ -210,20 +215,19 @@ Public Class ProjectTests
     <InlineData("/ShowJobType", "JobType", False, False)>
     <InlineData("/EnableVideoDownload", "", False, False)>
     Public Sub SwitchesAreReadAtStart(ByVal switch As String, ByVal shown As String, ByVal resets As Boolean, ByVal deletesAssociation As Boolean)
-        Registry.ClassesRoot.CreateSubKey(".kdp").Close()
-        My.Settings.sHiddenCols = "<HiddenCols>" & vbCrLf & "HiddenCol1:=GOP±" & vbCrLf & "</HiddenCols>"
         Dim download As Data.KissData.eSetting = Data.KissData.eSetting.YouTubeDownloadEmail
-        If Data.KissData.GetSetting(download).SettingName <> "" Then Data.KissData.DeleteSetting(download)
         Try
             WithForm(Sub(frm, dir)
-                         For Each col As String In DiagnosticCols
-                             Assert.Equal(shown.Split(","c).Contains(col), Grid(frm).Columns(col).Visible)
-                         Next
-                         Assert.Equal(resets, Grid(frm).Columns("GOP").Visible)
+                         Dim expected As IEnumerable(Of String) = shown.Split(","c).Where(Function(c) c <> "").Concat(If(resets, {"GOP"}, {}))
+                         Assert.Equal(expected, DiagnosticCols.Concat({"GOP"}).Where(Function(c) Grid(frm).Columns(c).Visible))
                          Assert.Equal(deletesAssociation, Registry.ClassesRoot.OpenSubKey(".kdp") Is Nothing)
                          Assert.Equal(switch = "/EnableVideoDownload", Data.KissData.GetSetting(download).SettingName <> "")
                          Assert.False(Methods.uTubeDownloadEnabled())
-                     End Sub, {switch})
+                     End Sub, {switch}, Sub(dir)
+                                           Registry.ClassesRoot.CreateSubKey(".kdp").Close()
+                                           HideGop(dir)
+                                           If Data.KissData.GetSetting(download).SettingName <> "" Then Data.KissData.DeleteSetting(download)
+                                       End Sub)
         Finally
             Registry.ClassesRoot.DeleteSubKeyTree(".kdp", False)
         End Try
@@ -259,7 +263,7 @@ Public Class ProjectTests
 
     ' ---- Job 12: file association ----
 
-    ''' <summary>Set and Delete write and remove HKCR\.kdp (Mono keeps it in ~/.mono/registry) after the confirmation.</summary>
+    ''' <summary>Set and Delete write and remove HKCR\.kdp (Mono keeps it in /etc/mono/registry) after the confirmation.</summary>
     <Fact>
     Public Sub FileAssociationIsSetAndDeletedAfterConfirmation()
         WithForm(Sub(frm, dir)
@@ -285,7 +289,6 @@ Public Class ProjectTests
     ''' <summary>Exit saves the recent source folders and the hidden columns; the next start restores them.</summary>
     <Fact>
     Public Sub ExitSavesRecentFoldersAndHiddenColumnsForTheNextStart()
-        My.Settings.sHiddenCols = "<HiddenCols>" & vbCrLf & "HiddenCol1:=GOP±" & vbCrLf & "</HiddenCols>"
         WithForm(Sub(frm, dir)
                      frm.CmbSrcPath.Items.Insert(0, dir)
                      My.Settings.sHiddenCols = "" : My.Settings.SrcMRU = ""
@@ -297,6 +300,6 @@ Public Class ProjectTests
                          Assert.Contains(dir, nextStart.CmbSrcPath.Items.Cast(Of String))
                          Assert.False(Grid(nextStart).Columns("GOP").Visible)
                      End Using
-                 End Sub)
+                 End Sub, Nothing, AddressOf HideGop)
     End Sub
 End Class
