@@ -86,9 +86,9 @@ Public Class RunJobsTests
     End Function
 
     ''' <summary>
-    ''' Clicks a Start (or other) button and waits for the batch to end. during is
-    ''' called on each poll until it returns True; every modal window is handed to onModal, then closed.
-    ''' Returns the command lines the console window showed, one per process.
+    ''' Clicks a Start (or other) button and waits for the batch to end. during is called on each poll
+    ''' until it returns True; every modal window is handed to onModal, then closed. Returns the
+    ''' command lines the console window showed, one per process.
     ''' </summary>
     Private Shared Function Run(ByVal start As Object, Optional ByVal onModal As Action(Of Form) = Nothing, Optional ByVal during As Func(Of Boolean) = Nothing) As List(Of String)
         Dim frm As MainFrm = My.MyProject.Forms.MainFrm
