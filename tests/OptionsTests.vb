@@ -289,12 +289,15 @@ Public Class OptionsTests
                      Directory.CreateDirectory(Path.Combine(dir, "Engines\"))
                      File.WriteAllText(Path.Combine(dir, "Engines\", "ffmpeg.exe"), "")
                      File.WriteAllText(Path.Combine(dir, "Engines\", "Comskip.ini"), "")
+                     ' A library with a file version: the program's own assembly.
+                     File.Copy(GetType(MainFrm).Assembly.Location, Path.Combine(dir, "Engines\", "pthreadGC2.dll"))
                      Dim shown As String = ""
                      OnDialog(Sub(f) shown = TextOf(f))
                      frm.FilesToolStripMenuItem.PerformClick()
                      Assert.Contains(" - Main files", shown)
-                     Assert.Contains("ffmpeg.exe" & vbTab & "True", shown)
-                     Assert.Contains("Comskip.ini" & vbTab & "True", shown)
+                     Assert.Matches("ffmpeg.exe\tTrue\t[^\t]+\tv0.0.0.0", shown)
+                     Assert.Matches("Comskip.ini\tTrue\t[^\t]+\tv0.0.0.0", shown)
+                     Assert.Matches("pthreadGC2.dll\tTrue\t[^\t]+\tv1.0.0.0", shown)
                  End Sub)
     End Sub
 

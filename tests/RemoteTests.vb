@@ -22,10 +22,9 @@ Public Class RemoteTests
         Return d.FullName
     End Function
 
-    ' The engine stand-ins in the working folder as stubs/ holds them (Engines/ and the links named
-    ' "Engines\<tool>" that the program starts), then the clips.
+    ' The engine stand-ins beside the program and in the working folder, then the clips.
     Private Shared Sub PrepareFolder(ByVal dir As String, ByVal ParamArray clips() As String)
-        Process.Start("/bin/sh", String.Format("-c ""cp -a '{0}'/Engines* '{1}'""", Path.Combine(RepoFolder(), "stubs"), dir)).WaitForExit()
+        RunJobsTests.Engines(dir)
         For Each clip As String In clips
             Process.Start("ffmpeg", "-loglevel error -y -f lavfi -i testsrc=duration=2:size=320x240:rate=25 -f lavfi -i sine=duration=2 -shortest " & Path.Combine(dir, clip)).WaitForExit()
         Next
@@ -113,10 +112,14 @@ Public Class RemoteTests
     Private Shared Function RunList(ByVal frm As MainFrm, ByVal dir As String) As DataGridView
         Directory.CreateDirectory(Path.Combine(dir, "out"))
         frm.cmbOutputPath.Text = Path.Combine(dir, "out")
-        Using New DialogDriver(Sub(f) f.Close())
+        Using New DialogDriver(Sub(f) If f.Modal Then f.Close())
             frm.tsBtnGo.PerformClick()
             WaitUntil(Function() frm.tsBtnGo.Enabled AndAlso Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Modal), 180)
         End Using
+        ' The console listens to every process started; one left open would block the next test's.
+        For Each f As Form In Application.OpenForms.OfType(Of ProcessConsole).ToArray
+            f.Close()
+        Next
         Return Find(Of DataGridView)(frm)
     End Function
 #End Region
@@ -199,7 +202,7 @@ Public Class RemoteTests
                     End Sub)
     End Sub
 
-    <Fact(Skip:="Open: the encode after the download fails here: Invoke before the window handle exists (see the closing note).")>
+    <Fact>
     Public Sub StartDownloadsALinkRowThenEncodesItAndRefusesABadLink()
         RunInFolder(Sub(dir)
                         PrepareFolder(dir, "clip.mpg")
@@ -211,14 +214,14 @@ Public Class RemoteTests
                             frm.ItemsAdder("gone.mpg", base & "gone.mpg")
                             File.Delete(Path.Combine(dir, "gone.mpg"))
                             Dim grid As DataGridView = RunList(frm, dir)
-                            Assert.StartsWith("Re-encode Done!", grid.Rows(0).Cells("Comments").Value.ToString)
+                            Assert.Matches("^Re-encode/Demux Done!", grid.Rows(0).Cells("Comments").Value.ToString)
                             Assert.Contains("404", grid.Rows(1).Cells("Comments").Value.ToString)
-                            Assert.True(Directory.GetFiles(Path.Combine(dir, "out"), "clip.mpg", SearchOption.AllDirectories).Any)
+                            Assert.True(Directory.GetFiles(Path.Combine(dir, "out"), "clip_New.mpg", SearchOption.AllDirectories).Any)
                         End Using
                     End Sub)
     End Sub
 
-    <Fact(Skip:="Open: hangs after the upload when run after the download test (see the closing note).")>
+    <Fact>
     Public Sub StartUploadsAKdpRowForAnAuthorisedUser()
         RunInFolder(Sub(dir)
                         PrepareFolder(dir, "clip.mpg")

@@ -15,7 +15,6 @@ Public Class RunJobsTests
         For Each n As String In settings.Keys : old(n) = My.Settings(n) : My.Settings(n) = settings(n) : Next
         Try
             RunInFolder(Sub(dir)
-                            PostHere()
                             Engines(dir)
                             Using frm As MainFrm = My.MyProject.Forms.MainFrm
                                 frm.Show()
@@ -37,20 +36,10 @@ Public Class RunJobsTests
     End Sub
 
     ''' <summary>
-    ''' Mono's WindowsFormsSynchronizationContext posts to one control made on the first UI thread of
-    ''' the process. Each test runs on a new thread, so the worker's completion is sent to this one.
-    ''' </summary>
-    Private Shared Sub PostHere()
-        Dim target As New Control
-        target.CreateControl()
-        GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, target)
-    End Sub
-
-    ''' <summary>
     ''' The engines sit beside the program (Methods.EnginesDir). ffmpegInfo starts "Engines\ffmpeg.exe"
     ''' from the working folder: under Mono that is one file name, linked as in stubs/.
     ''' </summary>
-    Private Shared Sub Engines(ByVal dir As String)
+    Friend Shared Sub Engines(ByVal dir As String)
         Directory.CreateDirectory(Methods.EnginesDir())
         For Each f As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Engines"))
             If Not File.Exists(Methods.EnginesDir(Path.GetFileName(f))) Then File.Copy(f, Methods.EnginesDir(Path.GetFileName(f)))

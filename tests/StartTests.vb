@@ -1,4 +1,8 @@
+Imports System.Reflection
 Imports System.Threading
+
+' The tests share one Mono Windows Forms driver, which is not safe from several threads at once.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' Runs each test on an STA thread in its own temporary working folder, the way the program
@@ -16,6 +20,7 @@ Public Module TestRunner
             Dim t As New Thread(Sub()
                                     Try
                                         Environment.CurrentDirectory = dir
+                                        PostHere()
                                         AddHandler Application.ThreadException, Sub(s, e) If failure Is Nothing Then failure = e.Exception
                                         work(dir)
                                     Catch ex As Exception
@@ -28,6 +33,16 @@ Public Module TestRunner
             Environment.CurrentDirectory = old
             If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
         End SyncLock
+    End Sub
+
+    ''' <summary>
+    ''' Mono's WindowsFormsSynchronizationContext posts to one control made on the first UI thread of
+    ''' the process. Each test runs on a new thread, so the workers' completions are sent to this one.
+    ''' </summary>
+    Private Sub PostHere()
+        Dim target As New Control
+        target.CreateControl()
+        GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, target)
     End Sub
 End Module
 

@@ -35,8 +35,8 @@ Public Module ShowFiles
                     dN = f.Name
                     fN = f.Exists.ToString()
                     ' Name, Exists and full path are tab-separated to line up under FileHeader's
-                    ' columns.
-                    spaces &= String.Format("{0}{4}{1}{4}{2}{3}", dN, fN, f.FullName, vbCrLf, vbTab)
+                    ' columns; the file version follows.
+                    spaces &= String.Format("{0}{4}{1}{4}{2}{4}{5}{3}", dN, fN, f.FullName, vbCrLf, vbTab, fileVer(f.FullName))
                 Next
             Next
             Return spaces
