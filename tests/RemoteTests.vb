@@ -14,14 +14,6 @@ Imports StandIns
 Public Class RemoteTests
 
 #Region "Local servers, input and dialogs"
-    Private Shared Function RepoFolder() As String
-        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until Directory.Exists(Path.Combine(d.FullName, "stubs"))
-            d = d.Parent
-        Loop
-        Return d.FullName
-    End Function
-
     ' The engine stand-ins beside the program and in the working folder, then the clips.
     Private Shared Sub PrepareFolder(ByVal dir As String, ByVal ParamArray clips() As String)
         RunJobsTests.Engines(dir)
