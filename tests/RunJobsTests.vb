@@ -1,5 +1,4 @@
 Imports System.Drawing
-Imports System.Reflection
 
 ''' <summary>
 ''' Running the encode list (jobs 31-35 and 39-42): Start over the rows of a project, each row's job
