@@ -198,6 +198,9 @@ Public Class RemoteTests
     Public Sub StartDownloadsALinkRowThenEncodesItAndRefusesABadLink()
         RunInFolder(Sub(dir)
                         PrepareFolder(dir, "clip.mpg")
+                        ' The download makes the program's temp folder itself.
+                        Dim temp As String = Methods.GetTempDirectory(Methods.TempDirType.UserDefined)
+                        If Directory.Exists(temp) Then Directory.Delete(temp, True)
                         Dim base As String = Nothing
                         Using server As ServiceStandIn = StartServer(dir, base), frm As MainFrm = My.MyProject.Forms.MainFrm
                             frm.Show()

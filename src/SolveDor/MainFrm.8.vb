@@ -138,12 +138,12 @@ Partial Class MainFrm
                     Case LinkType.A_YouTube
                         ' Video downloads stay behind the same check as the link lookup (DownloadInfo).
                         If Not uTubeDownloadEnabled() Then Throw New UnauthorizedAccessException("Video download is not enabled.")
-                        downloadTempDir = GetTempDirectory(TempDirType.UserDefined, False)
+                        downloadTempDir = GetTempDirectory(TempDirType.UserDefined, True)
                         DG1.Invoke(New prgStatus_Invoker(AddressOf prgStatus), drow, "")
                         sFullFileName = fileDownload(sFullFileName, System.IO.Path.Combine(downloadTempDir, sFilename & ".flv"))
 
                     Case LinkType.C_RemoteFile
-                        downloadTempDir = GetTempDirectory(TempDirType.UserDefined, False)
+                        downloadTempDir = GetTempDirectory(TempDirType.UserDefined, True)
                         DG1.Invoke(New prgStatus_Invoker(AddressOf prgStatus), drow, "")
                         sFullFileName = fileDownload(sFullFileName, System.IO.Path.Combine(downloadTempDir, GetHttpFileName(sFullFileName)))
                 End Select
