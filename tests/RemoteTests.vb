@@ -173,6 +173,8 @@ Public Class RemoteTests
                             Dim grid As DataGridView = Find(Of DataGridView)(frm)
                             Assert.Equal({links(0), links(3)}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("FullPath").Value.ToString).ToArray)
                             Assert.Equal({"clip", "clip2"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("Filename").Value.ToString).ToArray)
+                            ' The rows take the tabs' settings, as rows added with Add do.
+                            Assert.Equal(frm.cmbGOP_Size.Text, grid.Rows(1).Cells("GOP").Value.ToString)
                         End Using
                     End Sub)
     End Sub
@@ -189,7 +191,12 @@ Public Class RemoteTests
                             Dim list As ListView = Find(Of ListView)(frm)
                             WaitUntil(Function() frm.btnRefresh.Enabled)
                             Dim item As ListViewItem = list.Items.Cast(Of ListViewItem).Single
-                            Assert.Equal({"clip.mpg", base & "clip.mpg", "", Methods.fmtByteToKiloBytes(New FileInfo(Path.Combine(dir, "clip.mpg")).Length)}, item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text).ToArray)
+                            Dim size As String = Methods.fmtByteToKiloBytes(New FileInfo(Path.Combine(dir, "clip.mpg")).Length)
+                            Assert.Equal({"clip.mpg", base & "clip.mpg", "", size}, item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text).ToArray)
+                            ' Picking the listed item shows its size and gives the Source box back.
+                            item.Selected = True
+                            WaitUntil(Function() frm.CmbSrcPath.Enabled, 10)
+                            Assert.Equal(size, frm.lblVideoLength.Text)
                         End Using
                     End Sub)
     End Sub

@@ -134,7 +134,8 @@ Partial Class MainFrm
     End Sub
 
     Private Sub DownloadedMediaInfo()
-        lblVideoLength.Text = fmtByteToKiloBytes(lstFileNames.SelectedItems(0).SubItems(3).Text)
+        ' The size is already formatted by DownloadInfo.
+        lblVideoLength.Text = lstFileNames.SelectedItems(0).SubItems(3).Text
         lblAudioLength.Text = lblVideoLength.Text
         EndWait()
     End Sub

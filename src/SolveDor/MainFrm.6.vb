@@ -273,16 +273,17 @@ Partial Class MainFrm
         u.Location = MousePosition
         ' The handler is attached only while the dialog is open.
         AddHandler u.btnAdd2Grid.Click, AddressOf btnAdd2Grid_Clicked
-        u.ShowDialog(Me)
+        If u.ShowDialog(Me) = DialogResult.OK Then DG_AddUrlItem(CType(u.Tag, List(Of String())))
         RemoveHandler u.btnAdd2Grid.Click, AddressOf btnAdd2Grid_Clicked
     End Sub
 
     Private Sub btnAdd2Grid_Clicked(ByVal sender As Object, ByVal e As EventArgs)
         ' The button must sit directly on the form whose Tag holds the rows to add. Nothing is
-        ' added when Tag is Nothing.
+        ' added when Tag is Nothing. The dialog closes first: the rows take the tabs' settings, and
+        ' under Mono the main window's controls read as disabled while a modal dialog is open.
         Dim frm As Form = CType(CType(sender, Button).Parent, Form)
         If frm.Tag IsNot Nothing Then
-            DG_AddUrlItem(CType(frm.Tag, List(Of String())))
+            frm.DialogResult = DialogResult.OK
         End If
     End Sub
 
