@@ -144,6 +144,11 @@ Public Class MyDataGridView : Inherits DataGridView
 
     End Sub
 
+    ' Mono begins editing a clicked cell that is already current, whatever the EditMode.
+    Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+        Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, False)
+    End Function
+
     Private Sub dgvDimensions()
 
         With Me
