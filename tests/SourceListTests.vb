@@ -152,6 +152,13 @@ Public Class SourceListTests
         frm.cMenu1.Close()
     End Sub
 
+    ''' <summary>A left click in the middle of a grid cell, which opens the cell menu; the menu is closed again.</summary>
+    Private Shared Sub ClickCell(ByVal frm As MainFrm, ByVal col As String, ByVal row As Integer)
+        Dim r As Rectangle = Grid(frm).GetCellDisplayRectangle(Grid(frm).Columns(col).Index, row, False)
+        Raise(Grid(frm), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width \ 2, r.Y + r.Height \ 2, 0))
+        frm.dgcMenu.Close()
+    End Sub
+
     ''' <summary>Selects exactly the given grid rows.</summary>
     Private Shared Sub SelectRows(ByVal frm As MainFrm, ByVal ParamArray rows() As Integer)
         Grid(frm).ClearSelection()
@@ -434,6 +441,26 @@ Public Class SourceListTests
                      Dim before As String = CStr(Grid(frm).Rows(1).Cells(col).Value)
                      Raise(Grid(frm), "OnCellDoubleClick", New DataGridViewCellEventArgs(col, 0))
                      Assert.Equal(New String() {"128", before, "128"}, Grid(frm).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(col).Value)).ToArray)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub QuickEditFromTheCellMenuStaysAndDeleteKeyRemovesRows()
+        WithForm(Sub(frm, dir)
+                     AddClips(frm, dir, "clip1.mpg", "clip2.mpg")
+                     SelectRows(frm)
+                     ' A double-click; the second press is on the cell the first made current.
+                     ClickCell(frm, "GOP", 0)
+                     ClickCell(frm, "GOP", 0)
+                     Answer = Sub(f)
+                                  f.Controls.OfType(Of ComboBox)().First().Text = "12"
+                                  Press(f, "OK")
+                              End Sub
+                     frm.dgcMI_Edit.PerformClick()
+                     ClickCell(frm, "GOP", 1)
+                     Assert.Equal("12", CStr(Grid(frm)("GOP", 0).Value))
+                     Raise(AllControls(frm).First(Function(c) c.Focused), "OnKeyDown", New KeyEventArgs(Keys.Delete))
+                     Assert.Equal(New String() {"clip1"}, Names(frm))
                  End Sub)
     End Sub
 
