@@ -204,6 +204,30 @@ Public Class SourceListTests
                  End Sub)
     End Sub
 
+    <Fact>
+    Public Sub FoldersChosenInTheBrowserAreShownAndUsed()
+        WithForm(Sub(frm, dir)
+                     Dim clips As String = MakeClips(dir)
+                     Dim chosen As String = Nothing
+                     ' Mono's folder browser keeps the path picked in its tree on the dialog object.
+                     Answer = Sub(f)
+                                  Dim owner As Object = GetType(CommonDialog).Assembly.GetType("System.Windows.Forms.CommonDialog+DialogForm").GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
+                                  CType(owner, FolderBrowserDialog).SelectedPath = chosen
+                                  Press(f, "OK")
+                              End Sub
+                     ChooseFolder(frm, dir)
+                     chosen = clips
+                     frm.btnSrcPath.PerformClick()
+                     Assert.Equal(clips, frm.CmbSrcPath.Text)
+                     frm.btnRefresh.PerformClick()
+                     Assert.Equal(3, Src(frm).Items.Count)
+                     frm.cmbOutputPath.Text = dir
+                     chosen = Directory.CreateDirectory(Path.Combine(dir, "out")).FullName
+                     frm.cmdOutputDir.PerformClick()
+                     Assert.Equal(chosen, frm.cmbOutputPath.Text)
+                 End Sub)
+    End Sub
+
     <Theory>
     <InlineData(".mpg", True), InlineData(".vob", True), InlineData(".avi", True), InlineData(".ts", True)>
     <InlineData(".flv", True), InlineData(".mp4", True), InlineData(".avs", True), InlineData(".cda", True)>

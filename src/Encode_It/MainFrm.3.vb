@@ -501,8 +501,10 @@ Partial Friend Class MainFrm
             cmbControl.Items.Insert(0, NewItemSelected)
         End If
 
-        ' Selection is set last so it follows the item to its new position.
+        ' Selection is set last so it follows the item to its new position. Mono leaves the text
+        ' as it was when the index stays the same, so the text is set too.
         cmbControl.SelectedItem = NewItemSelected
+        cmbControl.Text = NewItemSelected
         '############################
         '############################
     End Sub
