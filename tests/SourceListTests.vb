@@ -288,6 +288,14 @@ Public Class SourceListTests
         WithForm(Sub(frm, dir)
                      AddClips(frm, dir, "clip1.mpg", "clip3.avi")
                      Assert.Equal(New String() {"clip1", "clip3"}, Names(frm))
+                     ' clip3.avi lasts 1.04 s; an entered duration of 1.5 s is kept as it is.
+                     Assert.Equal("00:00:01.0", CStr(Grid(frm)("DUR", 1).Value))
+                     frm.chkDuration.Checked = True
+                     frm.txtClipDuration.Value = 1.5D
+                     Answer = Sub(f) Press(f, "Yes")
+                     SelectClips(frm, "clip1.mpg")
+                     frm.cmdAdd.PerformClick()
+                     Assert.Equal("00:00:01.5", CStr(Grid(frm)("DUR", 2).Value))
                  End Sub)
     End Sub
 

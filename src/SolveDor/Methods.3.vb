@@ -54,8 +54,8 @@ Public Module Methods
 
     Friend Function SecsToSpanStr(ByVal SecondsIn As Double) As String
         If SecondsIn <= 0 Then Return "-"
-        Dim s As String = TimeSpan.FromSeconds(Math.Round(SecondsIn, 0)).ToString
-        Dim ms As String = TimeSpan.FromSeconds(SecondsIn).Milliseconds.ToString
+        Dim s As String = TimeSpan.FromSeconds(Math.Truncate(SecondsIn)).ToString
+        Dim ms As String = TimeSpan.FromSeconds(SecondsIn).Milliseconds.ToString("000")
         Return s & "." & Left(ms, 1)
     End Function
 
