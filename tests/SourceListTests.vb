@@ -412,6 +412,17 @@ Public Class SourceListTests
     End Sub
 
     <Fact>
+    Public Sub PlaySourceWithTheSystemDefaultHandsTheFileToTheSystem()
+        RunWithSetting("sFilePlayer", Sub(frm, dir)
+                                          ChooseFolder(frm, MakeClips(dir))
+                                          RightClick(frm, "clip3.avi")
+                                          frm.mnuPlaySrc.PerformClick()
+                                          ' Mono's opener starts programs only; ProcessStarter shows its refusal (see README).
+                                          Assert.Equal(New String() {"Encode_It: Access denied"}, Dialogs.ToArray)
+                                      End Sub, "")
+    End Sub
+
+    <Fact>
     Public Sub EditOpensTheScriptInTheEditor()
         RunWithSetting("sScriptEditor", Sub(frm, dir)
                                             Dim clips As String = MakeClips(dir)
@@ -425,13 +436,13 @@ Public Class SourceListTests
                                         End Sub)
     End Sub
 
-    ''' <summary>Sets a program setting to the recorder script before the window is made.</summary>
-    Private Shared Sub RunWithSetting(ByVal setting As String, ByVal work As Action(Of MainFrm, String))
+    ''' <summary>Sets a program setting (by default to the recorder script) before the window is made.</summary>
+    Private Shared Sub RunWithSetting(ByVal setting As String, ByVal work As Action(Of MainFrm, String), Optional ByVal value As String = Nothing)
         Dim old As String = CStr(My.Settings(setting))
         Try
             WithForm(Sub(frm, dir)
                          frm.Dispose()
-                         My.Settings(setting) = RecorderScript(dir, "ran.log")
+                         My.Settings(setting) = If(value, RecorderScript(dir, "ran.log"))
                          Using frm2 As MainFrm = My.MyProject.Forms.MainFrm
                              frm2.Show()
                              Application.DoEvents()

@@ -46,10 +46,9 @@ Partial Class MainFrm
         Try
             ' Nothing plays unless a source item is selected, whatever fileName holds.
             If lstFileNames.SelectedItems.Count = 0 Then Exit Sub
-            ' "System" is matched without regard to case or surrounding spaces and opens the file
-            ' through ProcessStarter. Any other value is run as a program with the quoted file
-            ' name.
-            If UCase(Trim(MediaPlayer)) = UCase("System") Then
+            ' No player (Settings stores "" for the system default) opens the file through
+            ' ProcessStarter. Any other value is run as a program with the quoted file name.
+            If Trim(MediaPlayer) = "" Then
                 ProcessStarter(fileName)
             Else
                 Shell(MediaPlayer & Space(1) & addQuotes(fileName), AppWinStyle.NormalFocus)
