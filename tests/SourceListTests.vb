@@ -265,6 +265,13 @@ Public Class SourceListTests
                      Assert.True(WaitFor(Function() frm.lblVideoSize.Text <> ""))
                      Assert.StartsWith("320x240", frm.lblVideoSize.Text)
                      Assert.Equal("00:00:01", frm.lblVideoLength.Text)
+                     ' The values stay beside their captions however often a new clip is picked.
+                     For Each clip As String In New String() {"clip3.avi", "clip2.mpg", "clip3.avi"}
+                         SelectClips(frm, clip)
+                         frm.btnInfo.PerformClick()
+                     Next
+                     Assert.Equal(frm.Label14.Top, frm.lblVideoFormat.Top)
+                     Assert.Equal(frm.Label18.Top, frm.lblAudioBitrate.Top)
                  End Sub)
     End Sub
 
