@@ -154,6 +154,29 @@ Public Class OptionsTests
                  End Sub, "sDefaultTempPath", "schkSystemTmp")
     End Sub
 
+    ''' <summary>Clear empties the temporary folder after a Yes; View hands it to the system's opener.</summary>
+    <Fact>
+    Public Sub SettingsClearsAndViewsTheTemporaryFolder()
+        WithForm(Sub(frm, dir)
+                     Dim temp As String = Directory.CreateDirectory(Path.Combine(dir, "ktmp1")).FullName
+                     File.WriteAllText(Path.Combine(temp, "left.tmp"), "x")
+                     Dim viewed As String = Nothing
+                     OnDialog(Sub(f)
+                                  Dim s As Settings = CType(f, Settings)
+                                  s.rbUserDefinedTemp.Checked = True
+                                  s.txtTempPath.Text = temp
+                                  OnDialog(Sub(box) box.Controls.OfType(Of Button).Single(Function(b) b.Text = "Yes").PerformClick(), 1)
+                                  s.btnClear.PerformClick()
+                                  OnDialog(Sub(box) viewed = TextOf(box), 1)
+                                  s.btnViewTemp.PerformClick()
+                              End Sub)
+                     frm.saveTempFilesTsmi.PerformClick()
+                     Assert.Empty(Directory.GetFileSystemEntries(temp))
+                     ' Mono's opener starts programs only; ProcessStarter shows its refusal (see README).
+                     Assert.Contains("Cannot find the specified file", viewed)
+                 End Sub, "sDefaultTempPath", "schkSystemTmp")
+    End Sub
+
     ''' <summary>A setting the session never assigned is saved with its value, not empty, and read back so.</summary>
     <Fact>
     Public Sub SettingsAreSavedWithTheValuesTheProgramSaw()

@@ -385,8 +385,11 @@ Public Class MyMessageBox
                 btnOK.Visible = False
                 btnYes.Visible = True
                 btnNo.Visible = True
-                'disable X close button
-                DeleteMenu(GetSystemMenu(MeForm.Handle.ToInt32, False), 6, 1024)
+                'disable X close button (Mono's user32 has no such entry, so there it stays)
+                Try
+                    DeleteMenu(GetSystemMenu(MeForm.Handle.ToInt32, False), 6, 1024)
+                Catch ex As EntryPointNotFoundException
+                End Try
         End Select
     End Sub
     Protected Sub ShowIcon(ByVal icon As MessageBoxIcon)

@@ -213,7 +213,7 @@ Public Class Settings
             Case btnViewTemp.Name
                 ' The button is enabled only while the directory exists, so this opens an existing
                 ' folder.
-                Process.Start(path)
+                Methods.ProcessStarter(path)
             Case btnClear.Name
                 Dim result As DialogResult
                 result = MyMessageBox.Show(String.Format("Delete contents of directory '{0}'", path), "Clear Contents", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
