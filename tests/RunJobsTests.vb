@@ -60,9 +60,6 @@ Public Class RunJobsTests
 
     ''' <summary>Adds a clip the way the Add button does, with the preset and the job boxes chosen first.</summary>
     Private Shared Function AddRow(ByVal frm As MainFrm, ByVal preset As String, ByVal source As String, Optional ByVal encode As Boolean? = Nothing, Optional ByVal ads As Boolean? = Nothing, Optional ByVal demux As Boolean? = Nothing) As DataGridViewRow
-        ' Under Mono the DVD presets' resolution list, which lacks "Custom Resolution", cannot go
-        ' straight to the demux and ad-scan presets (preset fault, reported); they are reached from MPEG-4.
-        If preset = "Demultiplex Only" OrElse preset = "Ad Scan Only" Then frm.cmbPresets.SelectedItem = "MPEG-4"
         frm.cmbPresets.SelectedItem = preset
         Application.DoEvents()
         If encode.HasValue Then frm.chkReCode.Checked = encode.Value

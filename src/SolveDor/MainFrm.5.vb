@@ -10,6 +10,8 @@ Partial Friend Class MainFrm
 #Region "Sizable,Paddable and Resizable Resoltions"
 
     Private Sub cmbResolution_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbResolution.SelectedIndexChanged
+        ' Mono clears the selection, and raises this, when SelectedItem is set to an item not listed.
+        If cmbResolution.SelectedItem Is Nothing Then Exit Sub
         Dim selItem As String = cmbResolution.SelectedItem.ToString
         Dim indexJob As frameJobType
         Dim caseSwitch As String
