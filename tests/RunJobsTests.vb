@@ -334,7 +334,8 @@ Public Class RunJobsTests
                                     End Sub,
                          Function()
                              killed = FfmpegsWith(RowDir(dir, running))
-                             If killed.Count = 0 Then Return False
+                             ' Cancelled once the encoder has begun its file (a kill before that is a write error).
+                             If killed.Count = 0 OrElse Directory.GetFiles(RowDir(dir, running), "*_New.*").Length = 0 Then Return False
                              frm.tsBtnCancel.PerformClick()
                              Return True
                          End Function)
