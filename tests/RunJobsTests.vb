@@ -49,13 +49,21 @@ Public Class RunJobsTests
     End Sub
 
     ''' <summary>A test clip made by Debian's ffmpeg: colour bars and a tone, MPEG-1 video and MP2 audio in an MPEG-PS file.</summary>
-    Private Shared Function Clip(ByVal dir As String, ByVal name As String, Optional ByVal seconds As Integer = 2) As String
+    Private Shared Function Clip(ByVal dir As String, ByVal name As String, Optional ByVal seconds As Integer = 2, Optional ByVal size As String = "320x240") As String
         Dim f As String = Path.Combine(dir, name)
-        Dim args As String = String.Format("-loglevel error -y -f lavfi -i testsrc=duration={0}:size=320x240:rate=25 -f lavfi -i sine=duration={0} -shortest ""{1}""", seconds, f)
+        Dim args As String = String.Format("-loglevel error -y -f lavfi -i testsrc=duration={0}:size={2}:rate=25 -f lavfi -i sine=duration={0} -shortest ""{1}""", seconds, f, size)
         Using p As Process = Process.Start(New ProcessStartInfo("/usr/bin/ffmpeg", args) With {.UseShellExecute = False})
             p.WaitForExit()
         End Using
         Return f
+    End Function
+
+    ''' <summary>Width x height of a file's video, as Debian's ffprobe reads it.</summary>
+    Private Shared Function FrameSize(ByVal file As String) As String
+        Dim args As String = String.Format("-v error -select_streams v:0 -show_entries stream=width,height -of default=nw=1:nk=1 ""{0}""", file)
+        Using p As Process = Process.Start(New ProcessStartInfo("/usr/bin/ffprobe", args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return String.Join("x", p.StandardOutput.ReadToEnd().Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries))
+        End Using
     End Function
 
     ''' <summary>Adds a clip the way the Add button does, with the preset and the job boxes chosen first.</summary>
@@ -250,13 +258,16 @@ Public Class RunJobsTests
 
     ' ---- Job 35: DVD authoring project ----
 
-    ''' <summary>A DVD preset row that is re-encoded and demultiplexed gets a "GUI for dvdauthor" project and its menu background.</summary>
+    ''' <summary>
+    ''' A DVD preset row that is re-encoded and demultiplexed gets a DVD frame of the preset's norm, also
+    ''' from a source of another shape, and a "GUI for dvdauthor" project with its menu background.
+    ''' </summary>
     <Theory>
-    <InlineData("DVD NTSC Wide (16:9)", "0", "16:9", 720, 480)>
-    <InlineData("DVD PAL Full (4:3)", "1", "4:3", 720, 576)>
-    Public Sub DvdPresetWritesTheDvdAuthorProject(ByVal preset As String, ByVal norm As String, ByVal aspect As String, ByVal width As Integer, ByVal height As Integer)
+    <InlineData("DVD NTSC Wide (16:9)", "320x240", "0", "16:9", 720, 480)>
+    <InlineData("DVD PAL Full (4:3)", "352x288", "1", "4:3", 720, 576)>
+    Public Sub DvdPresetWritesTheDvdAuthorProject(ByVal preset As String, ByVal source As String, ByVal norm As String, ByVal aspect As String, ByVal width As Integer, ByVal height As Integer)
         WithForm(Sub(frm, dir)
-                     Dim row As DataGridViewRow = AddRow(frm, preset, Clip(dir, "clip.mpg"), True, False, True)
+                     Dim row As DataGridViewRow = AddRow(frm, preset, Clip(dir, "clip.mpg", size:=source), True, False, True)
                      Run(frm.cmdGo)
                      Dim folder As String = RowDir(dir, row)
                      Assert.StartsWith("Re-encode/Demux Done! ", Comment(row))
@@ -267,6 +278,9 @@ Public Class RunJobsTests
                      Assert.Contains("Audio1=" & Path.Combine(folder, "clip_New.ac3"), gfd)
                      Assert.Contains("Image=" & Path.Combine(folder, "default.jpg"), gfd)
                      Assert.Contains("Aspect=" & aspect, gfd)
+                     Assert.Contains("ResV=" & height & """", gfd)
+                     Assert.Contains("Duration=00:00:02""", gfd)
+                     Assert.Equal(width & "x" & height, FrameSize(Path.Combine(folder, "clip_New.mpg")))
                      Using jpg As Image = Image.FromFile(Path.Combine(folder, "default.jpg"))
                          Assert.Equal(New Size(width, height), jpg.Size)
                      End Using

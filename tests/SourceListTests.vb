@@ -376,7 +376,7 @@ Public Class SourceListTests
     End Sub
 
     <Fact>
-    Public Sub ScriptTemplateAddsTheClipAsAScript()
+    Public Sub ScriptTemplateAddsTheClipAsAScriptThatEncodes()
         WithForm(Sub(frm, dir)
                      ' The program lists "Scripts\" and reads "Scripts\plain.avs": one name each to Mono.
                      Directory.CreateDirectory(Path.Combine(dir, "Scripts"))
@@ -384,8 +384,6 @@ Public Class SourceListTests
                      Process.Start("ln", "-s Scripts Scripts\\").WaitForExit()
                      My.Settings.sDefaultTempPath = Path.Combine(dir, "temp")
                      Try
-                         ' Kept off so the script is not probed: ffmpeg reads no .avs without AviSynth.
-                         frm.chkKeepDAR.Checked = False
                          ChooseFolder(frm, MakeClips(dir))
                          SelectClips(frm, "clip1.mpg")
                          Raise(frm.mnuAddToScript, "OnMouseHover", EventArgs.Empty)
@@ -400,6 +398,15 @@ Public Class SourceListTests
                      Dim script As String = CStr(r.Cells("FullPath").Value)
                      Assert.EndsWith("clip1.avs", script)
                      Assert.Equal("DirectShowSource(""" & Path.Combine(dir, "clips", "clip1.mpg") & """)", File.ReadAllText(script))
+                     RunJobsTests.Engines(dir)
+                     frm.cmbOutputPath.Text = Directory.CreateDirectory(Path.Combine(dir, "out")).FullName
+                     Answer = Sub(f) If Not TypeOf f Is ProcessConsole Then Press(f, "OK")
+                     frm.cmdGo.PerformClick()
+                     Dim ended As Boolean = WaitFor(Function() frm.cmdGo.Enabled)
+                     ' The console listens to every process started; one left open would block the next test's.
+                     Application.OpenForms.OfType(Of ProcessConsole).ToList().ForEach(Sub(f) f.Close())
+                     Assert.True(ended, "still running")
+                     Assert.StartsWith("Re-encode/Demux Done! ", CStr(r.Cells("Comments").Value))
                  End Sub)
     End Sub
 
