@@ -521,26 +521,53 @@ Public Class SourceListTests
                  End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Adds a clip with crop on (left 8) and opens its crop/pad window the way a user does: Quick
+    ''' Edit from the cell menu of the row's " - | +".
+    ''' </summary>
+    Private Shared Sub QuickEditCropPad(ByVal frm As MainFrm, ByVal dir As String)
+        frm.chkKeepDAR.Checked = False
+        frm.chkCrop.Checked = True
+        frm.upDnCropLeft.Value = 8
+        AddClips(frm, dir, "clip1.mpg")
+        SelectRows(frm)
+        ClickCell(frm, " - | +", 0)
+        ClickCell(frm, " - | +", 0)
+        frm.dgcMI_Edit.PerformClick()
+    End Sub
+
     <Fact>
-    Public Sub CropPadWindowWritesTheRow()
+    Public Sub CropPadWindowShowsThePageAndWritesTheRow()
         WithForm(Sub(frm, dir)
-                     frm.chkKeepDAR.Checked = False
-                     frm.chkCrop.Checked = True
-                     frm.upDnCropLeft.Value = 8
-                     AddClips(frm, dir, "clip1.mpg")
-                     Dim r As DataGridViewRow = Grid(frm).Rows(0)
-                     Assert.Equal(" On | Off", r.Cells(" - | +").Value)
-                     SelectRows(frm, 0)
+                     Dim shown As Boolean
                      Answer = Sub(f)
-                                  Assert.Equal("Edit Crop/Pad Settings", f.Text)
-                                  AllControls(f).OfType(Of NumericUpDown)().First(Function(c) c.Name = "upDnCropTop").Value = 4
+                                  Dim cropTop As Control = AllControls(f).First(Function(c) c.Name = "upDnCropTop")
+                                  ' Where the control is drawn on the screen: inside the window or not.
+                                  shown = f.Text = "Edit Crop/Pad Settings" AndAlso f.Bounds.Contains(cropTop.PointToScreen(New Point(1, 1)))
+                                  CType(cropTop, NumericUpDown).Value = 4
+                                  CType(AllControls(f).First(Function(c) c.Name = "chkPad"), CheckBox).Checked = True
+                                  CType(AllControls(f).First(Function(c) c.Name = "upDnPadBtm"), NumericUpDown).Value = 6
                                   Press(f, "OK")
                               End Sub
-                     Raise(Grid(frm), "OnCellDoubleClick", New DataGridViewCellEventArgs(Grid(frm).Columns(" - | +").Index, 0))
+                     QuickEditCropPad(frm, dir)
+                     Dim r As DataGridViewRow = Grid(frm).Rows(0)
+                     Assert.True(shown)
                      Assert.Contains("-croptop 4 ", CStr(r.Cells("CropPadSize").Value))
                      Assert.Contains("-cropleft 8 ", CStr(r.Cells("CropPadSize").Value))
+                     Assert.Contains("-padbottom 6", CStr(r.Cells("CropPadSize").Value))
+                     Assert.Equal(" On | On", r.Cells(" - | +").Value)
                      Assert.Equal(8D, frm.upDnCropLeft.Value)
                      Assert.Equal(0D, frm.upDnCropTop.Value)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CropPadWindowClosedWithoutOkLeavesItsButtonOff()
+        WithForm(Sub(frm, dir)
+                     Answer = Sub(f) f.Close()
+                     QuickEditCropPad(frm, dir)
+                     Assert.Equal(1, Dialogs.Count)
+                     Assert.False(frm.btnShowCropPad.Enabled)
                  End Sub)
     End Sub
 

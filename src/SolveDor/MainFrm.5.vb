@@ -534,11 +534,16 @@ Partial Friend Class MainFrm
         Dim frmSizeFrm1 As Size = tabCtrlSettings.Size
         Dim tabCrop As New System.Windows.Forms.TabControl
         tabCrop.Size = frmSizeFrm1
-        tabCrop.Controls.Add(tpaVideoB)
         frmNew.Controls.Add(tabCrop)     ' add ctrl and ctrl's subctrls to new form & location
+        ' Under Mono a page moves into the tab control's window only if that window exists when
+        ' the page is added; otherwise the page's controls stay in a window that never shows.
+        Dim tabCropHandle As IntPtr = tabCrop.Handle
+        tabCrop.Controls.Add(tpaVideoB)
         ' Adding the tab page to another tab control moves it out of the original one,
         ' so it is inserted back into the settings tab control after the dialog closes.
         frmNew.ShowDialog(Me)
+        ' Closed without OK, the button would stay enabled in the main window.
+        btnShowCropPad.Enabled = False
         ' The page goes back as the second tab. The crop and pad controls then return to their
         ' values from before the dialog. Edits made in the window reach the grid only through
         ' btnShowCropPad_Click.
