@@ -140,6 +140,8 @@ Public Class ProjectTests
                      Dim items As ToolStripItemCollection = frm.tsmiProjects.DropDownItems
                      Assert.Equal({0, 2, 1}, items.Cast(Of ToolStripItem).Select(Function(i) CType(i.Tag, DataGridView).Rows.Count))
                      Assert.Equal({"c"}, Grid(frm).Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("Filename").Value))
+                     ' The file's True/False become Booleans, which Mono draws as ticks.
+                     Assert.Equal(New Object() {True, False, True, False, False}, {"Hi-Q", "2-Pass", "Encode", "- Ad(s)", "Demux"}.Select(Function(c) Grid(frm).Rows(0).Cells(c).Value).ToArray)
                      Assert.True(frm.tsBtnSaveJob.Enabled)
                  End Sub, Nothing, AddressOf TwoFiles)
     End Sub

@@ -335,6 +335,19 @@ Public Class SourceListTests
                      Assert.StartsWith("clip2", cell("Filename"))
                      Assert.Equal(New String() {frm.cmbResolution.Text, frm.cmbAspectRatio.Text, frm.txtFrameRate.Text, frm.cmbVideoBitrate.Text, "-", frm.cmbAudioCodec.Text, frm.cmbAudioBitrate.Text},
                                   New String() {cell("Resolution"), cell("AR"), cell("FPS"), cell("BR(v)"), cell("GOP"), cell("Codec"), cell("BR(a)")})
+                     ' Booleans, which Mono draws as ticks: the preset's Hi Quality, Re-Encode and Demux.
+                     Assert.Equal(New Object() {True, False, True, False, True}, CheckCells.Select(Function(c) r.Cells(c).Value).ToArray)
+                 End Sub)
+    End Sub
+
+    Private Shared ReadOnly CheckCells As String() = {"Hi-Q", "2-Pass", "Encode", "- Ad(s)", "Demux"}
+
+    <Fact>
+    Public Sub DoubleClickOnHiQTogglesTheTick()
+        WithForm(Sub(frm, dir)
+                     AddClips(frm, dir, "clip1.mpg")
+                     Raise(Grid(frm), "OnCellDoubleClick", New DataGridViewCellEventArgs(Grid(frm).Columns("Hi-Q").Index, 0))
+                     Assert.Equal(CObj(False), Grid(frm).Rows(0).Cells("Hi-Q").Value)
                  End Sub)
     End Sub
 

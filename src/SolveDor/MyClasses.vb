@@ -149,6 +149,27 @@ Public Class MyDataGridView : Inherits DataGridView
         Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, False)
     End Function
 
+    ' Mono draws a check box ticked only for a Boolean value, so a "True" or "False" String that
+    ' enters a check-box column, with a new row or as a cell's new value, is kept as that Boolean.
+    Private Sub KeepCheckBoxBoolean(ByVal cell As DataGridViewCell)
+        Dim value As Boolean
+        If TypeOf cell Is DataGridViewCheckBoxCell AndAlso TypeOf cell.Value Is String AndAlso Boolean.TryParse(CStr(cell.Value), value) Then cell.Value = value
+    End Sub
+
+    Protected Overrides Sub OnRowsAdded(ByVal e As DataGridViewRowsAddedEventArgs)
+        For iRow = e.RowIndex To e.RowIndex + e.RowCount - 1
+            For Each cell As DataGridViewCell In Rows(iRow).Cells
+                KeepCheckBoxBoolean(cell)
+            Next
+        Next
+        MyBase.OnRowsAdded(e)
+    End Sub
+
+    Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
+        If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 Then KeepCheckBoxBoolean(Rows(e.RowIndex).Cells(e.ColumnIndex))
+        MyBase.OnCellValueChanged(e)
+    End Sub
+
     Private Sub dgvDimensions()
 
         With Me
