@@ -374,6 +374,21 @@ Public Class SourceListTests
                  End Sub)
     End Sub
 
+    ''' <summary>An .flv source, whose video line has no "[SAR ... DAR ...]" part: its size and shape (4:3) are still read.</summary>
+    <Fact>
+    Public Sub FlvSourceBecomesARowFittedToItsSize()
+        WithForm(Sub(frm, dir)
+                     Dim folder As String = Path.Combine(dir, "src")
+                     Directory.CreateDirectory(folder)
+                     Process.Start("ffmpeg", "-loglevel error -f lavfi -i testsrc=duration=1:size=320x240:rate=25 -f lavfi -i sine=duration=1 -shortest " & Path.Combine(folder, "c.flv")).WaitForExit()
+                     frm.cmbPresets.SelectedIndex = 0
+                     ChooseFolder(frm, folder)
+                     SelectClips(frm, "c.flv")
+                     frm.cmdAdd.PerformClick()
+                     Assert.Equal({"c", "00:00:01.0", "-s 720x640 -croptop 80 -cropbottom 80"}, {"Filename", "DUR", "CropPadSize"}.Select(Function(c) CStr(Grid(frm).Rows(0).Cells(c).Value)).ToArray)
+                 End Sub)
+    End Sub
+
     <Fact>
     Public Sub DroppedMediaFilesBecomeRows()
         WithForm(Sub(frm, dir)

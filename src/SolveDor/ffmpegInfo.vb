@@ -267,8 +267,9 @@ ErrorHandler:
     End Function
     Public Function Resolution() As String
         ' Chains codec and color space text to find the start of the size field, so a change to
-        ' either parser shifts this one.
-        Dim res As String = getInfo(DefaultVideo, colorSpace() & ", ", "[")
+        ' either parser shifts this one. The size ends at "[SAR ... DAR ...]", or at the next ","
+        ' on a line with no such part (an .flv source).
+        Dim res As String = getInfo(DefaultVideo, colorSpace() & ", ", If(DefaultVideo.Contains("["), "[", ","))
         Return res
     End Function
     Public Function ResolutionSz() As Size
