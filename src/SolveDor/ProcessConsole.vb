@@ -156,6 +156,9 @@ Public Module ConsoleData
             End Try
         End Sub
 
+        ' The watcher's threads and the Exited thread share the one log reader, so these two
+        ' handlers run one at a time (a lock on this object around each body).
+        <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)>
         Private Sub ComskipOutputHandler(ByVal sender As Object, ByVal e As FileSystemEventArgs)
             Try
                 If IsNothing(comskipReader) Then
@@ -180,6 +183,7 @@ Public Module ConsoleData
             iProcess.EnableRaisingEvents = False
         End Sub
 
+        <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)>
         Private Sub stopComskip(ByVal sender As System.Object, ByVal e As System.EventArgs)
             RemoveHandler logFSW.Changed, AddressOf ComskipOutputHandler
             RemoveHandler iProcess.Exited, AddressOf stopComskip
