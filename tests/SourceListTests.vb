@@ -343,10 +343,15 @@ Public Class SourceListTests
     Private Shared ReadOnly CheckCells As String() = {"Hi-Q", "2-Pass", "Encode", "- Ad(s)", "Demux"}
 
     <Fact>
-    Public Sub DoubleClickOnHiQTogglesTheTick()
+    Public Sub HiQTogglesOnADoubleClickNotOnAClick()
         WithForm(Sub(frm, dir)
                      AddClips(frm, dir, "clip1.mpg")
                      Raise(Grid(frm), "OnCellDoubleClick", New DataGridViewCellEventArgs(Grid(frm).Columns("Hi-Q").Index, 0))
+                     Assert.Equal(CObj(False), Grid(frm).Rows(0).Cells("Hi-Q").Value)
+                     ' A click on the box (Mono's content click) leaves it as it is once the current cell moves on.
+                     Grid(frm).CurrentCell = Grid(frm).Rows(0).Cells("Hi-Q")
+                     Raise(Grid(frm), "OnCellContentClick", New DataGridViewCellEventArgs(Grid(frm).Columns("Hi-Q").Index, 0))
+                     Grid(frm).CurrentCell = Grid(frm).Rows(0).Cells("DUR")
                      Assert.Equal(CObj(False), Grid(frm).Rows(0).Cells("Hi-Q").Value)
                  End Sub)
     End Sub

@@ -170,6 +170,11 @@ Public Class MyDataGridView : Inherits DataGridView
         MyBase.OnCellValueChanged(e)
     End Sub
 
+    ' Mono ticks or clears a clicked check box whatever the EditMode, so a click that opens the
+    ' cell menu would change the row; here cells change through code alone.
+    Protected Overrides Sub OnCellContentClick(ByVal e As DataGridViewCellEventArgs)
+    End Sub
+
     Private Sub dgvDimensions()
 
         With Me
