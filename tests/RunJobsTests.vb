@@ -256,6 +256,32 @@ Public Class RunJobsTests
                  End Sub)
     End Sub
 
+    ''' <summary>
+    ''' The scan's log reaches the output folder also when the next process is handed to the console,
+    ''' as the demultiplex step hands it, before comskip has ended.
+    ''' </summary>
+    <Fact>
+    Public Sub AdScanLogIsMovedAfterTheNextProcessStarts()
+        RunInFolder(Sub(dir)
+                        Engines(dir)
+                        Dim source As String = Clip(dir, "clip.mpg")
+                        Dim dest As String = Path.Combine(Directory.CreateDirectory(Path.Combine(dir, "out")).FullName, "clip.log")
+                        Dim started As New List(Of Process)
+                        For Each tool As String() In {New String() {"comskip.exe", """" & source & """", Path.Combine(dir, "clip.log"), dest}, New String() {"ffmpeg.exe", "-i """ & source & """ -f null -", "", ""}}
+                            Dim p As Process = Process.Start(New ProcessStartInfo(Methods.EnginesDir(tool(0)), tool(1)) With {.UseShellExecute = False, .RedirectStandardError = True})
+                            ConsoleData.Start(p, tool(2), tool(3))
+                            started.Add(p)
+                        Next
+                        started(0).WaitForExit()
+                        For i As Integer = 1 To 100
+                            If File.Exists(dest) Then Exit For
+                            Threading.Thread.Sleep(100)
+                        Next
+                        Assert.True(File.Exists(dest))
+                        Assert.False(File.Exists(Path.Combine(dir, "clip.log")))
+                    End Sub)
+    End Sub
+
     ' ---- Job 35: DVD authoring project ----
 
     ''' <summary>

@@ -70,22 +70,17 @@ Public Module ConsoleData
     Private iProcess As Process
 
     ''' <summary>
-    ''' The module holds a single process and one pair of log paths. A later Start overwrites the
-    ''' fields that earlier handlers read. With the default empty paths, the log is never moved.
+    ''' The process and log paths are handed to a GetProcessData made here, which keeps them, so a
+    ''' later Start does not change what earlier handlers read. With the default empty paths, the
+    ''' log is never moved.
     ''' </summary>
     Public Sub Start(ByVal thisProcess As Process, Optional ByVal OriginalLogPath As String = "", Optional ByVal DestLogPath As String = "")
         logOriginalPath = OriginalLogPath
         logDestPath = DestLogPath
         iProcess = thisProcess
-        Dim thrdProcessScan As New Threading.Thread(AddressOf thrdCallProcessViewer)
+        Dim thrdProcessScan As New Threading.Thread(AddressOf New GetProcessData().ProcessScanner)
         thrdProcessScan.IsBackground = True
         thrdProcessScan.Start()
-    End Sub
-
-    Private Sub thrdCallProcessViewer()
-        ' The constructor attaches all handlers. The thread then ends, and the handlers keep the
-        ' object alive.
-        Dim GPD As New GetProcessData()
     End Sub
 
     Public ReadOnly Property ConsoleStr() As String
@@ -107,11 +102,13 @@ Public Module ConsoleData
     Private Class GetProcessData
         Private logFSW As FileSystemWatcher = New FileSystemWatcher
         Private comskipReader As StreamReader
+        ' Copied from the module when Start makes this object.
+        Private ReadOnly logOriginalPath As String = ConsoleData.logOriginalPath
+        Private ReadOnly logDestPath As String = ConsoleData.logDestPath
+        Private ReadOnly iProcess As Process = ConsoleData.iProcess
 
-        Public Sub New()
-            ProcessScanner()
-        End Sub
-
+        ' Run on its own thread, this attaches all handlers. The thread then ends, and the handlers
+        ' keep the object alive.
         Public Sub ProcessScanner()
             Try
                 ' The tool is told by the started file's name without its extension (Mono's
