@@ -109,7 +109,7 @@ Public Class RemoteTests
             WaitUntil(Function() frm.tsBtnGo.Enabled AndAlso Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.Modal), 180)
         End Using
         ' The console listens to every process started; one left open would block the next test's.
-        For Each f As Form In Application.OpenForms.OfType(Of ProcessConsole).ToArray
+        For Each f As Form In frm.OwnedForms.OfType(Of ProcessConsole).ToArray
             f.Close()
         Next
         Return Find(Of DataGridView)(frm)

@@ -23,7 +23,7 @@ Public Class RunJobsTests
                                     work(frm, dir)
                                 Finally
                                     ' The console listens to every process started; one left open would block the next test's.
-                                    For Each f As Form In New List(Of Form)(Application.OpenForms.OfType(Of ProcessConsole))
+                                    For Each f As Form In New List(Of Form)(frm.OwnedForms.OfType(Of ProcessConsole))
                                         f.Close()
                                     Next
                                 End Try
@@ -104,7 +104,7 @@ Public Class RunJobsTests
         modals.Start()
         start.PerformClick()
         ' The worker reaches the console through Invoke, so nothing is written to it before the loop below.
-        For Each f As Form In Application.OpenForms
+        For Each f As Form In frm.OwnedForms
             If TypeOf f Is ProcessConsole Then
                 Dim box As TextBox = CType(f, ProcessConsole).txtConsoleOutput
                 AddHandler box.TextChanged, Sub()

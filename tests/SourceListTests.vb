@@ -437,7 +437,7 @@ Public Class SourceListTests
                      frm.cmdGo.PerformClick()
                      Dim ended As Boolean = WaitFor(Function() frm.cmdGo.Enabled)
                      ' The console listens to every process started; one left open would block the next test's.
-                     Application.OpenForms.OfType(Of ProcessConsole).ToList().ForEach(Sub(f) f.Close())
+                     frm.OwnedForms.OfType(Of ProcessConsole).ToList().ForEach(Sub(f) f.Close())
                      Assert.True(ended, "still running")
                      Assert.StartsWith("Re-encode/Demux Done! ", CStr(r.Cells("Comments").Value))
                  End Sub)

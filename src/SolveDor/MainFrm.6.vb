@@ -627,13 +627,11 @@ ShowMsg:
 
         If My.Settings.sShowExtPro Then
             frmConsole.Show()
-        Else : Dim s As Size = frmConsole.Size
-            ' When the console is not to be shown, it is shown at zero size and hidden at once.
-            ' This creates the window without a visible flash, and the size is then restored.
-            frmConsole.Size = New Size(0, 0)
-            frmConsole.Show()
+        Else
+            ' When the console is not to be shown, its window is created without showing it (Invoke
+            ' needs the window), and a console shown before is hidden.
+            Dim consoleHandle As IntPtr = frmConsole.Handle
             frmConsole.Hide()
-            frmConsole.Size = s
         End If
     End Sub
 
