@@ -252,6 +252,7 @@ ByVal iBackGroundColor As Color, _
         p.DashStyle = DashStyle.Dash
 
         g.DrawRectangle(p, drawnRectS)
+        p.Dispose()
 
         If Not IsNothing(SelectedRect) Then
 
@@ -259,23 +260,35 @@ ByVal iBackGroundColor As Color, _
             ' it stays on top where rectangles overlap.
             For Each vRect As TextRectangle In tRectCollection
                 If Not (vRect.Equals(SelectedRect)) Then
-                    g.FillRectangle(New SolidBrush(vRect.BackColor), vRect.Rectangle)
+                    Using vBrush As New SolidBrush(vRect.BackColor)
+                        g.FillRectangle(vBrush, vRect.Rectangle)
+                    End Using
                     TextRenderer.DrawText(g, vRect.Text, vRect.Font, vRect.Rectangle, vRect.ForeColor, vRect.FormatFlags)
-                    g.DrawRectangle(New Pen(vRect.ForeColor), vRect.Rectangle)
+                    Using vPen As New Pen(vRect.ForeColor)
+                        g.DrawRectangle(vPen, vRect.Rectangle)
+                    End Using
                 End If
             Next
 
-            g.FillRectangle(New SolidBrush(SelectedRect.HighLightBackColor), SelectedRect.Rectangle)
+            Using sBrush As New SolidBrush(SelectedRect.HighLightBackColor)
+                g.FillRectangle(sBrush, SelectedRect.Rectangle)
+            End Using
             TextRenderer.DrawText(g, SelectedRect.Text, SelectedRect.Font, SelectedRect.Rectangle, SelectedRect.HighLightForeColor, SelectedRect.FormatFlags)
-            g.DrawRectangle(New Pen(SelectedRect.HighLightBorderColor), SelectedRect.Rectangle)
+            Using sPen As New Pen(SelectedRect.HighLightBorderColor)
+                g.DrawRectangle(sPen, SelectedRect.Rectangle)
+            End Using
 
         ElseIf IsNothing(SelectedRect) Then
 
             For Each vRect As TextRectangle In tRectCollection
 
-                g.FillRectangle(New SolidBrush(vRect.BackColor), vRect.Rectangle)
+                Using vBrush As New SolidBrush(vRect.BackColor)
+                    g.FillRectangle(vBrush, vRect.Rectangle)
+                End Using
                 TextRenderer.DrawText(g, vRect.Text, vRect.Font, vRect.Rectangle, vRect.ForeColor, vRect.FormatFlags)
-                g.DrawRectangle(New Pen(vRect.ForeColor), vRect.Rectangle)
+                Using vPen As New Pen(vRect.ForeColor)
+                    g.DrawRectangle(vPen, vRect.Rectangle)
+                End Using
 
             Next
 
@@ -290,7 +303,9 @@ ByVal iBackGroundColor As Color, _
         ' SetImage.
         Dim strm As New MemoryStream(150000)
         bmp.Save(strm, Imaging.ImageFormat.Bmp)
+        Dim oldImage As Image = pb.Image
         pb.Image = Image.FromStream(strm)
+        If Not IsNothing(oldImage) Then oldImage.Dispose()
 
     End Sub
 
