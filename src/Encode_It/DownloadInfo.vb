@@ -23,6 +23,8 @@ Friend Class DownloadInfo
                 response = CType(request.GetResponse, HttpWebResponse)
                 Dim sr As New StreamReader(response.GetResponseStream, Encoding.UTF8)
                 Dim strContent As String = sr.ReadToEnd
+                sr.Close()
+                response.Close()
                 ' Takes the page text between "watch_fullscreen" and "title". The result is empty
                 ' when nothing matches.
                 Dim getToken As String = Regex.Match(strContent, "\b(?<=watch_fullscreen).*\b(?<=title)").ToString
