@@ -260,13 +260,15 @@ Public Class DvdAuthorFw
             ' The safe rectangle is read and the JPEG saved before Dispose releases the bitmap.
             MyScreen.ActiveTvSafeRectF = gBackGround.tvSafeRectF
             gBackGround.SaveToDisk()
-            gBackGround.Dispose()
 
 
         Catch ex As Exception
             ' Any failure is replaced by this generic exception, and the original is not kept as
             ' its inner exception.
             Throw New Exception("BackGround Drawing Error")
+        Finally
+            If gBackGround IsNot Nothing Then gBackGround.Dispose()
+            gBackGround = Nothing
         End Try
 
     End Sub
