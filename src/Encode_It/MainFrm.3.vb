@@ -355,12 +355,12 @@ Partial Friend Class MainFrm
                 End If
             ElseIf FileTypeOk(file, CType(validFileTypes.ToArray(GetType(String)), String())) Then
 
-                If files.Contains(".kdp") = False Then
+                If ContainsKdpFile(files) = False Then
 
                     ItemsAdder(Path.GetFileName(file), file)
 
 
-                ElseIf files.Contains(".kdp") = newItemsAdded Then
+                ElseIf ContainsKdpFile(files) = newItemsAdded Then
                     Dim TsmiDG1 As ToolStripMenuItem = CType(tsmiProjects.DropDownItems(0), ToolStripMenuItem)
                     ' The active project is captured before switching, so the file goes into the
                     ' first project and the user's project is restored afterwards.
@@ -381,6 +381,13 @@ Partial Friend Class MainFrm
 
         '############################
     End Sub
+
+    Private Function ContainsKdpFile(ByVal files As List(Of String)) As Boolean
+        For Each f As String In files
+            If f.EndsWith(".kdp") Then Return True
+        Next
+        Return False
+    End Function
 
     Private Sub lstFileNames_Setup()
         lstFileNames = New MyListView
