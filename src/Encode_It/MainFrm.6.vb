@@ -92,10 +92,14 @@ Partial Friend Class MainFrm
                     Dim dgCell_csv As DataGridViewCell = DG1.Item("CropPadSize", rowIndex)
                     ' The returned text is written back however the dialog was closed.
                     Dim inputs() As String = GetNewValue(frm, str, True)
-                    ' update Resolution cell with new values
-                    dgCellClicked.Value = String.Format("{0} x {1}", inputs(0), inputs(1))
-                    ' replace substring '-s width x height'
-                    dgCell_csv.Value = Regex.Replace(dgCell_csv.Value.ToString, "-s\s\d*x\d*\b", String.Format("-s {0}x{1}", inputs(0), inputs(1)))
+                    Select Case dgJobType
+                        Case frameJobType.A_NTSC_Wide To frameJobType.E_MPEG2
+                        Case Else
+                            ' update Resolution cell with new values
+                            dgCellClicked.Value = String.Format("{0} x {1}", inputs(0), inputs(1))
+                            ' replace substring '-s width x height'
+                            dgCell_csv.Value = Regex.Replace(dgCell_csv.Value.ToString, "-s\s\d*x\d*\b", String.Format("-s {0}x{1}", inputs(0), inputs(1)))
+                    End Select
 
                 Case "BR(v)"
                     showWindow(frm, str, cmbVideoBitrate.Items, Nothing)
@@ -110,7 +114,7 @@ Partial Friend Class MainFrm
                         Case frameJobType.E_MPEG2
                             showWindow(frm, str, cmbAspectRatio.Items, Nothing)
                         Case Else
-                            Exit Sub
+                            frm.Dispose() : Exit Sub
                     End Select
 
                 Case "FPS"
@@ -167,6 +171,8 @@ Partial Friend Class MainFrm
             End Select
 
         End With
+        frm.Controls.Remove(cmbItem1)
+        frm.Dispose()
     End Sub
 
 
@@ -375,24 +381,30 @@ Partial Friend Class MainFrm
         Dim frm As Form = CType(cmd.Parent, Form)
         Dim jt As frameJobType
 
-        ' The edit is applied to every selected row, not only the cell that was clicked.
+        ' The edit is applied to every selected row, not only the cell that was clicked; a new file
+        ' name goes to the clicked row alone.
         For Each row As DataGridViewRow In DG1.SelectedRows
             Select Case dgColName
                 Case "Filename"
                     Dim myException As New Exception("Name already exists!")
+                    If row.Index <> dgCellClicked.RowIndex Then Continue For
                     Try
                         Dim tBoxText As String = CStr(CType(frm.Controls("Textbox1"), TextBox).Text)
-                        ' The name is checked by creating and deleting a file with it in the temp
-                        ' folder; any failure shows "Enter a valid filename".
+                        ' The name is checked for invalid characters and, when no such file exists,
+                        ' by creating and deleting a file with it in the temp folder; any failure
+                        ' shows "Enter a valid filename".
                         Dim tempFile As FileInfo = New FileInfo(Path.GetTempPath & "\" & tBoxText)
                         'if no changes made, simply close form
                         If tBoxText = row.Cells(dgColName).Value Then frm.Close() : Exit Sub
 
                         If Not DG1_CellValueExists(tBoxText, dgColName, DG1.Rows, Nothing) Then
-                            'create temp file with new filname
-                            tempFile.Create().Close()
-                            'delete file...only purpose was to test file validity
-                            tempFile.Delete()
+                            If tBoxText.IndexOfAny(Path.GetInvalidFileNameChars()) > -1 Then Throw New ArgumentException(tBoxText)
+                            If Not tempFile.Exists Then
+                                'create temp file with new filname
+                                tempFile.Create().Close()
+                                'delete file...only purpose was to test file validity
+                                tempFile.Delete()
+                            End If
 
                             With row.Cells(dgColName)
                                 .Value = tBoxText
@@ -432,10 +444,9 @@ Partial Friend Class MainFrm
                             Dim tbString As String = String.Concat(tbWidth.Trim, " x ", tbHeight.Trim)
                             'update resolution & csvcmd string values for datagridview
                             row.Cells(dgColName).Value = tbString
-                            ' Replacing the whole string with itself swaps in the new size, so the
-                            ' entire CropPadSize value becomes "-s WxH". For example "720 x 576"
-                            ' is stored as "-s 720x576".
-                            row.Cells("CropPadSize").Value = "-s " & dgCellCSV.Replace(dgCellCSV, tbString.Replace(" ", ""))
+                            ' Only the "-s WxH" part of CropPadSize is replaced with the new size.
+                            ' For example "720 x 576" is stored as "-s 720x576".
+                            row.Cells("CropPadSize").Value = Regex.Replace(dgCellCSV, "-s\s\d*x\d*\b", "-s " & tbString.Replace(" ", ""))
 
                     End Select
 
