@@ -100,6 +100,7 @@ Partial Class MainFrm
         cpdlg.ShowDialog(Me)
 
         tabCtrlSettings.TabPages.Insert(1, tpaVideoB)
+        cpdlg.Dispose()
         'Restore original values
         upDnCropBtm.Value = cpVals(0)
         upDnCropTop.Value = cpVals(1)
@@ -170,9 +171,9 @@ Partial Class MainFrm
         Dim xmldoc As New XmlDocument
         xmldoc.Load(GetPresetFileNameByPreset(PresetName))
         Dim xmlnode As XmlNodeList
-        ' The name is placed in the XPath inside single quotes, so it must not contain one. If no
-        ' Preset element matches, SelectSingleNode returns Nothing and reading ChildNodes throws.
-        xmlnode = xmldoc.SelectSingleNode("//Preset[@name='" & PresetName & "']").ChildNodes
+        ' If no Preset element matches, SelectSingleNode returns Nothing and reading ChildNodes
+        ' throws.
+        xmlnode = xmldoc.SelectSingleNode("//Preset[@name=" & XPathLiteral(PresetName) & "]").ChildNodes
         For Each kidNode As XmlNode In xmlnode
             Dim seachCol As Control.ControlCollection = Nothing
             ' Only these four section names map to a control collection.
@@ -203,7 +204,7 @@ Partial Class MainFrm
                         ' A stored value missing from the list is added so it can still be
                         ' selected.
                         cb.SelectedItem = NodeValue
-                        If cb.SelectedItem Is Nothing Then
+                        If Not cb.Items.Contains(NodeValue) Then
                             cb.Items.Add(NodeValue)
                             cb.SelectedItem = NodeValue
                         End If
@@ -306,37 +307,40 @@ Partial Class MainFrm
     Private Sub WpdMscMove(ByVal SrcFileName As String, ByVal DestFileName As String)
         Dim BinaryWriter As New BinaryWriter(File.Create(DestFileName))
         Dim BinaryReader As New BinaryReader(File.OpenRead(SrcFileName))
-        Dim FileLen As Long = BinaryReader.BaseStream.Length
-        Dim sw As Stopwatch = System.Diagnostics.Stopwatch.StartNew()
-        Me.Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), New Object() {SrcFileName, False, -1})
+        Try
+            Dim FileLen As Long = BinaryReader.BaseStream.Length
+            Dim sw As Stopwatch = System.Diagnostics.Stopwatch.StartNew()
+            Me.Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), New Object() {SrcFileName, False, -1})
 
-        Dim BytesWritten As Long
-        Do
-            'Break from loop if user cancels
-            If processStoppedByUser Then
-                sw.Stop()
-                BinaryReader.Close()
-                BinaryWriter.Close()
-                File.Delete(DestFileName)
-                Throw New ProcessStoppedByUserException("Transfer canceled by user!")
-            Else
-                BinaryWriter.Write(BinaryReader.ReadBytes(800000))
-            End If
+            Dim BytesWritten As Long
+            Do
+                'Break from loop if user cancels
+                If processStoppedByUser Then
+                    sw.Stop()
+                    BinaryReader.Close()
+                    BinaryWriter.Close()
+                    File.Delete(DestFileName)
+                    Throw New ProcessStoppedByUserException("Transfer canceled by user!")
+                Else
+                    BinaryWriter.Write(BinaryReader.ReadBytes(800000))
+                End If
 
-            ' The writer's stream length is the running total written so far.
-            BytesWritten = BinaryWriter.BaseStream.Length
-            ' Bytes per millisecond, shown as KB/s with a KB taken as 1000 bytes. Example:
-            ' 8,000,000 bytes in 2000 ms gives 4000. A first chunk finishing in 0 ms gives an
-            ' infinite rate.
-            Dim writeRate As Single = BytesWritten / sw.ElapsedMilliseconds
-            ' Example: 400,000 of 1,600,000 bytes gives 25.
-            Dim PctWritten As Integer = CInt(BytesWritten / FileLen * 100)
-            Me.Invoke(New MscCopyUpdate_Invoker(AddressOf MscCopyUpdate), New Object() {PctWritten, BytesWritten, writeRate, sw.Elapsed.TotalSeconds, FileLen})
-        Loop Until BytesWritten >= FileLen
-        Me.Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), New Object() {SrcFileName, True, -1})
-        sw.Stop()
-        BinaryReader.Close()
-        BinaryWriter.Close()
+                ' The writer's stream length is the running total written so far.
+                BytesWritten = BinaryWriter.BaseStream.Length
+                ' Bytes per millisecond, shown as KB/s with a KB taken as 1000 bytes. Example:
+                ' 8,000,000 bytes in 2000 ms gives 4000. A first chunk finishing in 0 ms gives an
+                ' infinite rate.
+                Dim writeRate As Single = BytesWritten / sw.ElapsedMilliseconds
+                ' Example: 400,000 of 1,600,000 bytes gives 25.
+                Dim PctWritten As Integer = If(FileLen > 0, CInt(BytesWritten / FileLen * 100), 100)
+                Me.Invoke(New MscCopyUpdate_Invoker(AddressOf MscCopyUpdate), New Object() {PctWritten, BytesWritten, writeRate, sw.Elapsed.TotalSeconds, FileLen})
+            Loop Until BytesWritten >= FileLen
+            Me.Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), New Object() {SrcFileName, True, -1})
+            sw.Stop()
+        Finally
+            BinaryReader.Close()
+            BinaryWriter.Close()
+        End Try
 
     End Sub
 
@@ -351,6 +355,7 @@ Partial Class MainFrm
 
     Private Sub WpdMtpMove(ByVal filename As String, ByVal DeviceID As Integer, ByVal DestDir As String)
         Dim WpdCopy As New Process()
+        Dim toolOutput As String = ""
         Try
             With WpdCopy.StartInfo
                 .WindowStyle = ProcessWindowStyle.Hidden
@@ -370,12 +375,14 @@ Partial Class MainFrm
             ' A real PID makes wpdCopyWait start the tracer and the one-second progress timer.
             Me.Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), New Object() {filename, False, WpdCopy.Id})
             ' Blocks the calling thread until the tool exits. UI updates go through Invoke.
+            toolOutput = WpdCopy.StandardOutput.ReadToEnd()
             WpdCopy.WaitForExit()
 
             Me.Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), New Object() {"", True, 0})
             processesRunning.Remove(WpdCopy.Id)
         Catch ex As Exception
-            ErrorLogger(ex, WpdCopy.StandardOutput.ReadToEnd)
+            ErrorLogger(ex, toolOutput)
+            Me.Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), New Object() {"", True, 0})
         End Try
     End Sub
 
