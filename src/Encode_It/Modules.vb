@@ -71,10 +71,10 @@ Module Modules
     Friend Function SecsToSpanStr(ByVal SecondsIn As Double) As String
 
         If SecondsIn <= 0 Then Return "-"
-        ' Whole seconds are rounded, and the first digit of the milliseconds is appended. For
+        ' Whole seconds are truncated, and the first digit of the milliseconds is appended. For
         ' example, 3725.46 gives "01:02:05" and "460", producing "01:02:05.4". Zero or negative
         ' input gives "-".
-        Dim sHMS As String = System.TimeSpan.FromSeconds(Math.Round(SecondsIn, 0)).ToString() 'Hrs, Min, Sec
+        Dim sHMS As String = System.TimeSpan.FromSeconds(Math.Floor(SecondsIn)).ToString() 'Hrs, Min, Sec
         Dim tM As String = System.TimeSpan.FromSeconds(SecondsIn).Milliseconds.ToString         'Milliseconds
         Return sHMS & "." & Left(tM, 1)
     End Function
@@ -192,7 +192,7 @@ Module Modules
     Friend Function AspectRatioStrToDbl(ByVal AspectRatioAsString As String) As Double
         ' "16:9" and "16/9" both give 1.777... Both operands are Double, so a zero denominator
         ' gives Infinity or NaN rather than an error.
-        If Regex.IsMatch(AspectRatioAsString, "^\d*[:/]\d*$") Then
+        If Regex.IsMatch(AspectRatioAsString, "^\d+[:/]\d+$") Then
             Dim numerator As Double = CDbl(Regex.Match(AspectRatioAsString, "^\d*(?=[:/]\d*$)").Value)
             Dim denominator As Double = CDbl(Regex.Match(AspectRatioAsString, "(?<=^\d*[:/])\d*$").Value)
             Return CDbl(numerator / denominator)
@@ -698,7 +698,7 @@ Module Modules
     Friend Function ReadFile(ByVal filename As String) As String
         Try
             ' Any error returns "", the same as an empty file.
-            Dim retStr As String = IO.File.OpenText(filename).ReadToEnd()
+            Dim retStr As String = IO.File.ReadAllText(filename)
             Return retStr.Trim
         Catch ex As Exception
             ErrorLogger(ex, "")
@@ -860,9 +860,10 @@ Module Modules
         Dim g As Graphics = e.Graphics
         ' TopAndBottom must hold two colors: index 0 is the start and index 1 is the end of the
         ' gradient.
-        Dim br As LinearGradientBrush = New LinearGradientBrush(New Rectangle(New Point(0, 0), frm.Size), TopAndBottom(0), TopAndBottom(1), Mode)
+        Using br As LinearGradientBrush = New LinearGradientBrush(New Rectangle(New Point(0, 0), frm.Size), TopAndBottom(0), TopAndBottom(1), Mode)
 
-        g.FillRectangle(br, frm.ClientRectangle)
+            g.FillRectangle(br, frm.ClientRectangle)
+        End Using
     End Sub
 
     Friend Function SavedHiddenColsLst(Optional ByVal GetFromMemory As Boolean = False) As List(Of String)
@@ -1249,6 +1250,12 @@ Module Modules
         Return PresetNameList
     End Function
 
+    Friend Function XPathLiteral(ByVal value As String) As String
+        If Not value.Contains("'") Then Return "'" & value & "'"
+        If Not value.Contains("""") Then Return """" & value & """"
+        Return "concat('" & value.Replace("'", "', ""'"", '") & "')"
+    End Function
+
     Public Function PresetDeleter(ByVal PresetName As String) As String
         Dim xmlDoc As New XmlDocument
         Dim userFileName As String = MyConst.GetPresetFileName(MyConst.PresetTypes.xmlUserPresets)
@@ -1261,7 +1268,7 @@ Module Modules
         Dim docParent As XmlNode = xmlDoc.SelectSingleNode("//Presets") 'The Preset Parent Node.
         ' The preset must exist in the user file. Otherwise docChild is Nothing and RemoveChild
         ' fails.
-        Dim docChild As XmlElement = DirectCast(xmlDoc.SelectSingleNode("//Preset[@name='" & PresetName & "']"), _
+        Dim docChild As XmlElement = DirectCast(xmlDoc.SelectSingleNode("//Preset[@name=" & XPathLiteral(PresetName) & "]"), _
                                                 XmlElement) 'The Preset to be removed.
         rtnDocNode = docParent.RemoveChild(docChild)
         xmlDoc.Save(userFileName) 'Re-save the document
@@ -1283,7 +1290,7 @@ Module Modules
         xmlsw.Dispose()
 
         Dim docParent As XmlNode = xmlDoc.SelectSingleNode("//Presets")
-        Dim docChild As XmlNode = xmlDoc.SelectSingleNode("//Preset[@name='" & PresetName & "']")
+        Dim docChild As XmlNode = xmlDoc.SelectSingleNode("//Preset[@name=" & XPathLiteral(PresetName) & "]")
         docParent.ReplaceChild(newPresetNode, docChild)
         xmlDoc.Save(userFileName)
 
