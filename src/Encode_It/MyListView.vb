@@ -22,7 +22,7 @@ Public Class MyListView
     Protected Overrides Sub OnResize(ByVal e As EventArgs)
         MyBase.OnResize(e)
         If Me.Columns.Count > 0 Then
-            Me.Columns(0).Width = Me.Width
+            Me.Columns(0).Width = Me.ClientSize.Width
         End If
     End Sub
 
