@@ -30,6 +30,7 @@ Public Class pView
     Private logPath As String = "", logDest As String = "", rtText As String = ""
     Private logFSW As New IO.FileSystemWatcher
     Dim comskipReader As IO.StreamReader
+    Private ReadOnly logLock As New Object
     Dim proCess As New System.Diagnostics.Process
     Dim mFrm As Form, pFrm As Form = New ProcessViewer, RichTextBox1 As TextBox
     Private WithEvents btn1 As Button
@@ -76,6 +77,8 @@ Public Class pView
 
                 AddHandler logFSW.Changed, AddressOf logFSW_Changed
                 logFSW.EnableRaisingEvents = True
+                AddHandler proCess.Exited, AddressOf comskip_Exited
+                proCess.EnableRaisingEvents = True
 
             End If
 
@@ -106,27 +109,50 @@ Public Class pView
         End Try
     End Sub
 
-    Private Sub logFSW_Changed(ByVal sender As System.Object, ByVal e As System.IO.FileSystemEventArgs)
-        If IsNothing(comskipReader) Then
-            ' The first change only opens the reader at the start of the log. The next change
-            ' reads everything written so far, including text from before it was opened. ReadWrite
-            ' sharing lets comskip keep writing.
-            comskipReader = New IO.StreamReader(New FileInfo(logPath).Open(FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-        Else
-
-            rtText = comskipReader.ReadToEnd()
-            If IsNothing(mFrm) = False Then RichTextBox1.Invoke(New MoInfo_Change_Invoker(AddressOf MoInfo_Change), New Object() {rtText})
-
-            ' This marker ends the follow. The reader must be closed before the move, because it
-            ' still holds the log open.
-            If rtText.Contains("Time at end of run:") Then
+    Private Sub comskip_Exited(ByVal sender As Object, ByVal e As System.EventArgs)
+        SyncLock logLock
+            If logFSW.EnableRaisingEvents = False Then Exit Sub
+            If IsNothing(comskipReader) AndAlso File.Exists(logPath) Then logFSW_Changed(Nothing, Nothing)
+            If IsNothing(comskipReader) = False Then logFSW_Changed(Nothing, Nothing)
+            If logFSW.EnableRaisingEvents Then
                 RemoveHandler logFSW.Changed, AddressOf logFSW_Changed
                 logFSW.EnableRaisingEvents = False
-                comskipReader.Close()
-                comskipReader.Dispose()
-                File.Move(logPath, logDest)
+                If IsNothing(comskipReader) = False Then comskipReader.Dispose()
             End If
-        End If
+        End SyncLock
+    End Sub
+
+    Private Sub logFSW_Changed(ByVal sender As System.Object, ByVal e As System.IO.FileSystemEventArgs)
+        SyncLock logLock
+            If logFSW.EnableRaisingEvents = False Then Exit Sub
+            If IsNothing(comskipReader) Then
+                ' The first change only opens the reader at the start of the log. The next change
+                ' reads everything written so far, including text from before it was opened. ReadWrite
+                ' sharing lets comskip keep writing.
+                comskipReader = New IO.StreamReader(New FileInfo(logPath).Open(FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            Else
+
+                Dim newText As String = comskipReader.ReadToEnd()
+                rtText &= newText
+                If IsNothing(mFrm) = False Then RichTextBox1.Invoke(New MoInfo_Change_Invoker(AddressOf MoInfo_Change), New Object() {newText})
+
+                ' This marker ends the follow. The reader must be closed before the move, because it
+                ' still holds the log open.
+                If rtText.Contains("Time at end of run:") Then
+                    RemoveHandler logFSW.Changed, AddressOf logFSW_Changed
+                    logFSW.EnableRaisingEvents = False
+                    comskipReader.Close()
+                    comskipReader.Dispose()
+                    Try
+                        File.Move(logPath, logDest)
+                    Catch ex As IOException When File.Exists(logPath) AndAlso File.Exists(logDest)
+                        ' A log that an earlier run left at the destination is replaced.
+                        File.Delete(logDest)
+                        File.Move(logPath, logDest)
+                    End Try
+                End If
+            End If
+        End SyncLock
     End Sub
 
     Private Delegate Sub ShowFrm_Invoker(ByVal name As String)
