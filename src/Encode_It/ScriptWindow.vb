@@ -80,17 +80,18 @@ Public Class ScriptWindow
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClear.Click
         With My.Computer.FileSystem
-            ' Deletes every top-level subfolder and file permanently, without the recycle bin. The
-            ' first exception stops the loop and leaves the rest in place.
-            If Directory.Exists(txtTempPath.Text) Then
+            ' Deletes every top-level subfolder and file of the program's temporary folder
+            ' (tmpDirName) under the typed path, permanently, without the recycle bin. The first
+            ' exception stops the loop and leaves the rest in place.
+            If Directory.Exists(txtTempPath.Text) AndAlso Directory.Exists(rtnAppTmpDir(txtTempPath.Text)) Then
                 Dim dirFilter() As String = {"*.*"}
 
                 Try
-                    For Each foundDir As String In .GetDirectories(txtTempPath.Text, FileIO.SearchOption.SearchTopLevelOnly, dirFilter)
+                    For Each foundDir As String In .GetDirectories(rtnAppTmpDir(txtTempPath.Text), FileIO.SearchOption.SearchTopLevelOnly, dirFilter)
                         .DeleteDirectory(foundDir, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently, FileIO.UICancelOption.DoNothing)
                     Next
 
-                    For Each foundFile As String In .GetFiles(txtTempPath.Text, FileIO.SearchOption.SearchTopLevelOnly, dirFilter)
+                    For Each foundFile As String In .GetFiles(rtnAppTmpDir(txtTempPath.Text), FileIO.SearchOption.SearchTopLevelOnly, dirFilter)
                         .DeleteFile(foundFile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently, FileIO.UICancelOption.DoNothing)
                     Next
                 Catch ex As Exception
@@ -108,20 +109,21 @@ Public Class ScriptWindow
         ' the previous text.
         rbUserDefinedTemp.Checked = True
         Try
-            Dim fBrowse As New FolderBrowserDialog
-            With fBrowse
-                .Description = "Browse and select desired temporary directory."
-                .ShowDialog()
-            End With
-            ' An empty selection leaves the text box unchanged.
-            If fBrowse.SelectedPath.Trim = "" Or IsNothing(fBrowse.SelectedPath) Then
-                Exit Sub
-            End If
-            txtTempPath.Text = rtnAppTmpDir(fBrowse.SelectedPath)
-            With txtTempPath
-                .Focus()
-                .Select(0, 0)
-            End With
+            Using fBrowse As New FolderBrowserDialog
+                With fBrowse
+                    .Description = "Browse and select desired temporary directory."
+                    .ShowDialog()
+                End With
+                ' An empty selection leaves the text box unchanged.
+                If fBrowse.SelectedPath.Trim = "" Or IsNothing(fBrowse.SelectedPath) Then
+                    Exit Sub
+                End If
+                txtTempPath.Text = rtnAppTmpDir(fBrowse.SelectedPath)
+                With txtTempPath
+                    .Focus()
+                    .Select(0, 0)
+                End With
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
