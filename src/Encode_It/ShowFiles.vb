@@ -10,8 +10,8 @@ Module ShowFiles
         Dim tmpComplete As String = String.Empty
         Try
             For Each myType As String In RequiredFiles
-                ' Only files that exist are listed, so a missing required file never appears in
-                ' the report.
+                ' Only files that exist are listed here; missing required files are added after
+                ' the listing.
                 For Each fInfo As System.IO.FileInfo In EngineDirectory.GetFiles(myType)
                     Dim fName As String = fInfo.Name
                     Dim fVersion As String = fileVer(fInfo.FullName)
@@ -21,6 +21,12 @@ Module ShowFiles
                     Dim Found As String = fInfo.Exists
                     tmpComplete &= String.Format("{0}{5}{1}{5}Required={2}{5}Found={3}{4}{4}", fName, fVersion, IsRequired, Found, ControlChars.CrLf, ", ")
                 Next
+            Next
+            For Each needed As String In FilesNeeded
+                Dim neededPath As String = System.IO.Path.Combine(EngineDirectory.FullName, needed)
+                If Not System.IO.File.Exists(neededPath) Then
+                    tmpComplete &= String.Format("{0}{5}{1}{5}Required={2}{5}Found={3}{4}{4}", needed, fileVer(neededPath), "True", "False", ControlChars.CrLf, ", ")
+                End If
             Next
             Return tmpComplete
         Catch ex As System.IO.DirectoryNotFoundException
