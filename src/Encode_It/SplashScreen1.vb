@@ -25,14 +25,19 @@ Public NotInheritable Class SplashScreen1
         Me.lblLoadGui.Text = "Loading " & My.Application.Info.ProductName & " GUI..." & vbNewLine & tick & " ms"
         tick = tick + 1
     End Sub
+    Private Sub SplashScreen1_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Disposed
+        Me.frmTimer.Stop()
+        Me.frmTimer.Dispose()
+    End Sub
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         Try
             MyBase.OnPaint(e)
             With e.Graphics
                 ' Horizontal gradient from white at the left edge to light blue at the form's
                 ' width.
-                Dim lg As New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(Me.Width, 0), Color.White, Color.LightBlue)
-                .FillRectangle(lg, Me.ClientRectangle)
+                Using lg As New System.Drawing.Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(Me.Width, 0), Color.White, Color.LightBlue)
+                    .FillRectangle(lg, Me.ClientRectangle)
+                End Using
             End With
         Catch ex As Exception
             MsgBox(ex.Message)
