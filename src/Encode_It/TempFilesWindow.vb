@@ -95,15 +95,16 @@ Public Class TempFilesWindow
         rbUserDefinedTemp.Checked = True
         Try
 
-            Dim fdlg As New FolderBrowserDialog
-            fdlg.Description = "Browse and select desired temporary directory."
-            fdlg.ShowDialog()
-            If fdlg.SelectedPath.Trim() = "" Or IsNothing(fdlg.SelectedPath) Then
-                Exit Sub
-            End If
-            txtTempPath.Text = rtnAppTmpDir(fdlg.SelectedPath)
-            txtTempPath.Focus()
-            txtTempPath.Select(0, 0)
+            Using fdlg As New FolderBrowserDialog
+                fdlg.Description = "Browse and select desired temporary directory."
+                fdlg.ShowDialog()
+                If fdlg.SelectedPath.Trim() = "" Or IsNothing(fdlg.SelectedPath) Then
+                    Exit Sub
+                End If
+                txtTempPath.Text = rtnAppTmpDir(fdlg.SelectedPath)
+                txtTempPath.Focus()
+                txtTempPath.Select(0, 0)
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -143,7 +144,7 @@ Public Class TempFilesWindow
 
             End If
             If sender.Equals(btnClear) Then
-                ClearDirectory(tempDir)
+                ClearDirectory(rtnAppTmpDir(tempDir))
             End If
         ElseIf tempDir = "" Then
             Dim msg As String = String.Format("Enter valid directory path!", tempDir)
