@@ -181,8 +181,9 @@ Public Class BillBoard
         ' Draw the label painting the alpha channel 
         ' according to the pAlphaValue variable.
 
-        Dim myBrush As New SolidBrush(Color.FromArgb(pAlphaValue * 255 / 100, BackColor))
-        e.Graphics.FillRectangle(myBrush, e.ClipRectangle)
+        Using myBrush As New SolidBrush(Color.FromArgb(pAlphaValue * 255 / 100, BackColor))
+            e.Graphics.FillRectangle(myBrush, e.ClipRectangle)
+        End Using
 
     End Sub
 
