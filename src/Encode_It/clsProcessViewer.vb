@@ -160,12 +160,21 @@ Public Class clsProcessViewer
         proCess.EnableRaisingEvents = False
         logFSW.EnableRaisingEvents = False
         ' The reader must be closed before the move, because it keeps the log file open.
-        comskipReader.Close()
-        comskipReader.Dispose()
+        If Not IsNothing(comskipReader) Then
+            comskipReader.Close()
+            comskipReader.Dispose()
+        End If
         logFSW.Dispose()
-        ' The log moves only when the two paths differ; File.Move fails if the destination already
-        ' exists.
-        If logOriginalPath <> logDestPath Then File.Move(logOriginalPath, logDestPath)
+        ' The log moves only when the two paths differ. A log that an earlier run left at the
+        ' destination makes File.Move fail, and is then replaced.
+        If logOriginalPath <> logDestPath Then
+            Try
+                File.Move(logOriginalPath, logDestPath)
+            Catch ex As IOException When File.Exists(logOriginalPath) AndAlso File.Exists(logDestPath)
+                File.Delete(logDestPath)
+                File.Move(logOriginalPath, logDestPath)
+            End Try
+        End If
     End Sub
 
     Private Delegate Sub MoInfo_Change_Invoker(ByVal str As String)
