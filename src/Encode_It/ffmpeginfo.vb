@@ -47,7 +47,10 @@ Class ffmpegInfo
             .RedirectStandardOutput = True
             .CreateNoWindow = True
         End With
-        Dim Response As String = Process.Start(psi).StandardError.ReadToEnd()
+        Dim proc As Process = Process.Start(psi)
+        Dim Response As String = proc.StandardError.ReadToEnd()
+        proc.WaitForExit()
+        proc.Dispose()
         ' This keeps the text from "Input #0" up to the last "Must". With no match, Response
         ' becomes empty and so does every field below.
         Response = Regex.Match(Response, "\bInput\b\s\#0.*(?=Must)", RegexOptions.IgnoreCase Or RegexOptions.Singleline).Value.Trim
@@ -81,7 +84,7 @@ SomeError:
                 Resume Next
             End If
         End If
-        If TypeOf Err.GetException Is AccessViolationException Then MsgBox("Error Starting ffmpegInfo " & Err.Description, MsgBoxStyle.Critical, "Error")
+        If TypeOf Err.GetException Is AccessViolationException OrElse TypeOf Err.GetException Is System.ComponentModel.Win32Exception Then MsgBox("Error Starting ffmpegInfo " & Err.Description, MsgBoxStyle.Critical, "Error")
     End Sub
 
     ''' <summary>
