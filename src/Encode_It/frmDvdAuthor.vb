@@ -497,7 +497,7 @@ Partial Public Class frmDvdAuthor
         If e.Action = TabControlAction.Deselecting Then
             tcBgSetup.Tag = e.TabPage.Controls
         ElseIf e.Action = TabControlAction.Selecting Then
-            For Each ctrl As Control In CType(tcBgSetup.Tag, IEnumerable)
+            For Each ctrl As Control In New System.Collections.ArrayList(CType(tcBgSetup.Tag, System.Collections.ICollection))
                 e.TabPage.Controls.Add(ctrl)
             Next
             RaiseEvent TextRectangleNotClicked()
@@ -625,16 +625,18 @@ EndOption:
             Me.Close()
         ElseIf TmpButton.Equals(btnDefaults) Then
             Dim TabID As Byte
+            Dim FirstID As Byte = 0
             If chkApplyAll.Checked Then
                 TabID = CByte(tcBgSetup.TabPages.Count - 1)
             Else
                 TabID = CByte(tcBgSetup.SelectedTab.Tag)
+                FirstID = TabID
             End If
-            ' The loop always starts at 0. Without Apply to All, it resets every tab from 0 up to
-            ' the selected tab's Tag, not only the selected tab.
-            For CurScreen As Integer = 0 To TabID
+            ' With Apply to All the loop resets every tab from 0. Without it, only the selected
+            ' tab is reset.
+            For CurScreen As Integer = FirstID To TabID
                 Dim TestTheme As New My.MySettings
-                RectSettings(CurScreen) = TestTheme.Item("TabSettings" & CurScreen)
+                RectSettings(CurScreen) = CStr(TestTheme.Properties("TabSettings" & CurScreen).DefaultValue)
                 CustomTextHolder(CurScreen) = getInfo(RectSettings(CurScreen), "ExtraInfoText:=", "±")
                 ' An empty ExtraInfoText falls back to the product name.
                 If CustomTextHolder(CurScreen) = "" Then CustomTextHolder(CurScreen) = My.Application.Info.ProductName
