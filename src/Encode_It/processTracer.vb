@@ -1,5 +1,6 @@
 Imports System.Management
 Imports System.Diagnostics
+Imports System.Threading
 
 Namespace Encode_It
 ''' <summary>
@@ -16,7 +17,7 @@ Friend Class processTracer
 
     Public ReadOnly Property BytesRead() As Long
         Get
-            Return iBytesRead
+            Return Interlocked.Read(iBytesRead)
         End Get
     End Property
 
@@ -61,7 +62,7 @@ Friend Class processTracer
                     Dim moveTo As ManagementBaseObject = MyPropertyData.Value
                     ' ReadTransferCount is the total the process has read across all its I/O, not
                     ' only from the source file.
-                    iBytesRead = CType(moveTo.Item("ReadTransferCount"), Long) - 86262
+                    Interlocked.Exchange(iBytesRead, CType(moveTo.Item("ReadTransferCount"), Long) - 86262)
                 End If
             Next
         Catch ex As InvalidCastException
@@ -74,9 +75,9 @@ Friend Class processTracer
 
     Public ReadOnly Property PctRead() As Integer
         Get
-            ' Example: 50,000,000 read of 200,000,000 gives 25. fileSize must be nonzero, or the
-            ' conversion to Integer fails.
-            Return (iBytesRead / ifileSize) * 100
+            ' Example: 50,000,000 read of 200,000,000 gives 25. A fileSize of zero gives 0.
+            If ifileSize = 0 Then Return 0
+            Return (Interlocked.Read(iBytesRead) / ifileSize) * 100
         End Get
     End Property
     Public ReadOnly Property ElapsedSeconds() As Long
@@ -93,7 +94,7 @@ Friend Class processTracer
         Get
             ' Gives bytes per millisecond, e.g. 30,000,000 bytes in 10,000 ms gives 3000. Reading
             ' this before a millisecond has passed divides by zero.
-            Return iBytesRead / sw.ElapsedMilliseconds
+            Return Interlocked.Read(iBytesRead) / sw.ElapsedMilliseconds
         End Get
     End Property
 
