@@ -88,21 +88,22 @@ Public Module wpdDevices
     End Sub
 
     Public Function makeWpdDir(ByVal devId As Integer, ByVal dirName As String) As String
-        ' Sends the path as device then folder, e.g. "md 2\Videos".
-        wpdRequest(String.Format("md {0}\{1}", devId, dirName))
+        ' Sends the path as device then folder, e.g. md "2\Videos".
+        wpdRequest(String.Format("md ""{0}\{1}""", devId, dirName))
         Return dirName
     End Function
 
     Public Sub FillMscSearchPath(ByVal txtMscPath As TextBox)
-        Dim fld As New FolderBrowserDialog
-        With fld
-            .Description = "Browse to desired ouput directory."
-            .RootFolder = Environment.SpecialFolder.MyComputer
-            .ShowDialog()
-            If .SelectedPath <> "" Then
-                txtMscPath.Text = .SelectedPath
-            End If
-        End With
+        Using fld As New FolderBrowserDialog
+            With fld
+                .Description = "Browse to desired ouput directory."
+                .RootFolder = Environment.SpecialFolder.MyComputer
+                .ShowDialog()
+                If .SelectedPath <> "" Then
+                    txtMscPath.Text = .SelectedPath
+                End If
+            End With
+        End Using
     End Sub
     Private ReadOnly Property DeviceFound(ByVal cmbDeviceList As ComboBox) As Boolean
         Get
@@ -133,7 +134,7 @@ Public Module wpdDevices
                     .WindowStyle = ProcessWindowStyle.Hidden
                     .UseShellExecute = False
                     .CreateNoWindow = True
-                    .FileName = "Engines\WMDMCMD.exe"
+                    .FileName = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Engines\WMDMCMD.exe")
                     .RedirectStandardOutput = True
                     .RedirectStandardError = True
                     AddHandler thisProcess.Exited, AddressOf ProcessCleanup
@@ -147,7 +148,8 @@ Public Module wpdDevices
                 .WaitForExit()
                 .EnableRaisingEvents = True
             Catch ex As Exception
-                ErrorLogger(ex, .StandardOutput.ReadToEnd())
+                ErrorLogger(ex, ListToString(wpdDataList))
+                ProcessCleanup(thisProcess, EventArgs.Empty)
             End Try
 
         End With
