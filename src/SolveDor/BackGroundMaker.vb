@@ -193,25 +193,38 @@ Class BackGroundMaker
 
         HildFrColor.DashStyle = Drawing2D.DashStyle.Dash
         Me.g.DrawRectangle(HildFrColor, drawnRectS)
+        HildFrColor.Dispose()
 
         If Not IsNothing(SelectedRect) Then '___Draw All but SelectedRect
             For Each tr As TextRectangle In Me.tRectCollection
                 If Not tr.Equals(SelectedRect) Then
-                    Me.g.FillRectangle(New System.Drawing.SolidBrush(tr.BackColor), tr.Rectangle)
+                    Using trBrush As New System.Drawing.SolidBrush(tr.BackColor)
+                        Me.g.FillRectangle(trBrush, tr.Rectangle)
+                    End Using
                     TextRenderer.DrawText(Me.g, tr.Text, tr.Font, tr.Rectangle, tr.ForeColor, tr.FormatFlags)
-                    Me.g.DrawRectangle(New Pen(tr.ForeColor), tr.Rectangle)
+                    Using trPen As New Pen(tr.ForeColor)
+                        Me.g.DrawRectangle(trPen, tr.Rectangle)
+                    End Using
                 End If
             Next
             '___Draw Selected Rectangle
-            g.FillRectangle(New System.Drawing.SolidBrush(SelectedRect.HighLightBackColor), SelectedRect.Rectangle)
+            Using selBrush As New System.Drawing.SolidBrush(SelectedRect.HighLightBackColor)
+                g.FillRectangle(selBrush, SelectedRect.Rectangle)
+            End Using
             TextRenderer.DrawText(g, SelectedRect.Text, SelectedRect.Font, SelectedRect.Rectangle, SelectedRect.HighLightForeColor, SelectedRect.FormatFlags)
-            g.DrawRectangle(New Pen(SelectedRect.HighLightBorderColor), SelectedRect.Rectangle)
+            Using selPen As New Pen(SelectedRect.HighLightBorderColor)
+                g.DrawRectangle(selPen, SelectedRect.Rectangle)
+            End Using
         ElseIf IsNothing(SelectedRect) Then '___no selected Rectangle. Just draw them all
             For Each tr As TextRectangle In Me.tRectCollection
                 '___Draw All
-                Me.g.FillRectangle(New System.Drawing.SolidBrush(tr.BackColor), tr.Rectangle)
+                Using trBrush As New System.Drawing.SolidBrush(tr.BackColor)
+                    Me.g.FillRectangle(trBrush, tr.Rectangle)
+                End Using
                 TextRenderer.DrawText(Me.g, tr.Text, tr.Font, tr.Rectangle, tr.ForeColor, tr.FormatFlags)
-                Me.g.DrawRectangle(New Pen(tr.ForeColor), tr.Rectangle)
+                Using trPen As New Pen(tr.ForeColor)
+                    Me.g.DrawRectangle(trPen, tr.Rectangle)
+                End Using
             Next
         End If
 
@@ -220,9 +233,16 @@ Class BackGroundMaker
     Public Sub SetImage(ByVal pb As PictureBox)
         ' The bitmap is copied through a stream, so the PictureBox does not show later drawing
         ' until SetImage is called again. The capacity is only an initial size.
+        Dim oldImage As Image = pb.Image
         Dim ms As New System.IO.MemoryStream(150000)
         Me.bmp.Save(ms, Imaging.ImageFormat.Bmp)
         pb.Image = Image.FromStream(ms)
+        pb.Image.Tag = ms
+        If Not IsNothing(oldImage) AndAlso TypeOf oldImage.Tag Is System.IO.MemoryStream Then
+            Dim oldStream As System.IO.MemoryStream = CType(oldImage.Tag, System.IO.MemoryStream)
+            oldImage.Dispose()
+            oldStream.Dispose()
+        End If
     End Sub
     Public Sub SaveToDisk()
         params = New EncoderParameters(1)
