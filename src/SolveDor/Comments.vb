@@ -39,6 +39,11 @@ Public Module ShowFiles
                     spaces &= String.Format("{0}{4}{1}{4}{2}{4}{5}{3}", dN, fN, f.FullName, vbCrLf, vbTab, fileVer(f.FullName))
                 Next
             Next
+            ' A required file that is missing is listed too, as not found.
+            For Each needed As String In FilesNeeded
+                Dim neededPath As String = IO.Path.Combine(EngineDir.FullName, needed)
+                If Not IO.File.Exists(neededPath) Then spaces &= String.Format("{0}{4}{1}{4}{2}{4}{5}{3}", needed, False.ToString, neededPath, vbCrLf, vbTab, fileVer(neededPath))
+            Next
             Return spaces
         Catch ex As IO.DirectoryNotFoundException
             Return String.Format("One or more of the required files were not found " & _
@@ -106,7 +111,9 @@ Partial Public Class frmComments
     End Sub
 
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
-        e.Graphics.FillRectangle(New Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(Me.Width, 0), System.Drawing.SystemColors.ControlLight, System.Drawing.SystemColors.Control), Me.ClientRectangle)
+        Using br As New Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(Me.Width, 0), System.Drawing.SystemColors.ControlLight, System.Drawing.SystemColors.Control)
+            e.Graphics.FillRectangle(br, Me.ClientRectangle)
+        End Using
     End Sub
 
     Private Sub txtEmail_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtEmail.Validating
@@ -216,6 +223,10 @@ Partial Public Class frmComments
             dw.SaveTo(New ftpServer("ftp://ftp.example/private_html", "Data.xml", "<FTP_USER>", "<FTP_PASSWORD>"), "APPE")
             Return True
         Catch ex As System.Net.WebException
+            Try
+                Me.Invoke(New iMsgBox_Invoker(AddressOf iMsgBox), ex.Message)
+            Catch ex2 As Exception
+            End Try
         Catch ex As InvalidOperationException
             Try
                 ' Marshals the message box to the UI thread. Any failure of Invoke itself is
