@@ -15,6 +15,14 @@ Public Class KissData
     Protected Shared xDoc As XmlDocument
     Protected Shared SettingsNode As XmlElement
     Protected Shared UsersNode As XmlElement
+    Private Shared LoadFailed As Boolean
+
+    Private Shared Function XPathLiteral(ByVal value As String) As String
+        If value Is Nothing Then value = ""
+        If Not value.Contains("'") Then Return "'" & value & "'"
+        If Not value.Contains("""") Then Return """" & value & """"
+        Return "concat('" & value.Replace("'", "',""'"",'") & "')"
+    End Function
 
     Private Const cAppDataNode As String = "//AppData"
     Private Const cSettingsNode As String = "//AppData/Settings"
@@ -78,6 +86,7 @@ Public Class KissData
         ' The document is loaded once per process. Later constructors keep the in-memory edits
         ' instead of rereading the file.
         If xDoc Is Nothing Then
+            LoadFailed = False
             Try
                 If IO.File.Exists(CurDir("pData.dto")) Then
                     xDoc = GetXmlFromDisk()
@@ -87,14 +96,15 @@ Public Class KissData
             Catch ex As Exception
                 ErrorLogger(ex)
                 ' Any read, decrypt or parse failure is logged, and the store starts empty in
-                ' memory.
+                ' memory. A file that could not be read is not overwritten by the empty store.
+                LoadFailed = TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException
                 xDoc = CreateXml()
             End Try
         End If
     End Sub
 
     Protected Shared Sub SaveToDisk(Optional ByVal SaveToDir As String = "")
-        If Not xDoc Is Nothing Then
+        If Not xDoc Is Nothing AndAlso Not LoadFailed Then
             Try
                 'Move write path to the App Dir.
                 If SaveToDir = "" Then
@@ -103,10 +113,10 @@ Public Class KissData
                     WriteFile(Path.Combine(SaveToDir, "pData.dto"), EnCryptStr(xDoc.InnerXml))
                 End If
             Catch prot As UnauthorizedAccessException
-                Dim dataFile As FileInfo = New FileInfo(CurDir("pData.dto"))
+                Dim dataFile As FileInfo = New FileInfo(If(SaveToDir = "", CurDir("pData.dto"), Path.Combine(SaveToDir, "pData.dto")))
                 Dim attPMode As FileAttributes = dataFile.Attributes
                 dataFile.Attributes = FileAttributes.Normal
-                WriteToAppDir(dataFile.FullName, EnCryptStr(xDoc.InnerXml))
+                WriteFile(dataFile.FullName, EnCryptStr(xDoc.InnerXml))
                 dataFile.Attributes = attPMode
             End Try
         End If
@@ -405,7 +415,7 @@ Public Class KissData
         Public Sub DeleteUser(ByVal UserName As String)
             'Delete the specified user...
             Dim delNode As XmlNode = xDoc.SelectSingleNode(cUsersNode)
-            Dim userElem As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name='{1}']", cUserNode, UserName))
+            Dim userElem As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name={1}]", cUserNode, XPathLiteral(UserName)))
             ' The user must exist, otherwise RemoveChild receives Nothing and throws.
             delNode.RemoveChild(userElem)
             RaiseEvent UserDeleted(UserName)
@@ -421,7 +431,7 @@ Public Class KissData
         Default Public ReadOnly Property GetUser(ByVal UserName As String) As User
             Get
                 'Retrieve the target user out of the list.
-                Dim userelem As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name='{1}']", cUserNode, UserName))
+                Dim userelem As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name={1}]", cUserNode, XPathLiteral(UserName)))
                 ' The user must exist, otherwise userelem is Nothing and this line throws.
                 Return New User(userelem.Attributes(attribUsername).Value)
             End Get
@@ -483,7 +493,7 @@ Public Class KissData
 
             Private Function GetValue(ByVal usersetting As String) As String
                 'Retrieve the target user.
-                Dim usernode As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name='{1}']", cUserNode, Username))
+                Dim usernode As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name={1}]", cUserNode, XPathLiteral(Username)))
                 'Retrieve the target value.
                 Dim targval As XmlNode = usernode.SelectSingleNode(usersetting)
                 If Not targval Is Nothing Then Return usernode.SelectSingleNode(usersetting).InnerText
@@ -496,7 +506,7 @@ Public Class KissData
                 Dim usernode As XmlNode = xDoc.SelectSingleNode(cUserNode)
                 ' The user must exist. Each assignment replaces the child element and saves the
                 ' file.
-                Dim targSetting As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name='{1}']", cUserNode, iusername))
+                Dim targSetting As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name={1}]", cUserNode, XPathLiteral(iusername)))
                 Dim SetElem As XmlElement = xDoc.CreateElement(SettingName)
                 SetElem.InnerText = SettingValue
                 If targSetting.SelectSingleNode(SettingName) Is Nothing Then
