@@ -66,49 +66,60 @@ Public Class FileAssocation
 
     Private Sub AddAction()
         Dim Action As String = "Open With " & My.Application.Info.ProductName()
-        Dim RegKey, RegSubKey As RegistryKey
+        Dim RegKey, RegSubKey, TypeKey, ShellKey As RegistryKey
         RegKey = Registry.ClassesRoot
-        RegSubKey = RegKey.OpenSubKey(FileType, True) _
-                         .CreateSubKey("Shell").CreateSubKey(Verb)
+        TypeKey = RegKey.OpenSubKey(FileType, True)
+        ShellKey = TypeKey.CreateSubKey("Shell")
+        RegSubKey = ShellKey.CreateSubKey(Verb)
         RegSubKey.SetValue("", Action)
 
         RegKey.Close()
         RegSubKey.Close()
+        ShellKey.Close()
+        TypeKey.Close()
     End Sub
 
     Private Sub SetExtensionCommandLine(ByVal Command As String, _
                                         ByVal FileType As String, _
                                         ByVal CommandLine As String, _
                                         Optional ByVal Name As String = "")
-        Dim RegKey, RegSubKey As RegistryKey
+        Dim RegKey, RegSubKey, TypeKey, ShellKey, VerbKey As RegistryKey
         RegKey = Registry.ClassesRoot
-        RegSubKey = RegKey.OpenSubKey(FileType) _
-                          .OpenSubKey("Shell").OpenSubKey(Command, True) _
-                         .CreateSubKey("Command")
+        TypeKey = RegKey.OpenSubKey(FileType)
+        ShellKey = TypeKey.OpenSubKey("Shell")
+        VerbKey = ShellKey.OpenSubKey(Command, True)
+        RegSubKey = VerbKey.CreateSubKey("Command")
         RegSubKey.SetValue(Name, CommandLine)
 
         RegKey.Close()
         RegSubKey.Close()
+        VerbKey.Close()
+        ShellKey.Close()
+        TypeKey.Close()
     End Sub
 
     Private Sub SetDefaultAction()
-        Dim RegKey, RegSubKey As RegistryKey
+        Dim RegKey, RegSubKey, TypeKey As RegistryKey
         RegKey = Registry.ClassesRoot
-        RegSubKey = RegKey.OpenSubKey(FileType, True).OpenSubKey("Shell", True)
+        TypeKey = RegKey.OpenSubKey(FileType, True)
+        RegSubKey = TypeKey.OpenSubKey("Shell", True)
         RegSubKey.SetValue("", Verb)
 
         RegKey.Close()
         RegSubKey.Close()
+        TypeKey.Close()
     End Sub
 
     Private Sub SetDefaultIcon()
-        Dim RegKey, RegSubKey As RegistryKey
+        Dim RegKey, RegSubKey, TypeKey As RegistryKey
         RegKey = Registry.ClassesRoot
-        RegSubKey = RegKey.OpenSubKey(FileType, True).CreateSubKey("DefaultIcon")
+        TypeKey = RegKey.OpenSubKey(FileType, True)
+        RegSubKey = TypeKey.CreateSubKey("DefaultIcon")
         RegSubKey.SetValue("", Icon)
 
         RegKey.Close()
         RegSubKey.Close()
+        TypeKey.Close()
     End Sub
 
     Private Sub DelFileAssocation()
