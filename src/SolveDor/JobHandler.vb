@@ -13,17 +13,18 @@ Public Class JobHandler
     ''' Comments left out. Returns 1 on success, or 0 after showing the error message.
     ''' </summary>
     Function WriteGridToDisk() As Integer
+        Dim datafileToRead As StreamWriter = Nothing
         Try
             Dim s As String = ""
-            Dim datafileToRead As StreamWriter = Nothing
             datafileToRead = File.CreateText(filenameOrStringData)
             Dim versionStr As String = AppInfo.version.ToString()
             Dim fVersion As String = fVersionStr & versionStr & ">"
             datafileToRead.WriteLine(fVersion)
             For Each currRow As DataGridViewRow In MyDataGrid.Rows
+                If currRow.IsNewRow Then Continue For
                 For Each cell As DataGridViewCell In currRow.Cells
                     If cell.OwningColumn.Name <> dgComments Then
-                        s += "<" & cell.OwningColumn.Name & "=" & cell.Value.ToString & ">"
+                        s += "<" & cell.OwningColumn.Name & "=" & Convert.ToString(cell.Value) & ">"
                     End If
                 Next
                 datafileToRead.WriteLine(s)
@@ -32,6 +33,7 @@ Public Class JobHandler
 
             datafileToRead.Close()
         Catch ex As Exception
+            If datafileToRead IsNot Nothing Then datafileToRead.Close()
             MsgBox(ex.Message)
             Return 0
         End Try
