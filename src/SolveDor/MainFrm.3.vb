@@ -170,8 +170,10 @@ Partial Friend Class MainFrm
         Catch ex As XmlException
             If RestorePreset(Path.GetFileName(UserPresetPath)) = DialogResult.Yes Then
                 Presets.CreateNewPreset(Presets.PresetTypes.xmlUserPresets)
+                MyConst.alUserRW = New ArrayList(Presets.GetPresetList(Presets.PresetTypes.xmlUserPresets))
+            Else
+                MyConst.alUserRW = New ArrayList
             End If
-            MyConst.alUserRW = New ArrayList(Presets.GetPresetList(Presets.PresetTypes.xmlUserPresets))
 
         End Try
     End Sub
@@ -257,6 +259,7 @@ Partial Friend Class MainFrm
                 End Select
             End If
         Catch ex As DirectoryNotFoundException
+            EndWait()
             Methods.ErrorLogger(ex, "")
         Catch ex As UriFormatException
             Methods.ErrorLogger(ex, "")
@@ -264,6 +267,9 @@ Partial Friend Class MainFrm
         Catch ex As Net.WebException
             Methods.ErrorLogger(ex, "")
             LstFileNames.Items.Add("Item could not be found!")
+        Catch ex As Exception
+            EndWait()
+            Throw
         End Try
     End Sub
 
@@ -315,25 +321,26 @@ Partial Friend Class MainFrm
     ' SrcOutputDir
     ' -------------------------------------------------------------------------------
     Private Sub SrcOutputDir(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOutputDir.Click, NewSrcFlderTSMnuItem.Click, tsBnSrcFldr.Click, btnSrcPath.Click
-        Dim fbSrcDirectory As FolderBrowserDialog = New FolderBrowserDialog
-        With fbSrcDirectory
-            .Description = "Browse to desired output directory."
-            If sender Is cmdOutputDir Then
-                .SelectedPath = cmbOutputPath.Text
-                .ShowDialog()
-                If .SelectedPath <> "" Then AddOutSrcItem(cmbOutputPath, .SelectedPath)
-                cmbOutputPath.Focus()
-            ElseIf sender Is btnSrcPath OrElse sender Is NewSrcFlderTSMnuItem OrElse sender Is tsBnSrcFldr Then
-                .SelectedPath = CmbSrcPath.Text
-                .Description = String.Format("Browse to folder that contains your media files.  Acceptable file types are: {0}", Methods.strFileTypes(Methods.srcFileTypes))
-                .ShowDialog()
-                If .SelectedPath <> "" Then
-                    LstFileNames.Items.Clear()
-                    FillList(.SelectedPath)
+        Using fbSrcDirectory As FolderBrowserDialog = New FolderBrowserDialog
+            With fbSrcDirectory
+                .Description = "Browse to desired output directory."
+                If sender Is cmdOutputDir Then
+                    .SelectedPath = cmbOutputPath.Text
+                    .ShowDialog()
+                    If .SelectedPath <> "" Then AddOutSrcItem(cmbOutputPath, .SelectedPath)
+                    cmbOutputPath.Focus()
+                ElseIf sender Is btnSrcPath OrElse sender Is NewSrcFlderTSMnuItem OrElse sender Is tsBnSrcFldr Then
+                    .SelectedPath = CmbSrcPath.Text
+                    .Description = String.Format("Browse to folder that contains your media files.  Acceptable file types are: {0}", Methods.strFileTypes(Methods.srcFileTypes))
+                    .ShowDialog()
+                    If .SelectedPath <> "" Then
+                        LstFileNames.Items.Clear()
+                        FillList(.SelectedPath)
+                    End If
+                    CmbSrcPath.Focus()
                 End If
-                CmbSrcPath.Focus()
-            End If
-        End With
+            End With
+        End Using
     End Sub
     ' -------------------------------------------------------------------------------
     ' cmdSelection
