@@ -428,7 +428,9 @@ Partial Friend Class MainFrm
 
     Private Sub NewProjectTsmi_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NewProjectTsmi.Click
         Dim frmController As Control
-        For Each frmController In grpOutput.Controls
+        Dim ctrlsCopy(grpOutput.Controls.Count - 1) As Control
+        grpOutput.Controls.CopyTo(ctrlsCopy, 0)
+        For Each frmController In ctrlsCopy
             If TypeOf frmController Is DataGridView Then
                 ' Each removal raises ControlRemoved, which detaches the grid's handlers.
                 grpOutput.Controls.Remove(frmController)
@@ -548,6 +550,7 @@ Partial Friend Class MainFrm
         ' values from before the dialog. Edits made in the window reach the grid only through
         ' btnShowCropPad_Click.
         tabCtrlSettings.TabPages.Insert(1, tpaVideoB)  'give back controls after valuse recorded
+        frmNew.Dispose()
         upDnCropBtm.Value = cBtm
         upDnCropTop.Value = cTop
         upDnCropLeft.Value = cLeft
