@@ -22,7 +22,7 @@ Partial Class MainFrm
     Private Sub Read_XML_Settings(ByVal PresetName As String)
         Dim PresetData As New XmlDocument
         PresetData.LoadXml(Presets.GetPresetXml(PresetName))
-        Dim PresetNodes As XmlNodeList = PresetData.SelectSingleNode("//Preset[@name='" & PresetName & "']").ChildNodes
+        Dim PresetNodes As XmlNodeList = PresetData.SelectSingleNode("//Preset[@name=" & XPathLiteral(PresetName) & "]").ChildNodes
 
         Dim tabSettings As Control.ControlCollection
         ' Each group node maps to one control container: Audio, Video, Settings (processing group)
@@ -53,10 +53,10 @@ Partial Class MainFrm
                         cmb.Enabled = False
                     Else
                         cmb.Enabled = True
-                        ' A stored value that is not in the list leaves SelectedItem at Nothing.
+                        ' A stored value that is not in the list cannot be selected.
                         ' The value is then added as a new item so the preset still shows it.
                         cmb.SelectedItem = CtrlValue
-                        If cmb.SelectedItem Is Nothing Then
+                        If Not cmb.Items.Contains(CtrlValue) Then
                             cmb.Items.Add(CtrlValue)
                             cmb.SelectedItem = CtrlValue      'set again after item added
                         End If
@@ -112,6 +112,12 @@ Partial Class MainFrm
         Next
     End Sub
 
+    Private Shared Function XPathLiteral(ByVal s As String) As String
+        If Not s.Contains("'") Then Return "'" & s & "'"
+        If Not s.Contains(ControlChars.Quote) Then Return ControlChars.Quote & s & ControlChars.Quote
+        Return "concat('" & s.Replace("'", "',""'"",'") & "')"
+    End Function
+
     Private Sub cmbPresets_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbPresets.KeyDown
         Dim PresetName As String = ActivePreset
         ' Presets in the static list cannot be deleted.
@@ -153,38 +159,46 @@ Partial Class MainFrm
         Dim BytesWritten As Long
 
         Dim wr As IO.BinaryWriter = New BinaryWriter(IO.File.Create(DestFileName))
-        Dim rd As IO.BinaryReader = New BinaryReader(IO.File.OpenRead(SrcFileName))
-        Dim fileSize As Long = rd.BaseStream.Length
-        Dim sw As Stopwatch = Stopwatch.StartNew
-        Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), New Object() {SrcFileName, False, -1})
-        Do
-            ' Checked before every chunk. On cancel both streams are closed first so the partial
-            ' destination file can be deleted before the exception is raised.
-            If processStoppedByUser Then
-                sw.Stop()
-                rd.Close()
-                wr.Close()
-                IO.File.Delete(DestFileName)
-                Throw New ProcessStoppedByUserException("Transfer canceled by user!")
-            End If
-            wr.Write(rd.ReadBytes(800000))
+        Dim rd As IO.BinaryReader = Nothing
+        Try
+            rd = New BinaryReader(IO.File.OpenRead(SrcFileName))
+            Dim fileSize As Long = rd.BaseStream.Length
+            Dim sw As Stopwatch = Stopwatch.StartNew
+            Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), New Object() {SrcFileName, False, -1})
+            Do
+                ' Checked before every chunk. On cancel both streams are closed first so the partial
+                ' destination file can be deleted before the exception is raised.
+                If processStoppedByUser Then
+                    sw.Stop()
+                    rd.Close()
+                    wr.Close()
+                    IO.File.Delete(DestFileName)
+                    Throw New ProcessStoppedByUserException("Transfer canceled by user!")
+                End If
+                wr.Write(rd.ReadBytes(800000))
 
-            'calc info
-            BytesWritten = wr.BaseStream.Length
-            ' Bytes per millisecond, which equals thousands of bytes per second. For example,
-            ' 40,000,000 bytes in 10,000 ms gives 4000, shown as KB/s.
-            Dim writeRate As Double = BytesWritten / sw.ElapsedMilliseconds
-            ' For example, 400,000 of 1,600,000 bytes gives 25.
-            CurrentPctRead = CInt(BytesWritten / fileSize * 100) 'calc this percentage  
+                'calc info
+                BytesWritten = wr.BaseStream.Length
+                ' Bytes per millisecond, which equals thousands of bytes per second. For example,
+                ' 40,000,000 bytes in 10,000 ms gives 4000, shown as KB/s.
+                Dim writeRate As Double = BytesWritten / sw.ElapsedMilliseconds
+                ' For example, 400,000 of 1,600,000 bytes gives 25.
+                If fileSize > 0 Then
+                    CurrentPctRead = CInt(BytesWritten / fileSize * 100) 'calc this percentage  
+                Else
+                    CurrentPctRead = 100
+                End If
 
-            'update info
-            Invoke(New MscCopyUpdate_Invoker(AddressOf MscCopyUpdate), New Object() {CurrentPctRead, BytesWritten, writeRate, sw.Elapsed.TotalSeconds, fileSize})
-        Loop While BytesWritten < fileSize
+                'update info
+                Invoke(New MscCopyUpdate_Invoker(AddressOf MscCopyUpdate), New Object() {CurrentPctRead, BytesWritten, writeRate, sw.Elapsed.TotalSeconds, fileSize})
+            Loop While BytesWritten < fileSize
 
-        Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), New Object() {SrcFileName, True, -1})
-        sw.Stop()
-        rd.Close()
-        wr.Close()
+            Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), New Object() {SrcFileName, True, -1})
+            sw.Stop()
+        Finally
+            If rd IsNot Nothing Then rd.Close()
+            wr.Close()
+        End Try
 
     End Sub
 
@@ -206,20 +220,24 @@ Partial Class MainFrm
     ''' </summary>
     Private Sub WpdMtpMove(ByVal filename As String, ByVal DeviceID As Integer, ByVal DestDir As String)
         Dim p As Process = ProcessGenie(Methods.EnginesDir("WMDMCMD.exe"))
+        Dim WaitStarted As Boolean = False
         Try
-            p.StartInfo.Arguments = String.Format("copy /O /I {0} {1}\{2}", filename, DeviceID, DestDir)
+            p.StartInfo.Arguments = String.Format("copy /O /I {0} ""{1}\{2}""", filename, DeviceID, DestDir)
             p.Start()
 
             ' The PID is recorded in processesRunning as soon as the process starts.
             processesRunning.Add(p.Id)
 
+            WaitStarted = True
             Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), New Object() {filename, False, p.Id})
 
             p.WaitForExit()
 
             Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), New Object() {"", True, 0})
         Catch ex As Exception
-            Methods.ErrorLogger(ex, p.StandardOutput.ReadToEnd)
+            Methods.ErrorLogger(ex, p.StartInfo.Arguments)
+            If WaitStarted Then Invoke(New wpdCopyWait_Invoker(AddressOf wpdCopyWait), New Object() {"", True, 0})
+            Throw
         End Try
     End Sub
 
@@ -592,7 +610,9 @@ ShowMsg:
         Dim MaxWidth As Integer
         Select Case cmb.Items.Count
             Case 1
-                TextWidth = CInt(cmb.CreateGraphics.MeasureString(cmb.Items(0).ToString, cmb.Font).Width)
+                Using g As Graphics = cmb.CreateGraphics
+                    TextWidth = CInt(g.MeasureString(cmb.Items(0).ToString, cmb.Font).Width)
+                End Using
                 If TextWidth > cmb.Width Then
                     cmb.DropDownWidth = TextWidth
                 Else
@@ -600,10 +620,12 @@ ShowMsg:
                 End If
             Case Is >= 2
                 MaxWidth = cmb.Width
-                For i As Integer = 0 To cmb.Items.Count - 1
-                    TextWidth = CInt(cmb.CreateGraphics.MeasureString(cmb.Items(i).ToString, cmb.Font).Width)
-                    If TextWidth > MaxWidth Then MaxWidth = TextWidth
-                Next
+                Using g As Graphics = cmb.CreateGraphics
+                    For i As Integer = 0 To cmb.Items.Count - 1
+                        TextWidth = CInt(g.MeasureString(cmb.Items(i).ToString, cmb.Font).Width)
+                        If TextWidth > MaxWidth Then MaxWidth = TextWidth
+                    Next
+                End Using
                 cmb.DropDownWidth = MaxWidth
             Case Else
                 cmb.DropDownWidth = cmb.Width
@@ -614,8 +636,8 @@ ShowMsg:
 #Region " Console Procedures "
 
     Private Sub ConsoleSetup()
-        ' The console is created once, owned by this form and placed at its top-left corner.
-        If IsNothing(frmConsole) Then
+        ' The console is created when missing or closed, owned by this form and placed at its top-left corner.
+        If IsNothing(frmConsole) OrElse frmConsole.IsDisposed Then
             frmConsole = New ProcessConsole
             frmConsole.Owner = Me
             With frmConsole
