@@ -414,7 +414,7 @@ Partial Class MainFrm
         'tsMnuPresetSave
         '
         Me.tsMnuPresetSave.Name = "tsMnuPresetSave"
-        Me.tsMnuPresetSave.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.A), System.Windows.Forms.Keys)
+        Me.tsMnuPresetSave.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.S), System.Windows.Forms.Keys)
         Me.tsMnuPresetSave.Size = New System.Drawing.Size(128, 22)
         Me.tsMnuPresetSave.Text = "Save"
         '
