@@ -8,7 +8,7 @@ Namespace Encode_It
 
 ''' <summary>
 ''' Owner-drawn single-column list: the header is hidden and OnResize keeps column 0 as wide as the
-''' control, so each item reads as one full-width row.
+''' control's client area, so each item reads as one full-width row.
 ''' </summary>
 Public Class MyListView : Inherits ListView
 
@@ -33,7 +33,7 @@ Public Class MyListView : Inherits ListView
         ' Resize can fire before any column has been added, so there may be no column 0 yet.
         If Columns.Count <= 0 Then Exit Sub
         With Columns.Item(0)
-            .Width = Me.Width
+            .Width = Me.ClientSize.Width
         End With
 
     End Sub
@@ -221,6 +221,7 @@ Public Class MyDataGridView : Inherits DataGridView
                     ' state.
                     Dim iDataGridViewCheckBoxColumn As New DataGridViewCheckBoxColumn(False)
                     iDataGridViewCheckBoxColumn.Name = MyConst.dgColumns(iCol)
+                    iDataGridViewCheckBoxColumn.HeaderText = MyConst.dgColumns(iCol)
                     .Columns.Add(iDataGridViewCheckBoxColumn)
                 Else
                     .Columns.Add(MyConst.dgColumns(iCol), MyConst.dgColumns(iCol))
@@ -274,7 +275,7 @@ Public Class MyMessageBox
     Private btnNo As Button
 
     ''' <summary>
-    ''' Shared by every instance, so it holds whatever btnClicked last stored.
+    ''' Shared by every instance; Display resets it to Cancel and btnClicked stores the clicked button.
     ''' </summary>
     Private Shared dialogResult As DialogResult
     Private WithEvents MeForm As Form
@@ -364,7 +365,9 @@ Public Class MyMessageBox
         For Each ctrl In MeForm.Controls
             If TypeOf ctrl Is Button Then AddHandler ctrl.Click, AddressOf btnClicked
         Next
+        dialogResult = DialogResult.Cancel
         MeForm.ShowDialog()
+        MeForm.Dispose()
     End Sub
 
     Protected Sub btnClicked(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -453,8 +456,8 @@ Public Class MyMessageBox
         oMessageBox.Caption = caption
         oMessageBox.Display()
 
-        ' Display has returned, so the form is closed and this is the value btnClicked last
-        ' stored.
+        ' Display has returned, so the form is closed and this is the value btnClicked stored,
+        ' or Cancel if the form closed without a button click.
         Return dialogResult
     End Function
 
