@@ -24,10 +24,8 @@ Public Module PathStatus
         SplitPath.Filename = parts(parts.GetUpperBound(0))
 
         SplitPath.Directory = ""
-        For Each item As String In parts
-            If Not item = SplitPath.Filename Then
-                SplitPath.Directory &= item & "\"
-            End If
+        For i As Integer = 0 To parts.GetUpperBound(0) - 1
+            SplitPath.Directory &= parts(i) & "\"
         Next
 
         Return SplitPath
@@ -87,6 +85,8 @@ Public Module PathStatus
                     'Drive not found
                     Return Status.B_DriveNotFound
             End Select
+
+            Return Status.F_DoesNotExists
 
         Catch ex As PathTooLongException
             Return Status.C_PathTooLong
