@@ -54,7 +54,7 @@ Namespace Encode_It
         End Function
 
         Public Shared Function Snap(ByVal SourceForm As Form, ByVal SnapEvery_Seconds As Integer, ByVal PercentOfOriginal As Integer) As SnapShot
-            Dim VS As New SnapShot(SourceForm, SnapEvery_Seconds, PercentOfOriginal)
+            Dim VS As New SnapShot(SourceForm, SnapEvery_Seconds, 1, PercentOfOriginal)
             VS.Snap()
             Return VS
         End Function
@@ -94,7 +94,7 @@ Namespace Encode_It
                 Return IO.Path.Combine(Methods.CurDir, ScreenshotDir)
             End Get
             Set(ByVal value As String)
-                value = My.Settings.sScreenShotsPath
+                My.Settings.sScreenShotsPath = value
             End Set
         End Property
 
@@ -303,7 +303,8 @@ Namespace Encode_It
             Dim p0 As New Point(0, 0)
             Dim CursorLoc As Point = Control.MousePosition
             Dim CursorOffset As Size = New Size(iSourceForm.Cursor.HotSpot)
-            Dim CursorLocAdj As Point = Point.Subtract(CursorLoc, CursorOffset)
+            Dim Origin As Point = SystemInformation.VirtualScreen.Location
+            Dim CursorLocAdj As Point = Point.Subtract(Point.Subtract(CursorLoc, CursorOffset), New Size(Origin))
             Dim cursorBounds As New Rectangle(CursorLocAdj, Me.iSourceForm.Cursor.Size)
 
             Dim TotalSize As Size = TotalScreenSize()
@@ -316,12 +317,14 @@ Namespace Encode_It
                     FormSize = Size.Subtract(Me.iSourceForm.Size, New Size(CInt(Me.iSourceForm.Width * ScaleFactor) + IdealOffset.Width * 2, CInt(Me.iSourceForm.Height * ScaleFactor) + IdealOffset.Height * 2))
                 Case FormWindowState.Normal
                     FormSize = Size.Subtract(Me.iSourceForm.Size, New Size(CInt(Me.iSourceForm.Width * ScaleFactor), CInt(Me.iSourceForm.Height * ScaleFactor)))
+                Case FormWindowState.Minimized
+                    Return 0
             End Select
 
             Using ScreenSnap As New Bitmap(TotalSize.Width, TotalSize.Height)
                 Using scsnp = Graphics.FromImage(ScreenSnap)
                     PlaySoundClip(Sound.Click)
-                    scsnp.CopyFromScreen(p0, p0, TotalSize)
+                    scsnp.CopyFromScreen(Origin, p0, TotalSize)
                     Me.iSourceForm.Cursor.Draw(scsnp, cursorBounds)
 
                     Using ResizedSnap As New Bitmap(FormSize.Width, FormSize.Height)
@@ -330,16 +333,17 @@ Namespace Encode_It
                             Select Case Me.iSourceForm.WindowState
                                 Case FormWindowState.Maximized
                                     FrmOffset = New Size(4, 4)
-                                    Dim FrmOffsetActual As Point = Point.Add(iSourceForm.Location, FrmOffset)
+                                    Dim FrmOffsetActual As Point = Point.Add(iSourceForm.Location, Size.Subtract(FrmOffset, New Size(Origin)))
                                     ressnp.DrawImage(ScreenSnap, New Rectangle(p0, FormSize), New Rectangle(FrmOffsetActual, Size.Subtract(Me.iSourceForm.Size, New Size(8, 8))), GraphicsUnit.Pixel)
                                 Case FormWindowState.Normal
-                                    ressnp.DrawImage(ScreenSnap, New Rectangle(p0, FormSize), Me.iSourceForm.Bounds, GraphicsUnit.Pixel)
+                                    ressnp.DrawImage(ScreenSnap, New Rectangle(p0, FormSize), New Rectangle(Point.Subtract(Me.iSourceForm.Location, New Size(Origin)), Me.iSourceForm.Size), GraphicsUnit.Pixel)
                                 Case FormWindowState.Minimized
                             End Select
                         End Using
                         Dim dir As String = OutputDirectory()
 
                         SnapShot.iFilename = NewName(dir, FilePrefix & ".jpg")
+                        If Me.epParameters.Param(0) Is Nothing Then Me.epParameters.Param(0) = New EncoderParameter(System.Drawing.Imaging.Encoder.Quality, CType(Me.iCompression, Int64))
                         ResizedSnap.Save(SnapShot.iFilename, GetCodec("image/jpeg"), Me.epParameters)
                     End Using
                 End Using
@@ -358,15 +362,7 @@ Namespace Encode_It
         End Function
 
         Private Function TotalScreenSize() As Size
-            Dim MaxHeight As Integer = 0
-            Dim TotalWidth As Integer = 0
-            For Each Scrn As Screen In Screen.AllScreens
-                TotalWidth += Scrn.Bounds.Width
-                If Scrn.Bounds.Height > MaxHeight Then
-                    MaxHeight = Scrn.Bounds.Height
-                End If
-            Next
-            Return New Size(TotalWidth, MaxHeight)
+            Return SystemInformation.VirtualScreen.Size
         End Function
 
         Private Function NewName(ByVal dir As String, ByVal name As String) As String
