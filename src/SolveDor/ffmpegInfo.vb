@@ -79,7 +79,10 @@ Friend Class ffmpegInfo
         ' Run Process
         Dim ffMediaInfo As String
         ' ffmpeg writes the input description to standard error, so that is the stream read here.
-        ffMediaInfo = System.Diagnostics.Process.Start(startInfo).StandardError.ReadToEnd()
+        Dim ffProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(startInfo)
+        ffMediaInfo = ffProcess.StandardError.ReadToEnd()
+        ffProcess.WaitForExit()
+        ffProcess.Close()
         ' Checked on the full output, before it is cut down to the Input section.
         UnknownFormat = ffMediaInfo.Trim.EndsWith("Unknown format", True, Nothing)
 
@@ -123,7 +126,7 @@ ErrorHandler:
                 End If
                 Resume Next
             End If
-        ElseIf TypeOf (Err.GetException) Is AccessViolationException Then
+        ElseIf TypeOf (Err.GetException) Is AccessViolationException OrElse TypeOf (Err.GetException) Is System.ComponentModel.Win32Exception Then
             MsgBox("Error Starting ffmpegInfo " & Err.Description, MsgBoxStyle.Critical, "Error")
         End If
     End Sub
