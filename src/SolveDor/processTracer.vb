@@ -78,7 +78,7 @@ Class processTracer
                     ' negative early on.
                     Dim mbGetVal As ManagementBaseObject = CType(PropData.Value, ManagementBaseObject)
                     'We'll wack off a few bytees here so we come up with a pct complete less than 100%
-                    iBytesRead = CLng(mbGetVal("ReadTransferCount")) - 86262
+                    Threading.Interlocked.Exchange(iBytesRead, CLng(mbGetVal("ReadTransferCount")) - 86262)
                 End If
             Next
         Catch ice As InvalidCastException
@@ -87,7 +87,7 @@ Class processTracer
     End Sub
     Public ReadOnly Property BytesRead As Long
         Get
-            Return iBytesRead
+            Return Threading.Interlocked.Read(iBytesRead)
         End Get
     End Property
     Public ReadOnly Property fileSize As Long
@@ -97,9 +97,10 @@ Class processTracer
     End Property
     Public ReadOnly Property PctRead As Integer
         Get
-            ' Example: 50,000,000 of 100,000,000 bytes gives 50. A fileSize of zero makes the
-            ' division infinite or NaN, which CInt cannot convert.
-            Return CInt((iBytesRead / ifileSize) * 100)
+            ' Example: 50,000,000 of 100,000,000 bytes gives 50. A fileSize of zero gives 0,
+            ' since the division would be infinite or NaN, which CInt cannot convert.
+            If ifileSize = 0 Then Return 0
+            Return CInt((Threading.Interlocked.Read(iBytesRead) / ifileSize) * 100)
         End Get
     End Property
     Public ReadOnly Property ElapsedSeconds As Double
@@ -111,7 +112,7 @@ Class processTracer
         Get
             ' The rate is in bytes per millisecond. Example: 2,000,000 bytes in 1,000 ms gives
             ' 2000.
-            Return iBytesRead / sw.ElapsedMilliseconds
+            Return Threading.Interlocked.Read(iBytesRead) / sw.ElapsedMilliseconds
         End Get
     End Property
     Public ReadOnly Property IsRunning As Boolean
