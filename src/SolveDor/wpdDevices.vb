@@ -38,7 +38,7 @@ Module wpdDevices
                 .WindowStyle = ProcessWindowStyle.Hidden
                 .UseShellExecute = False
                 .CreateNoWindow = True
-                .FileName = "Engines\WMDMCMD.exe"
+                .FileName = Methods.EnginesDir("WMDMCMD.exe")
                 .RedirectStandardOutput = True
                 .RedirectStandardError = True
                 AddHandler proc.Exited, AddressOf ProcessCleanup
@@ -52,7 +52,8 @@ Module wpdDevices
             proc.WaitForExit()
             proc.EnableRaisingEvents = True
         Catch ex As Exception
-            ErrorLogger(ex, proc.StandardOutput.ReadToEnd())
+            ErrorLogger(ex, ListToString(wpdDataList))
+            ProcessCleanup(proc, EventArgs.Empty)
         End Try
     End Sub
 
@@ -128,21 +129,22 @@ Module wpdDevices
 
     Public Function makeWpdDir(ByVal devId As Integer, ByVal dirName As String) As String
         ' The name is returned as given. The tool's output is not checked.
-        wpdRequest(String.Format("md {0}\{1}", devId, dirName))
+        wpdRequest(String.Format("md ""{0}\{1}""", devId, dirName))
         Return dirName
     End Function
 
     Public Sub FillMscSearchPath(ByVal txtMscPath As TextBox)
-        Dim mscpath As New FolderBrowserDialog
-        With mscpath
-            .Description = "Browse to desired ouput directory."
-            .RootFolder = System.Environment.SpecialFolder.MyComputer
-            .ShowDialog()
-            ' A cancelled dialog leaves SelectedPath empty, so the existing text is kept.
-            If Not .SelectedPath = "" Then
-                txtMscPath.Text = .SelectedPath
-            End If
-        End With
+        Using mscpath As New FolderBrowserDialog
+            With mscpath
+                .Description = "Browse to desired ouput directory."
+                .RootFolder = System.Environment.SpecialFolder.MyComputer
+                .ShowDialog()
+                ' A cancelled dialog leaves SelectedPath empty, so the existing text is kept.
+                If Not .SelectedPath = "" Then
+                    txtMscPath.Text = .SelectedPath
+                End If
+            End With
+        End Using
     End Sub
 
     Public Sub ShowDeviceInfo(ByVal DeviceID As Integer)
