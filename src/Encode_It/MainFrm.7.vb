@@ -77,6 +77,8 @@ Partial Class MainFrm
 
 
         End With
+        DG_EditCellEtcFrm.Controls.Remove(cmbItem1)
+        DG_EditCellEtcFrm.Dispose()
     End Sub
 
     Private Sub DG_Error(ByVal inMsg As String, ByVal dgvRow As DataGridViewRow)
