@@ -164,7 +164,7 @@ Public Module Methods
 
     Friend Function AspectRatioStrToDbl(ByVal AspectRatioAsString As String) As Double
         Dim aRatio As Double
-        If Regex.IsMatch(AspectRatioAsString, "^\d*[:/]\d*$") Then
+        If Regex.IsMatch(AspectRatioAsString, "^\d+[:/]\d+$") Then
             Dim op0 As Double = CDbl(Regex.Match(AspectRatioAsString, "^\d*(?=[:/]\d*$)").Value)
             Dim op1 As Double = CDbl(Regex.Match(AspectRatioAsString, "(?<=^\d*[:/])\d*$").Value)
             aRatio = op0 / op1
@@ -843,9 +843,10 @@ Public Module Methods
     ByVal TopAndBottom As Color(), ByVal Mode As Drawing2D.LinearGradientMode)
 
         Dim MyG As Graphics = e.Graphics, _
-            r As New Rectangle(New Point(0, 0), frm.Size), _
-            brush As New LinearGradientBrush(r, TopAndBottom(0), TopAndBottom(1), Mode)
-        MyG.FillRectangle(brush, frm.ClientRectangle)
+            r As New Rectangle(New Point(0, 0), frm.Size)
+        Using brush As New LinearGradientBrush(r, TopAndBottom(0), TopAndBottom(1), Mode)
+            MyG.FillRectangle(brush, frm.ClientRectangle)
+        End Using
 
     End Sub
 
@@ -1000,7 +1001,7 @@ Public Module Methods
         Dim deleteProject As ToolStripButton = MainFrm.tsBtnSaveJob, _
         RemovePrj As ToolStripButton = MainFrm.tsBtnRemovePrj
 
-        For Each ctrl As Control In grpOutput.Controls
+        For Each ctrl As Control In grpOutput.Controls.Cast(Of Control).ToArray
             If TypeOf ctrl Is DataGridView Then grpOutput.Controls.Remove(ctrl)
         Next
         ' Update ActivePrjTsmi Based on given 'sender'
