@@ -43,6 +43,7 @@ Public Class MyDataGridView
             MyConst.dgColumns(i).Equals("Demux") Then
                     Dim dgcbC As New DataGridViewCheckBoxColumn(False)
                     dgcbC.Name = MyConst.dgColumns(i)
+                    dgcbC.HeaderText = MyConst.dgColumns(i)
                     .Columns.Add(dgcbC)
                 Else
                     .Columns.Add(MyConst.dgColumns(i), MyConst.dgColumns(i))

@@ -56,6 +56,7 @@ Public Class MyDataGridViewCtrl
                     dgColumns(i).Equals(dgDemux) Then
                     dgvChkBoxColumn = New DataGridViewCheckBoxColumn(False)
                     dgvChkBoxColumn.Name = dgColumns(i)
+                    dgvChkBoxColumn.HeaderText = dgColumns(i)
                     .Columns.Add(dgvChkBoxColumn)
                 Else
                     .Columns.Add(dgColumns(i), dgColumns(i))
