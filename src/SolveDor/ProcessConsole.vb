@@ -188,13 +188,19 @@ Public Module ConsoleData
             logFSW.EnableRaisingEvents = False
             ' The reader is opened by the log's first change; a short scan can end before that.
             If Not IsNothing(comskipReader) Then
-            comskipReader.Close()
-            comskipReader.Dispose()
+                comskipReader.Close()
+                comskipReader.Dispose()
             End If
             logFSW.Dispose()
-            ' An exact string comparison. Identical paths leave the log where it is.
+            ' An exact string comparison. Identical paths leave the log where it is. A log that an
+            ' earlier run left at the destination makes File.Move fail, and is then replaced.
             If logOriginalPath <> logDestPath Then
-                File.Move(logOriginalPath, logDestPath)
+                Try
+                    File.Move(logOriginalPath, logDestPath)
+                Catch ex As IOException When File.Exists(logOriginalPath) AndAlso File.Exists(logDestPath)
+                    File.Delete(logDestPath)
+                    File.Move(logOriginalPath, logDestPath)
+                End Try
             End If
         End Sub
     End Class
