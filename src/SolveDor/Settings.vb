@@ -187,18 +187,19 @@ Public Class Settings
         ' Switching to user-defined first makes the path box editable before a folder is chosen.
         rbUserDefinedTemp.Checked = True
         Try
-            Dim dirBrowser As New FolderBrowserDialog
-            With dirBrowser
-                .Description = "Browse and select desired temporary directory."
-                .ShowDialog()
-                ' A cancelled dialog leaves SelectedPath empty, so nothing changes.
-                If (.SelectedPath.Trim = "") Or IsNothing(.SelectedPath) Then Exit Sub
+            Using dirBrowser As New FolderBrowserDialog
+                With dirBrowser
+                    .Description = "Browse and select desired temporary directory."
+                    .ShowDialog()
+                    ' A cancelled dialog leaves SelectedPath empty, so nothing changes.
+                    If (.SelectedPath.Trim = "") Or IsNothing(.SelectedPath) Then Exit Sub
 
-                txtTempPath.Text = Methods.AppendDirectory(.SelectedPath, "ktmp1")
-                txtTempPath.Focus()
-                ' Puts the caret at the start so the beginning of a long path stays visible.
-                txtTempPath.Select(0, 0)
-            End With
+                    txtTempPath.Text = Methods.AppendDirectory(.SelectedPath, "ktmp1")
+                    txtTempPath.Focus()
+                    ' Puts the caret at the start so the beginning of a long path stays visible.
+                    txtTempPath.Select(0, 0)
+                End With
+            End Using
         Catch ex As Exception
             MyMessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -252,11 +253,12 @@ Public Class Settings
 
     Private Sub cmdBrowseScript_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdBrowseEditor.Click, cmdBrowsePlayer.Click, cmdScreenshots.Click
         If sender Is cmdScreenshots Then
-            Dim dirBrowser As New FolderBrowserDialog
-            With dirBrowser
-                .ShowDialog(Me)
-                If Not .SelectedPath = "" Then txtScreenshots.Text = .SelectedPath
-            End With
+            Using dirBrowser As New FolderBrowserDialog
+                With dirBrowser
+                    .ShowDialog(Me)
+                    If Not .SelectedPath = "" Then txtScreenshots.Text = .SelectedPath
+                End With
+            End Using
         Else
             Dim fileBrowser As New OpenFileDialog
             With fileBrowser
