@@ -12,9 +12,9 @@ Public Class JobHandler
         MyDataGrid = dgView
     End Sub
     Public Function WriteGridToFileOrMemory() As Integer
+        Dim newFile As System.IO.StreamWriter = Nothing
         Try
             Dim lTemp As String = ""
-            Dim newFile As System.IO.StreamWriter = Nothing
             ' CreateText overwrites any existing file.
             newFile = File.CreateText(filenameOrStringData)
             Dim ver As String = AppInfo.version.ToString
@@ -35,6 +35,7 @@ Public Class JobHandler
             Next
             newFile.Close()
         Catch Ex As Exception
+            If newFile IsNot Nothing Then newFile.Close()
             MsgBox(Ex.Message)
             ' The result is 0 after showing the error, and 1 on success.
             Return 0
