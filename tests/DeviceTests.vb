@@ -288,6 +288,7 @@ Public Class DeviceTests
                         Loop
                         ' Under Mono the row then shows the progress tracer's failure (no WMI); the copy runs on.
                         Assert.True(File.Exists(copied), CStr(Grid(frm).Rows(0).Cells("Comments").Value))
+                        Assert.True(frm.btnRefresh.Enabled)
                     End Sub)
     End Sub
 

@@ -321,6 +321,7 @@ Public Class OptionsTests
                      Assert.Matches("ffmpeg.exe\tTrue\t[^\t]+\tv0.0.0.0", shown)
                      Assert.Matches("Comskip.ini\tTrue\t[^\t]+\tv0.0.0.0", shown)
                      Assert.Matches("pthreadGC2.dll\tTrue\t[^\t]+\tv1.0.0.0", shown)
+                     Assert.Matches("comskip.exe\tFalse\t[^\t]+\tv0.0.0.0", shown)
                  End Sub)
     End Sub
 

@@ -330,4 +330,15 @@ Public Class PresetTests
                  End Sub, staticText:="<Presets><Preset name=", startAnswers:=captions)
         Assert.Equal({AppInfo.Name & " Preset Restore"}, captions.ToArray)
     End Sub
+
+    <Fact>
+    Public Sub DamagedUserPresetFileIsKeptWhenTheUserDeclines()
+        Dim captions As New List(Of String)
+        Answer(DialogResult.No, captions)
+        WithForm(Sub(frm)
+                     Assert.Equal(18, frm.cmbPresets.Items.Count)
+                     Assert.Equal("<Presets><Preset name=", File.ReadAllText(PresetFile(True)))
+                 End Sub, userText:="<Presets><Preset name=")
+        Assert.Equal({AppInfo.Name & " Preset Restore"}, captions.ToArray)
+    End Sub
 End Class

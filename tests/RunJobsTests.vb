@@ -258,14 +258,17 @@ Public Class RunJobsTests
 
     ''' <summary>
     ''' The scan's log reaches the output folder also when the next process is handed to the console,
-    ''' as the demultiplex step hands it, before comskip has ended.
+    ''' as the demultiplex step hands it, before comskip has ended, and replaces the log of an earlier scan.
     ''' </summary>
-    <Fact>
-    Public Sub AdScanLogIsMovedAfterTheNextProcessStarts()
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub AdScanLogIsMovedAfterTheNextProcessStarts(ByVal logOfAnEarlierScan As Boolean)
         RunInFolder(Sub(dir)
                         Engines(dir)
                         Dim source As String = Clip(dir, "clip.mpg")
                         Dim dest As String = Path.Combine(Directory.CreateDirectory(Path.Combine(dir, "out")).FullName, "clip.log")
+                        If logOfAnEarlierScan Then File.WriteAllText(dest, "earlier scan")
                         Dim started As New List(Of Process)
                         For Each tool As String() In {New String() {"comskip.exe", """" & source & """", Path.Combine(dir, "clip.log"), dest}, New String() {"ffmpeg.exe", "-i """ & source & """ -f null -", "", ""}}
                             Dim p As Process = Process.Start(New ProcessStartInfo(Methods.EnginesDir(tool(0)), tool(1)) With {.UseShellExecute = False, .RedirectStandardError = True})
@@ -274,11 +277,11 @@ Public Class RunJobsTests
                         Next
                         started(0).WaitForExit()
                         For i As Integer = 1 To 100
-                            If File.Exists(dest) Then Exit For
+                            If Not File.Exists(Path.Combine(dir, "clip.log")) Then Exit For
                             Threading.Thread.Sleep(100)
                         Next
-                        Assert.True(File.Exists(dest))
                         Assert.False(File.Exists(Path.Combine(dir, "clip.log")))
+                        Assert.NotEqual("earlier scan", File.ReadAllText(dest))
                     End Sub)
     End Sub
 
@@ -354,6 +357,19 @@ Public Class RunJobsTests
                      console.btnHide.PerformClick()
                      Assert.False(console.Visible)
                      Assert.False(My.Settings.sShowExtPro)
+                 End Sub, New Dictionary(Of String, Object) From {{"sShowExtPro", True}})
+    End Sub
+
+    <Fact>
+    Public Sub ClosedConsoleIsMadeAgainAtTheNextStart()
+        WithForm(Sub(frm, dir)
+                     Dim row As DataGridViewRow = AddRow(frm, "MPEG-4", Clip(dir, "clip.mpg"))
+                     Run(frm.cmdGo)
+                     frm.OwnedForms.OfType(Of ProcessConsole).Single.Close()
+                     ' No to the question about the existing output folder keeps it and uses a new one.
+                     Run(frm.cmdGo, Sub(f) f.DialogResult = DialogResult.No)
+                     Assert.StartsWith("Re-encode Done! ", Comment(row))
+                     Assert.False(frm.OwnedForms.OfType(Of ProcessConsole).Single.IsDisposed)
                  End Sub, New Dictionary(Of String, Object) From {{"sShowExtPro", True}})
     End Sub
 

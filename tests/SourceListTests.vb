@@ -409,6 +409,20 @@ Public Class SourceListTests
     End Sub
 
     <Fact>
+    Public Sub MediaDroppedWithAProjectGoesIntoTheFirstProject()
+        WithForm(Sub(frm, dir)
+                     Dim clips As String = MakeClips(dir)
+                     Dim kdp As String = Path.Combine(dir, "empty.kdp")
+                     File.WriteAllText(kdp, "<FileVersion=" & AppInfo.version.ToString & ">" & vbCrLf)
+                     Dim drag As New DragEventArgs(New DataObject(DataFormats.FileDrop, {kdp, Path.Combine(clips, "clip1.mpg")}), 0, 10, 10, DragDropEffects.Copy, DragDropEffects.None)
+                     Raise(frm, "OnDragDrop", drag)
+                     Assert.Empty(Names(frm))
+                     frm.tsmiProjects.DropDownItems(0).PerformClick()
+                     Assert.Equal(New String() {"clip1"}, Names(frm))
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ScriptTemplateAddsTheClipAsAScriptThatEncodes()
         WithForm(Sub(frm, dir)
                      ' The program lists "Scripts\" and reads "Scripts\plain.avs": one name each to Mono.
@@ -531,6 +545,52 @@ Public Class SourceListTests
                      Dim before As String = CStr(Grid(frm).Rows(1).Cells(col).Value)
                      Raise(Grid(frm), "OnCellDoubleClick", New DataGridViewCellEventArgs(col, 0))
                      Assert.Equal(New String() {"128", before, "128"}, Grid(frm).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(col).Value)).ToArray)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FilenameEditRenamesOnlyTheClickedRow()
+        WithForm(Sub(frm, dir)
+                     AddClips(frm, dir, "clip1.mpg", "clip2.mpg")
+                     SelectRows(frm, 0, 1)
+                     Answer = Sub(f)
+                                  If f.Text = "Edit Filename" Then
+                                      f.Controls("Textbox1").Text = "renamed"
+                                      f.BeginInvoke(New Action(Sub() Press(f, "OK")))
+                                  Else
+                                      ' The error leaves the edit window open.
+                                      Press(f, "OK")
+                                      Application.OpenForms.Cast(Of Form).First(Function(x) x.Text = "Edit Filename").Close()
+                                  End If
+                              End Sub
+                     Raise(Grid(frm), "OnCellDoubleClick", New DataGridViewCellEventArgs(Grid(frm).Columns("Filename").Index, 0))
+                     Assert.Equal(New String() {"renamed", "clip2"}, Names(frm))
+                     Assert.DoesNotContain(Dialogs, Function(d) d.StartsWith("Filename Error"))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ResolutionEditChangesOnlyTheSizeOfTheCommand()
+        WithForm(Sub(frm, dir)
+                     Dim folder As String = Path.Combine(dir, "src")
+                     Directory.CreateDirectory(folder)
+                     Process.Start("ffmpeg", "-loglevel error -f lavfi -i testsrc=duration=1:size=640x360:rate=25 " & Path.Combine(folder, "c.mpg")).WaitForExit()
+                     frm.cmbPresets.SelectedItem = "MPEG-4"
+                     frm.chkKeepDAR.Checked = True
+                     ChooseFolder(frm, folder)
+                     SelectClips(frm, "c.mpg")
+                     frm.cmdAdd.PerformClick()
+                     SelectRows(frm, 0)
+                     Dim before As String = CStr(Grid(frm)("CropPadSize", 0).Value)
+                     Answer = Sub(f)
+                                  f.Controls("widthBox").Text = "640"
+                                  f.Controls("heightBox").Text = "480"
+                                  Press(f, "OK")
+                              End Sub
+                     Raise(Grid(frm), "OnCellDoubleClick", New DataGridViewCellEventArgs(Grid(frm).Columns("Resolution").Index, 0))
+                     Assert.Equal("640 x 480", CStr(Grid(frm)("Resolution", 0).Value))
+                     Assert.Contains(" -pad", before)
+                     Assert.Equal(System.Text.RegularExpressions.Regex.Replace(before, "-s \d*x\d*", "-s 640x480"), CStr(Grid(frm)("CropPadSize", 0).Value))
                  End Sub)
     End Sub
 
