@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports System.Threading
 
 ''' <summary>
-''' Portable devices (jobs 37, 49 and the device controls of frmNewPreset, job 45), with the device
+''' Portable devices (the Portable Devices tab, copying to a device and the device controls of frmNewPreset), with the device
 ''' stand-in Engines\WMDMCMD.exe answering for two devices kept as folders under WPD_DEVICES.
 ''' </summary>
 Public Class DeviceTests
@@ -136,7 +136,7 @@ Public Class DeviceTests
         Loop
     End Sub
 
-    ' ---- Job 49: the Portable Devices tab ----
+    ' ---- The Portable Devices tab ----
 
     <Fact>
     Public Sub DetectListsTheDevicesAndChoosingOneListsItsFolders()
@@ -254,7 +254,7 @@ Public Class DeviceTests
                     End Sub)
     End Sub
 
-    ' ---- Job 37: copy the encoded file to the device ----
+    ' ---- Copy the encoded file to the device ----
 
     <Fact>
     Public Sub EncodedFileIsCopiedToTheMscFolderAndTheJobFolderRemoved()
@@ -292,7 +292,7 @@ Public Class DeviceTests
                     End Sub)
     End Sub
 
-    ' ---- Job 45: the device controls of the Create New Preset dialog ----
+    ' ---- The device controls of the Create New Preset dialog ----
 
     <Fact>
     Public Sub NewPresetDialogSetsUpADeviceAndStoresItInThePreset()

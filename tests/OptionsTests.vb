@@ -4,7 +4,7 @@ Imports System.Reflection
 Imports Encode_It.Data
 
 ''' <summary>
-''' Options and Help tools (jobs 50-53, 55-60 and 65): Settings, temporary files, Comskip.ini, the
+''' Options and Help tools: Settings, temporary files, Comskip.ini, the
 ''' DVD Author Wizard, View Config, theme and colours, users in the encrypted data store,
 ''' screenshot and About. Each test starts the main window the way the program does and gives back
 ''' the settings it changes.
@@ -98,7 +98,7 @@ Public Class OptionsTests
         End Sub
     End Class
 
-    ' ---- Job 50 (and 59): Settings dialog ----
+    ' ---- Settings dialog ----
 
     <Fact>
     Public Sub SettingsDialogSavesTheChoicesAndTheProgramKeepsThem()
@@ -215,7 +215,7 @@ Public Class OptionsTests
         End Sub
     End Class
 
-    ' ---- Job 51: Delete Temporary Files ----
+    ' ---- Delete Temporary Files ----
 
     <Fact>
     Public Sub DeleteTemporaryFilesEmptiesTheTemporaryFolder()
@@ -236,7 +236,7 @@ Public Class OptionsTests
                  End Sub, "sDefaultTempPath")
     End Sub
 
-    ' ---- Job 52: Edit Comskip.ini ----
+    ' ---- Edit Comskip.ini ----
 
     ''' <summary>The engines' Comskip.ini is handed to the system to open; an executable one shows which file was started.</summary>
     <Fact>
@@ -258,7 +258,7 @@ Public Class OptionsTests
                  End Sub)
     End Sub
 
-    ' ---- Job 53: DVD Author Wizard ----
+    ' ---- DVD Author Wizard ----
 
     ''' <summary>Each tab shows its screen's background: NTSC 720x480 and PAL 720x576, at a quarter size.</summary>
     <Theory>
@@ -303,7 +303,7 @@ Public Class OptionsTests
                  End Sub, "TabSettings0", "TabSettings1", "TabSettings2", "TabSettings3")
     End Sub
 
-    ' ---- Job 55: View Config ----
+    ' ---- View Config ----
 
     <Fact>
     Public Sub ViewConfigListsTheEngineFiles()
@@ -325,7 +325,7 @@ Public Class OptionsTests
                  End Sub)
     End Sub
 
-    ' ---- Jobs 56 and 57: theme and form colours ----
+    ' ---- Theme and form colours ----
 
     <Fact>
     Public Sub ThemeRecoloursTheWindowAndIsRemembered()
@@ -354,7 +354,7 @@ Public Class OptionsTests
                  End Sub, "sBackColor", "sForeColor")
     End Sub
 
-    ' ---- Job 58: users in the encrypted data store ----
+    ' ---- Users in the encrypted data store ----
 
     <Fact>
     Public Sub AddNewUserStoresUsersThatSurviveARestart()
@@ -413,7 +413,7 @@ Public Class OptionsTests
         Assert.Equal(text, Secure.DeCryptStr(sealed))
     End Sub
 
-    ' ---- Job 60: screenshot ----
+    ' ---- Screenshot ----
 
     <Fact>
     Public Sub ScreenshotWritesAJpegOfTheWindow()
@@ -443,7 +443,7 @@ Public Class OptionsTests
         End Try
     End Sub
 
-    ' ---- Job 65: About ----
+    ' ---- About ----
 
     <Fact>
     Public Sub AboutShowsTheProgramNameAndVersion()

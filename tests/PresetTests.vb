@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports System.Xml
 
 ''' <summary>
-''' Settings tabs and presets (jobs 43-48 and 54). Each test starts the main window on preset files
+''' Settings tabs and presets. Each test starts the main window on preset files
 ''' made fresh from the resources (or on the files it writes first) and removes them afterwards.
 ''' </summary>
 Public Class PresetTests
@@ -66,7 +66,7 @@ Public Class PresetTests
         Return If(n Is Nothing, Nothing, n.InnerText)
     End Function
 
-    ' ---- Job 43: choose a preset ----
+    ' ---- Choose a preset ----
 
     <Fact>
     Public Sub ChoosingPresetsOfTwoFamiliesFillsTheTabs()
@@ -111,7 +111,7 @@ Public Class PresetTests
                  End Sub)
     End Sub
 
-    ' ---- Job 44: edit the settings on the tabs ----
+    ' ---- Edit the settings on the tabs ----
 
     <Fact>
     Public Sub StandardSwitchMovesTheDvdPresetToTheOtherFamily()
@@ -186,7 +186,7 @@ Public Class PresetTests
                  End Sub)
     End Sub
 
-    ' ---- Job 45: create a new preset ----
+    ' ---- Create a new preset ----
 
     <Fact>
     Public Sub NewPresetIsWrittenToTheUserFileAndSelected()
@@ -208,7 +208,7 @@ Public Class PresetTests
                  End Sub)
     End Sub
 
-    ' ---- Job 46: save the current settings into the active preset ----
+    ' ---- Save the current settings into the active preset ----
 
     <Fact>
     Public Sub SavingWritesTheTabsIntoTheActivePresetFile()
@@ -226,7 +226,7 @@ Public Class PresetTests
                  End Sub)
     End Sub
 
-    ' ---- Job 47: delete a user preset ----
+    ' ---- Delete a user preset ----
 
     <Fact>
     Public Sub DeletingAUserPresetRemovesItFromListAndFile()
@@ -260,7 +260,7 @@ Public Class PresetTests
                  End Sub)
     End Sub
 
-    ' ---- Job 48: set the default preset ----
+    ' ---- Set the default preset ----
 
     <Fact>
     Public Sub DefaultPresetIsSelectedAtTheNextStart()
@@ -291,7 +291,7 @@ Public Class PresetTests
         End Try
     End Sub
 
-    ' ---- Job 54: Options > Load Defaults ----
+    ' ---- Options > Load Defaults ----
 
     <Fact>
     Public Sub LoadDefaultsResetsSettingsAndStaticPresetsButKeepsUserPresets()

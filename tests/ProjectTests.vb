@@ -4,7 +4,7 @@ Imports Microsoft.VisualBasic.ApplicationServices
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Projects and the command line (jobs 1-12): new, switch, remove, open and save .kdp, arguments,
+''' Projects and the command line: new, switch, remove, open and save .kdp, arguments,
 ''' switches, a second start, drag and drop, the file association and exit.
 ''' </summary>
 Public Class ProjectTests
@@ -89,7 +89,7 @@ Public Class ProjectTests
         End Sub
     End Class
 
-    ' ---- Jobs 7-9: new project, switch projects, remove the active project ----
+    ' ---- New project, switch projects, remove the active project ----
 
     <Fact>
     Public Sub NewProjectsAreSwitchedAndRemovedUntilOneStays()
@@ -110,7 +110,7 @@ Public Class ProjectTests
                  End Sub)
     End Sub
 
-    ' ---- Job 11: Save Job ----
+    ' ---- Save Job ----
 
     <Fact>
     Public Sub SaveJobWritesTheActiveGridToAKdpFile()
@@ -130,7 +130,7 @@ Public Class ProjectTests
                  End Sub, {"one.kdp"}, AddressOf TwoFiles)
     End Sub
 
-    ' ---- Jobs 10 and 1: Open Job, and .kdp files given as arguments ----
+    ' ---- Open Job, and .kdp files given as arguments ----
 
     <Fact>
     Public Sub OpenJobReadsKdpFilesIntoNewProjects()
@@ -201,7 +201,7 @@ Public Class ProjectTests
                  End Sub)
     End Sub
 
-    ' ---- Jobs 2-4: switches ----
+    ' ---- Switches ----
 
     ''' <summary>
     ''' /Restore and /RestoreAll reset the settings (here a saved hidden GOP column), /RestoreAll also
@@ -263,7 +263,7 @@ Public Class ProjectTests
                  End Sub, Nothing, AddressOf TwoFiles)
     End Sub
 
-    ' ---- Job 12: file association ----
+    ' ---- File association ----
 
     ''' <summary>Set and Delete write and remove HKCR\.kdp (Mono keeps it in /etc/mono/registry) after the confirmation.</summary>
     <Fact>
@@ -286,7 +286,7 @@ Public Class ProjectTests
                  End Sub)
     End Sub
 
-    ' ---- Job 6: exit ----
+    ' ---- Exit ----
 
     ''' <summary>Exit saves the recent source folders and the hidden columns; the next start restores them.</summary>
     <Fact>

@@ -1,7 +1,7 @@
 Imports System.Drawing
 
 ''' <summary>
-''' Running the encode list (jobs 31-35 and 39-42): Start over the rows of a project, each row's job
+''' Running the encode list: Start over the rows of a project, each row's job
 ''' type, the engines it starts, the console, cancel, priority and the end of the batch. Clips are
 ''' made with Debian's ffmpeg; the program runs them through the stand-ins of stubs/Engines.
 ''' </summary>
@@ -175,7 +175,7 @@ Public Class RunJobsTests
         f.DialogResult = result
     End Sub
 
-    ' ---- Jobs 31 and 32: Start re-encodes the rows of the current project ----
+    ' ---- Start re-encodes the rows of the current project ----
 
     ''' <summary>One row per preset family, one Start: each row is re-encoded into its own folder under the project.</summary>
     <Fact>
@@ -223,7 +223,7 @@ Public Class RunJobsTests
                  End Sub)
     End Sub
 
-    ' ---- Job 33: demultiplex ----
+    ' ---- Demultiplex ----
 
     <Fact>
     Public Sub DemuxWritesTheVideoAndAudioStreams()
@@ -237,7 +237,7 @@ Public Class RunJobsTests
                  End Sub)
     End Sub
 
-    ' ---- Job 34: ad scan ----
+    ' ---- Ad scan ----
 
     ''' <summary>comskip's cut list, log and Cuttermaran project land in the row's folder, then the source is demultiplexed.</summary>
     <Fact>
@@ -285,7 +285,7 @@ Public Class RunJobsTests
                     End Sub)
     End Sub
 
-    ' ---- Job 35: DVD authoring project ----
+    ' ---- DVD authoring project ----
 
     ''' <summary>
     ''' A DVD preset row that is re-encoded and demultiplexed gets a DVD frame of the preset's norm, also
@@ -329,7 +329,7 @@ Public Class RunJobsTests
                  End Sub)
     End Sub
 
-    ' ---- Job 39: progress and the external-process console ----
+    ' ---- Progress and the external-process console ----
 
     ''' <summary>The stages show while they run; the console shows each command and its output, copies it and hides.</summary>
     <Fact>
@@ -373,7 +373,7 @@ Public Class RunJobsTests
                  End Sub, New Dictionary(Of String, Object) From {{"sShowExtPro", True}})
     End Sub
 
-    ' ---- Job 40: cancel ----
+    ' ---- Cancel ----
 
     ''' <summary>Cancel, confirmed, kills the running encoder and ends the batch before the next row, with no summary.</summary>
     <Fact>
@@ -405,7 +405,7 @@ Public Class RunJobsTests
                  End Sub)
     End Sub
 
-    ' ---- Job 41: process priority ----
+    ' ---- Process priority ----
 
     ''' <summary>Options > Process Priority > High is given to the encoder the run starts (nice below 0).</summary>
     <Fact>
@@ -431,7 +431,7 @@ Public Class RunJobsTests
                  End Sub)
     End Sub
 
-    ' ---- Job 42: summary, deletion of extra files, shutdown countdown ----
+    ' ---- Summary, deletion of extra files, shutdown countdown ----
 
     ''' <summary>The summary lists each output folder; the extra files chosen in Settings are deleted.</summary>
     <Fact>
