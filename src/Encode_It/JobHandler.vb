@@ -20,8 +20,7 @@ Public Class JobHandler
             Dim ver As String = AppInfo.version.ToString
             ' The first line is the version header; the reader strips it, leaving a blank line
             ' that is skipped.
-            Dim tmp = "<FileVersion=" & ver & ">"
-            newFile.WriteLine(tmp)
+            newFile.WriteLine("<FileVersion=" & ver & ">")
             For Each dataGridViewTargets1 As DataGridViewRow In MyDataGrid.Rows
                 For Each dataGridViewTargets1Cell As DataGridViewCell In dataGridViewTargets1.Cells
                     If Not dataGridViewTargets1Cell.OwningColumn.Name = "Comments" Then

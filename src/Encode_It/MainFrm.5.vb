@@ -316,7 +316,7 @@ Partial Class MainFrm
                     'w264 requires dimensions be divisible by 2
                     msg = "Please enter an integer that's a multiple of 2 (i.e. 16,32,48...)"
                     ' Odd values fall through to the focus and message below.
-                    If CInt(intValue Mod 2) >= 1 Then
+                    If intValue Mod 2 >= 1 Then
                     Else
                         Return True
                     End If

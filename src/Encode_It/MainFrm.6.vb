@@ -214,7 +214,7 @@ Partial Friend Class MainFrm
             Dim CropOpt() As String = New String() {"-cropleft", "-cropright", "-croptop", "-cropbottom"}
             Dim Crop_UpDns() As NumericUpDown = New NumericUpDown() {upDnCropLeft, upDnCropRight, upDnCropTop, upDnCropBtm}
             For i = 0 To 3
-                Crop_UpDns(i).Value = CInt(ReplaceWithZero(getInfo(CellValue & "-", CropOpt(i), "-")))
+                Crop_UpDns(i).Value = ReplaceWithZero(getInfo(CellValue & "-", CropOpt(i), "-"))
             Next
             success = True
         Else
@@ -227,7 +227,7 @@ Partial Friend Class MainFrm
             Dim PadOpt() As String = New String() {"-padleft", "-padright", "-padtop", "-padbottom"}
             Dim Pad_UpDns() As NumericUpDown = New NumericUpDown() {UpDnPadLeft, upDnPadRight, UpDnPadTop, upDnPadBtm}
             For i = 0 To 3
-                Pad_UpDns(i).Value = CInt(ReplaceWithZero(getInfo(CellValue & "-", PadOpt(i), "-")))
+                Pad_UpDns(i).Value = ReplaceWithZero(getInfo(CellValue & "-", PadOpt(i), "-"))
             Next
             success = True
         Else
@@ -389,7 +389,7 @@ Partial Friend Class MainFrm
                     Dim myException As New Exception("Name already exists!")
                     If row.Index <> dgCellClicked.RowIndex Then Continue For
                     Try
-                        Dim tBoxText As String = CStr(CType(frm.Controls("Textbox1"), TextBox).Text)
+                        Dim tBoxText As String = CType(frm.Controls("Textbox1"), TextBox).Text
                         ' The name is checked for invalid characters and, when no such file exists,
                         ' by creating and deleting a file with it in the temp folder; any failure
                         ' shows "Enter a valid filename".

@@ -108,8 +108,7 @@ Partial Class MainFrm
     End Sub
     Private Sub DG_CommentsOK(ByVal process As String, ByVal dgvRow As DataGridViewRow)
 
-        Dim strOutMsg As String = process & " Done! " & Now
-        dgvRow.Cells("Comments").Value = strOutMsg
+        dgvRow.Cells("Comments").Value = process & " Done! " & Now
         dgvRow.DefaultCellStyle.ForeColor = Color.Black
         ' Only successful jobs are counted. Black clears an earlier red error on the row.
         JobsCompleted += 1
@@ -398,8 +397,7 @@ Partial Class MainFrm
     Private ReadOnly Property PercentDone() As Double
         Get
             ' Share of the source already processed, e.g. 30 of 120 secs gives 25.
-            Dim dblPercentDone As Double = (strToSeconds() / SrcLengthInSecs) * 100
-            Return dblPercentDone
+            Return (strToSeconds() / SrcLengthInSecs) * 100
         End Get
     End Property
 

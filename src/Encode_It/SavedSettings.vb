@@ -106,11 +106,9 @@ Public Class SavedSettings
             Next
 
             tmp2 = tmp1.Substring(0, x)
-            Dim tStr = tempMovieTitle & ControlChars.NewLine & If(xtra = "", tmp2, tmp2.Substring(0, tmp2.Length - 4) & xtra)
-            Return tStr
+            Return tempMovieTitle & ControlChars.NewLine & If(xtra = "", tmp2, tmp2.Substring(0, tmp2.Length - 4) & xtra)
         Catch ex As ArgumentOutOfRangeException
-            Dim tStr = tempMovieTitle & ControlChars.NewLine & tmp2
-            Return tStr
+            Return tempMovieTitle & ControlChars.NewLine & tmp2
         End Try
 
     End Function

@@ -162,7 +162,7 @@ Public Class TempFilesWindow
     ''' closing.
     ''' </summary>
     Private Sub ScriptWindow_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
-        If e.KeyChar = CType(ChrW(Keys.Escape), Char) Then
+        If e.KeyChar = ChrW(Keys.Escape) Then
             rbSystemTemp.Checked = My.Settings.schkSystemTmp
             rbUserDefinedTemp.Checked = Not My.Settings.schkSystemTmp
             txtTempPath.Text = GetTempDirectory(TempDirType.UserDefined)

@@ -287,8 +287,7 @@ Public Class frmNewPreset
     End Function
 
     Private Function UnDeleteable() As Boolean
-        Dim res = IsInArrayLst(txtPresetName.Text, alStaticRW)
-        Return res
+        Return IsInArrayLst(txtPresetName.Text, alStaticRW)
     End Function
 #End Region
 
@@ -391,8 +390,7 @@ Public Class frmNewPreset
 
     Private Sub EditPreset(ByVal iPreset As String)
         Dim historyCtrls() As Control = New Control() {rbMsc, rbMtp, txtMscPath, cmbDeviceList, cmbDevDir, chkSendToWpd}
-        Dim root As XmlNode = UpdatePresetNode(iPreset, tpAudioCtrls, tpVideoCtrls, tpSettingsCtrls, historyCtrls, False)
-        ReplacePreset(iPreset, root)
+        ReplacePreset(iPreset, UpdatePresetNode(iPreset, tpAudioCtrls, tpVideoCtrls, tpSettingsCtrls, historyCtrls, False))
     End Sub
 #End Region
 

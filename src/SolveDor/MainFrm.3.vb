@@ -430,7 +430,7 @@ Partial Friend Class MainFrm
 
         JobsCompleted = 0
         ' Error counter shown in the summary as errors thrown.
-        EP1.Tag = CInt(0)
+        EP1.Tag = 0
         MyConst.DirLst.Clear()
     End Sub
 
@@ -491,7 +491,7 @@ Partial Friend Class MainFrm
         If processStoppedByUser = False Then
             ' Assigning a Value above Maximum throws, so larger percentages are skipped.
             If e.PercentDone <= (PGB1.Maximum) Then
-                PGB1.Value = CInt(e.PercentDone)
+                PGB1.Value = e.PercentDone
 
                 ' Divides by 1000, e.g. 2,500,000 bytes shows as 2500 KBs.
                 lblProgramData.Text = String.Format("Uploading file:  {0} KBs of {1} KBs", e.TotalBytesSent / 1000, e.TotalBytesToSend / 1000)

@@ -667,8 +667,7 @@ ShowMsg:
         If ProcessName = "" Then ProcessName = Path.GetFileNameWithoutExtension(si.FileName.Replace(ControlChars.Quote, ""))
 
         Dim Contents As String = "{0} Output - {1} - Clip#{2} ({3})"
-        Dim ConsoleTitle As String = String.Format(Contents, ProcessName, MyConst.ActiveProjectName, MyConst.ActiveClipNum, MyConst.ActiveClipName)
-        frmConsole.Text = ConsoleTitle
+        frmConsole.Text = String.Format(Contents, ProcessName, MyConst.ActiveProjectName, MyConst.ActiveClipNum, MyConst.ActiveClipName)
         frmConsole.Clear()
         frmConsole.ConsoleText = String.Format("Command Line:{2}{0} {1} {2}{2}", si.FileName, si.Arguments, vbCrLf)
     End Sub

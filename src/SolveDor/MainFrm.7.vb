@@ -166,8 +166,8 @@ Partial Class MainFrm
         ' e.Argument must be a string array holding the path first and the mode second; a mode
         ' other than "RunOne" or "RunAll" does nothing.
         Dim args() As String = CType(e.Argument, String())
-        Dim path As String = CType(args(0), String)
-        Dim zz As String = CType(args(1), String)
+        Dim path As String = args(0)
+        Dim zz As String = args(1)
 
         Select Case zz
             Case "RunOne"

@@ -374,8 +374,7 @@ Public Module Methods
         If uri.Length <= 0 OrElse Not uri.Contains("/") Then Return String.Empty
         Dim sIndex As Integer = uri.LastIndexOf("/") + 1
         Dim sLen As Integer = uri.Length - sIndex
-        Dim fileName As String = uri.Substring(sIndex, sLen)
-        Return fileName
+        Return uri.Substring(sIndex, sLen)
 
     End Function
 
@@ -515,8 +514,7 @@ Public Module Methods
 
     Private Function getMask(ByVal fname As String) As String
         Dim maskNum As String = getInfo(fname, startMask, endMask)
-        Dim mask As String = startMask & maskNum & endMask
-        Return mask
+        Return startMask & maskNum & endMask
     End Function
 
     Private Function maskFound(ByVal fname As String) As Boolean
@@ -650,8 +648,7 @@ Public Module Methods
     Friend Function ReadFile(ByVal fullPath As String) As String
         Try
             Using sr As StreamReader = File.OpenText(fullPath)
-                Dim s As String = sr.ReadToEnd
-                Return s.Trim
+                Return sr.ReadToEnd.Trim
             End Using
         Catch ex As Exception
             ErrorLogger(ex)

@@ -51,8 +51,7 @@ Friend Class ffmpegInfo
     Public Function fileSizeInMB() As String
         Try
             Dim FileSizeInBytes As Long = My.Computer.FileSystem.GetFileInfo(fileName).Length
-            Dim SizeInMB As String = CType((FileSizeInBytes / 1000000), String)
-            Return SizeInMB
+            Return CType((FileSizeInBytes / 1000000), String)
         Catch ex As Exception
             Return "0"
         End Try
@@ -272,8 +271,7 @@ ErrorHandler:
         ' Chains codec and color space text to find the start of the size field, so a change to
         ' either parser shifts this one. The size ends at "[SAR ... DAR ...]", or at the next ","
         ' on a line with no such part (an .flv source).
-        Dim res As String = getInfo(DefaultVideo, colorSpace() & ", ", If(DefaultVideo.Contains("["), "[", ","))
-        Return res
+        Return getInfo(DefaultVideo, colorSpace() & ", ", If(DefaultVideo.Contains("["), "[", ","))
     End Function
     Public Function ResolutionSz() As Size
         Dim h As Integer = CInt(ResHorizontal())
@@ -386,8 +384,7 @@ ErrorHandler:
         ' The result runs from the start of startStr through the end of endStr. A missing startStr
         ' makes IndexOf throw, so callers check Contains first.
         EIndex = (searchStr.IndexOf(endStr, sIndex) + endStr.Length)
-        Dim subst As String = searchStr.Substring(sIndex, EIndex - sIndex)
-        Return Trim(subst)
+        Return Trim(searchStr.Substring(sIndex, EIndex - sIndex))
     End Function
 
     Private Function addQuotes(ByVal strIn As String) As String

@@ -62,8 +62,7 @@ Module wpdDevices
         ' along with blank lines.
         If e.Data <> "" Then
             ' Example: "Name:Player" becomes "Name: Player".
-            Dim data As String = e.Data.Replace(":", ": ")
-            wpdDataList.Add(data)
+            wpdDataList.Add(e.Data.Replace(":", ": "))
         End If
     End Sub
 

@@ -67,8 +67,7 @@ Public Class KissData
     Protected Shared Function CreateXml() As XmlDocument
         Dim utfDoc As New XmlDocument
         ' The declaration goes in before the root, because a document holds only one root element.
-        Dim xDeclar As XmlDeclaration = utfDoc.CreateXmlDeclaration("1.0", "utf-8", String.Empty)
-        utfDoc.AppendChild(xDeclar)
+        utfDoc.AppendChild(utfDoc.CreateXmlDeclaration("1.0", "utf-8", String.Empty))
 
         Dim rootElem As XmlElement = utfDoc.CreateElement(cAppData)
         utfDoc.AppendChild(rootElem)
