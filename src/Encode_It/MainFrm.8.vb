@@ -205,12 +205,12 @@ Partial Friend Class MainFrm
                     cmbResolution.Items.AddRange(NTSC_Resolutions)
                     txtFrameRate.Text = "29.97"
 
-                    ' These are fixed positions in cmbPresets. Positions 2 and 3 switch to NTSC,
-                    ' and 0 and 1 switch to PAL; any other position keeps ActivePresetIndex.
+                    ' These are fixed positions in cmbPresets. A PAL preset switches to its NTSC twin,
+                    ' and an NTSC preset to its PAL twin; any other position keeps ActivePresetIndex.
                     Select Case cmbPresets.SelectedIndex
-                        Case 2
+                        Case frameJobType.C_PAL_Wide
                             ActivePresetIndex = frameJobType.A_NTSC_Wide
-                        Case 3
+                        Case frameJobType.D_PAL_Full
                             ActivePresetIndex = frameJobType.B_NTSC_Full
                     End Select
                 ElseIf cmb.Text = "PAL" Then
@@ -218,9 +218,9 @@ Partial Friend Class MainFrm
                     txtFrameRate.Text = "25.0"
 
                     Select Case cmbPresets.SelectedIndex
-                        Case 0
+                        Case frameJobType.A_NTSC_Wide
                             ActivePresetIndex = frameJobType.C_PAL_Wide
-                        Case 1
+                        Case frameJobType.B_NTSC_Full
                             ActivePresetIndex = frameJobType.D_PAL_Full
                     End Select
                 End If

@@ -631,8 +631,8 @@ Partial Friend Class MainFrm
 
             Case Else
 
-                ' Any other shortcut gets 4, which is the same value as Encode alone.
-                JobType = 4
+                ' Any other shortcut gets E_ReEncodeAllOptions, the value of Encode alone.
+                JobType = JobEnct.E_ReEncodeAllOptions
 
         End Select
         Return JobType
@@ -779,7 +779,7 @@ Partial Friend Class MainFrm
 
         ' The preset is set back to the first entry before the settings reset. The paths and file
         ' list are then rebuilt from the default settings.
-        Me.cmbPresets.SelectedIndex = 0 'Select none,None
+        Me.cmbPresets.SelectedIndex = frameJobType.A_NTSC_Wide
         My.Settings.Reset()
         Me.RestoreSourceOutputPaths()
         Me.RestoreFiles(e)

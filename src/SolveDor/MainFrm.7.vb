@@ -98,10 +98,10 @@ Partial Class MainFrm
         Dim clsff As FileAssocation
         Dim CmdLnArgs As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Application.CommandLineArgs()
         If CmdLnArgs.Count >= 1 Then
-            Dim AC_Action As String = CommandLnLst(1)
-            Dim AC_Pack As String = CommandLnLst(0)
-            ' Select Case True runs only the first matching branch, so CommandLnLst(1) wins over
-            ' CommandLnLst(0) when both are given. Settings are reset before the presets are
+            Dim AC_Action As String = CommandLnLst(CommandLnItems.ClaRestoreAll)
+            Dim AC_Pack As String = CommandLnLst(CommandLnItems.ClaRestore)
+            ' Select Case True runs only the first matching branch, so /RestoreAll wins over
+            ' /Restore when both are given. Settings are reset before the presets are
             ' rebuilt.
             Select Case True
                 Case CmdLnArgs.Contains(AC_Action)

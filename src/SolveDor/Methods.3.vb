@@ -884,10 +884,10 @@ Public Module Methods
 
         hiddenColsList = New List(Of String)(defaultHiddenCols)
 
-        CropPadSize = MyConst.CommandLnLst(2)
-        FullPath = MyConst.CommandLnLst(3)
-        Options = MyConst.CommandLnLst(4)
-        ClipDurInSecs = MyConst.CommandLnLst(5)
+        CropPadSize = MyConst.CommandLnLst(MyConst.CommandLnItems.ClaShowAllCols)
+        FullPath = MyConst.CommandLnLst(MyConst.CommandLnItems.ClaShowCPR)
+        Options = MyConst.CommandLnLst(MyConst.CommandLnItems.ClaShowExOptions)
+        ClipDurInSecs = MyConst.CommandLnLst(MyConst.CommandLnItems.ClaShowJobType)
 
         If argsList.Contains(CropPadSize) Then
             UpdateTitle(CropPadSize)
