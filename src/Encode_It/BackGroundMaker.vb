@@ -18,7 +18,7 @@ Class BackGroundMaker
     Private fName As String
     Private MyFont As Font
     Private foreColor As Color
-    Private TextRectangles0 As Collection = New Collection
+    Private textRectangles As Collection = New Collection
     Private drawnRectS As Rectangle
     Private drawnRectF As Rectangle
 
@@ -138,7 +138,7 @@ ByVal iBackGroundColor As Color, _
 
     Public ReadOnly Property tRectCollection() As Collection
         Get
-            Return TextRectangles0
+            Return textRectangles
         End Get
 
     End Property
@@ -170,7 +170,7 @@ ByVal iBackGroundColor As Color, _
 
         If IsNothing(Name) Then Return Nothing
         ' A name that is not a key in the collection makes Item throw ArgumentException.
-        Return TextRectangles0.Item(Name)
+        Return textRectangles.Item(Name)
 
     End Function
 

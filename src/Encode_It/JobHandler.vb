@@ -21,12 +21,12 @@ Public Class JobHandler
             ' The first line is the version header; the reader strips it, leaving a blank line
             ' that is skipped.
             newFile.WriteLine("<FileVersion=" & ver & ">")
-            For Each dataGridViewTargets1 As DataGridViewRow In MyDataGrid.Rows
-                For Each dataGridViewTargets1Cell As DataGridViewCell In dataGridViewTargets1.Cells
-                    If Not dataGridViewTargets1Cell.OwningColumn.Name = "Comments" Then
+            For Each row As DataGridViewRow In MyDataGrid.Rows
+                For Each cell As DataGridViewCell In row.Cells
+                    If Not cell.OwningColumn.Name = "Comments" Then
                         ' Each row becomes one line of <Column=Value> tags. Comments are never
                         ' saved.
-                        lTemp += ("<" & dataGridViewTargets1Cell.OwningColumn.Name & "=" & dataGridViewTargets1Cell.Value & ">")
+                        lTemp += ("<" & cell.OwningColumn.Name & "=" & cell.Value & ">")
                     End If
                 Next
                 newFile.WriteLine(lTemp)

@@ -483,14 +483,14 @@ Partial Friend Class MainFrm
         End If
 
         If NewItemSelected = "" Then NewItemSelected = cmbControl.Text
-        Dim cBoth As Integer = cmbControl.Items.Count - 1
+        Dim lastIndex As Integer = cmbControl.Items.Count - 1
         Dim lInArray As Boolean = IsInArrayLst(NewItemSelected, New ArrayList(cmbControl.Items))
 
         If Not lInArray Then
 
-            ' The list is capped at five items. Example: with A,B,C,D,E (cBoth = 4) and new F, E
+            ' The list is capped at five items. Example: with A,B,C,D,E (lastIndex = 4) and new F, E
             ' is dropped and the list becomes F,A,B,C,D.
-            Select Case cBoth
+            Select Case lastIndex
                 Case Is <= -1
                     cmbControl.Items.Add(NewItemSelected)
 

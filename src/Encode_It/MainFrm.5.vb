@@ -420,11 +420,11 @@ Partial Class MainFrm
             Dim sFrameRate As String = txtFrameRate.Text
             Dim sAspectRatio As String = getText(cmbAspectRatio)
             Dim cpr As String
-            Dim lvid As String
+            Dim cropPadState As String
             Dim fJobType As frameJobType = ActivePresetIndex
             If chkKeepDAR.Checked And chkKeepDAR.Enabled Then
                 cpr = getCropPadResize(True, AspectRatioStrToDbl(sAspectRatio), DAR, fJobType)
-                lvid = Space(1) & "Off | Off"
+                cropPadState = Space(1) & "Off | Off"
             Else
                 Dim stCrop, stPad As String
                 stCrop = "Off"
@@ -432,7 +432,7 @@ Partial Class MainFrm
                 cpr = getCropPadResize(False)
                 If cpr.Contains("-crop") Then stCrop = "On"
                 If cpr.Contains("-pad") Then stPad = "On"
-                lvid = Space(1) & stCrop & " | " & stPad
+                cropPadState = Space(1) & stCrop & " | " & stPad
             End If
             Dim exOpt As String = GetExtraOptions()
 
@@ -486,7 +486,7 @@ Partial Class MainFrm
             ' 2 is the duration counter, where 0 means the whole clip.
             Dim itemToAdd() As String = {CStr(DG1.Rows.Count + 1), fullPath, decCurDuration.ToString, fJobType, fileName, _
             sDuration, cpr, vSettings, sAspectRatio, sFrameRate, sVBitrate, sGOP, _
-            bHQ, sLastDeint, b2Pass, lvid, sAudioCodec, sSamplingFreq, _
+            bHQ, sLastDeint, b2Pass, cropPadState, sAudioCodec, sSamplingFreq, _
             sAudioBitrate, sAudioChannels, bReCode, bRemoveAd, bDemux, exOpt}
 
             ' DoEvents lets pending UI messages run before the grid is changed.

@@ -159,12 +159,12 @@ Partial Friend Class MainFrm
                 Case "- Ad(s)", "Encode", "Demux"
 
                     dgCellClicked.Value = (Not CBool(str)).ToString
-                    Dim dgAudio As DataGridViewCell = DG1.Item("Encode", rowIndex)
-                    Dim dgEncode As DataGridViewCell = DG1.Item("- Ad(s)", rowIndex)
-                    Dim dgDemux As DataGridViewCell = DG1.Item("Demux", rowIndex)
+                    Dim encodeCell As DataGridViewCell = DG1.Item("Encode", rowIndex)
+                    Dim adsCell As DataGridViewCell = DG1.Item("- Ad(s)", rowIndex)
+                    Dim demuxCell As DataGridViewCell = DG1.Item("Demux", rowIndex)
                     ' Arguments go in the order Demux, "- Ad(s)", Encode. When all three are off,
                     ' the clicked option is switched back on, so at least one stays checked.
-                    Dim iRowChkd As Byte = BinaryToByte(CBool(dgDemux.Value), CBool(dgEncode.Value), CBool(dgAudio.Value))
+                    Dim iRowChkd As Byte = BinaryToByte(CBool(demuxCell.Value), CBool(adsCell.Value), CBool(encodeCell.Value))
                     ' if all three options remain unchecked, set value to true to keep one option checked
                     If iRowChkd <= 0 Then dgCellClicked.Value = True
 

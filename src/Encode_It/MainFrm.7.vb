@@ -281,8 +281,8 @@ Partial Class MainFrm
         If DG1.RowCount <= 0 Then Exit Sub
 
         'Get the file name
-        Dim pjFileName As SaveFileDialog = New SaveFileDialog
-        With pjFileName
+        Dim saveDialog As SaveFileDialog = New SaveFileDialog
+        With saveDialog
             .Filter = "Kiss Job File(*.kdp)|*.kdp"
             .Title = "Save Job File As"
             .InitialDirectory = CurDir()
@@ -293,10 +293,10 @@ Partial Class MainFrm
             If .ShowDialog(Me) <> DialogResult.OK Then Exit Sub
         End With
 
-        If pjFileName.FileName <> "" Then
-            Dim wpfgv As New JobHandler(pjFileName.FileName, DG1)
+        If saveDialog.FileName <> "" Then
+            Dim jobWriter As New JobHandler(saveDialog.FileName, DG1)
 
-            wpfgv.WriteGridToFileOrMemory()
+            jobWriter.WriteGridToFileOrMemory()
 
         End If
 
@@ -304,8 +304,8 @@ Partial Class MainFrm
 
     Private Sub tsMI_OpenJob_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsMI_OpenJob.Click, tsMnuOpenFiles.Click
 
-        Dim openKdbFile As New OpenFileDialog
-        With openKdbFile
+        Dim openDialog As New OpenFileDialog
+        With openDialog
             .Filter = "Kiss project file(*.kdp)|*.kdp"
             .Title = "Select project file to open"
             .InitialDirectory = CurDir()
@@ -314,7 +314,7 @@ Partial Class MainFrm
             .ShowDialog(Me)
         End With
 
-        For Each fileName As String In openKdbFile.FileNames
+        For Each fileName As String In openDialog.FileNames
             ' EndsWith is case-sensitive, so a name ending in ".KDP" is skipped. A cancelled
             ' dialog gives no file names, so nothing is added.
             If System.IO.File.Exists(fileName) And fileName.EndsWith(".kdp") Then

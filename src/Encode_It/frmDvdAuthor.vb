@@ -275,10 +275,9 @@ Partial Public Class frmDvdAuthor
             ' When rectangles overlap, the first one in collection order takes the click.
             For Each tRect As TextRectangle In bgm.tRectCollection
                 If tRect.Rectangle.Contains(e.Location) Then
-                    ' YPos holds the horizontal offset and XPos the vertical one. For a rectangle
-                    ' at (10,20) clicked at (15,30), the offset is (5,-10).
-                    Dim YPos As Integer = Math.Abs(tRect.Rectangle.Location.X - e.X), XPos As Integer = tRect.Rectangle.Location.Y - e.Y
-                    Dim TextClickedOnPoint As Point = New Point(YPos, XPos)
+                    ' For a rectangle at (10,20) clicked at (15,30), the offset is (5,-10).
+                    Dim offsetX As Integer = Math.Abs(tRect.Rectangle.Location.X - e.X), offsetY As Integer = tRect.Rectangle.Location.Y - e.Y
+                    Dim TextClickedOnPoint As Point = New Point(offsetX, offsetY)
                     RaiseEvent TextRectSelected(tRect)
                     tRect.OffsetLocation = TextClickedOnPoint
                     objClickedSomething = True

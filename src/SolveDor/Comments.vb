@@ -23,28 +23,28 @@ Public Module ShowFiles
         Dim Patterns() As String = New String() {"*.exe", "*.dll", "*.ini"}
 
         Dim res As String
-        Dim fN As String
-        Dim dN As String
-        Dim spaces As String = ""
+        Dim fileExists As String
+        Dim fileName As String
+        Dim listing As String = ""
 
         Try
             For Each p As String In Patterns
                 ' GetFiles throws DirectoryNotFoundException when Engines\ is missing. That is
                 ' caught below and turned into a message.
                 For Each f As System.IO.FileInfo In EngineDir.GetFiles(p)
-                    dN = f.Name
-                    fN = f.Exists.ToString()
+                    fileName = f.Name
+                    fileExists = f.Exists.ToString()
                     ' Name, Exists and full path are tab-separated to line up under FileHeader's
                     ' columns; the file version follows.
-                    spaces &= String.Format("{0}{4}{1}{4}{2}{4}{5}{3}", dN, fN, f.FullName, vbCrLf, vbTab, fileVer(f.FullName))
+                    listing &= String.Format("{0}{4}{1}{4}{2}{4}{5}{3}", fileName, fileExists, f.FullName, vbCrLf, vbTab, fileVer(f.FullName))
                 Next
             Next
             ' A required file that is missing is listed too, as not found.
             For Each needed As String In FilesNeeded
                 Dim neededPath As String = IO.Path.Combine(EngineDir.FullName, needed)
-                If Not IO.File.Exists(neededPath) Then spaces &= String.Format("{0}{4}{1}{4}{2}{4}{5}{3}", needed, False.ToString, neededPath, vbCrLf, vbTab, fileVer(neededPath))
+                If Not IO.File.Exists(neededPath) Then listing &= String.Format("{0}{4}{1}{4}{2}{4}{5}{3}", needed, False.ToString, neededPath, vbCrLf, vbTab, fileVer(neededPath))
             Next
-            Return spaces
+            Return listing
         Catch ex As IO.DirectoryNotFoundException
             Return String.Format("One or more of the required files were not found " & _
                                  "in the '{0}' folder current working directory." & _
@@ -55,13 +55,13 @@ Public Module ShowFiles
     End Function
 
     Public Function FeatureStatus() As String
-        Dim spaces As String = ""
+        Dim listing As String = ""
 
         For Each ft As Feature In BuildFeatures.Features
-            spaces &= String.Format("{0}{4}{1}{4}{2}{3}", ft.Name, ft.Enabled.ToString, ft.Key, vbCrLf, vbTab)
+            listing &= String.Format("{0}{4}{1}{4}{2}{3}", ft.Name, ft.Enabled.ToString, ft.Key, vbCrLf, vbTab)
         Next
 
-        Return spaces
+        Return listing
     End Function
 
     Private Function fileVer(ByVal app As String) As String

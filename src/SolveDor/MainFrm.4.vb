@@ -348,7 +348,7 @@ Partial Friend Class MainFrm
         End If
 
         Try
-            Dim aNow As String
+            Dim audioArgs As String
 
             'Declare and define ffmpeg
             Dim MyProcess As System.Diagnostics.Process = _
@@ -366,19 +366,19 @@ Partial Friend Class MainFrm
                 System.IO.Path.Combine(MovieOutputDir, filenameNoExt & "." & _
                                        DemuxAudioFmt)
 
-            aNow = ""
+            audioArgs = ""
 
             Select Case DemuxAudioFmt.ToLower
                 Case "wav"
 
-                    aNow = _
+                    audioArgs = _
                         String.Format("{0}-y {1}", aCodecString(DemuxAudioFmt), addQuotes(DemuxedAudioPath))
 
                 ' An empty format means there is no audio stream. A placeholder text file stands
                 ' in for the audio path so later steps still find a file.
                 Case ""
 
-                    aNow = " -an "
+                    audioArgs = " -an "
                     DemuxedAudioPath = _
                         System.IO.Path.Combine(MovieOutputDir, "NoAudioStreamFound.mp2")
                     My.Computer.FileSystem.WriteAllText(DemuxedAudioPath, "No Audio Stream Found!", False)
@@ -386,7 +386,7 @@ Partial Friend Class MainFrm
                 Case Else
                     ' Any other format is a stream copy, and its name is passed to ffmpeg's -f as
                     ' given.
-                    aNow = _
+                    audioArgs = _
                         String.Format("-acodec copy -f {0} -y {1}", DemuxAudioFmt, addQuotes(DemuxedAudioPath))
 
             End Select
@@ -399,7 +399,7 @@ Partial Friend Class MainFrm
                         addQuotes(dMpgFileIn), _
                         duration, _
                         addQuotes(DemuxedVideoPath), _
-                        aNow)
+                        audioArgs)
 
             'start process
             If processStoppedByUser Then
@@ -643,15 +643,15 @@ Partial Friend Class MainFrm
         ' CInt(True) is -1, and squaring turns it into 1, so each flag becomes the character "1"
         ' or "0". Encode comes first and Demux last. Example: Demux on, Ads off, Encode on gives
         ' "101".
-        Dim bin0a As String = (CInt(EncodeBit2) ^ 2).ToString & (CInt(adsBit1) ^ 2).ToString & (CInt(demuxBit0) ^ 2).ToString
+        Dim bits As String = (CInt(EncodeBit2) ^ 2).ToString & (CInt(adsBit1) ^ 2).ToString & (CInt(demuxBit0) ^ 2).ToString
 
         Dim num, n As Byte
 
-        For n = 1 To Len(bin0a)
+        For n = 1 To Len(bits)
 
             ' This reads the string from the right with weight 2^(n-1), so "101" gives 1 + 0 + 4 =
             ' 5. The result is always in the range 0 to 7.
-            num = num + CDbl(Mid$(bin0a, Len(bin0a) - n + 1, 1)) * 2 ^ (n - 1)
+            num = num + CDbl(Mid$(bits, Len(bits) - n + 1, 1)) * 2 ^ (n - 1)
 
         Next
 

@@ -255,26 +255,26 @@ Partial Friend Class MainFrm
             End While
             ' s argument passed to CaldeLinSettingsString
             p = String.Format("-s {0}x{1}", newW, newH)
-            Dim pOne, psTwo, pResult As String
-            pOne = ""
-            psTwo = ""
+            Dim topOption, bottomOption, pResult As String
+            topOption = ""
+            bottomOption = ""
             pResult = ""
             ' A negative half means the new height is too tall, so the excess is cropped. A
             ' positive half is padded. Zero needs neither.
             Select Case HalfNewH
                 Case Is < 0
-                    pOne = "-croptop"
-                    psTwo = "-cropbottom"
+                    topOption = "-croptop"
+                    bottomOption = "-cropbottom"
                 Case Is > 0
-                    pOne = "-padtop"
-                    psTwo = "-padbottom"
+                    topOption = "-padtop"
+                    bottomOption = "-padbottom"
                 Case 0
                     Return p
             End Select
             ' Gives, e.g., "-s 720x640 -croptop 80 -cropbottom 80", or "-s 720x360 -padtop 60
             ' -padbottom 60" for a 16:9 source into 4:3. Abs drops the sign used to choose crop or
             ' pad.
-            pResult = String.Format("{0} {2} {1} {3} {1}", p, Math.Abs(CInt(HalfNewH)), pOne, psTwo)
+            pResult = String.Format("{0} {2} {1} {3} {1}", p, Math.Abs(CInt(HalfNewH)), topOption, bottomOption)
             Return pResult
         Catch ex As Exception
             ' On any failure the error is logged and the caller gets zero top and bottom padding

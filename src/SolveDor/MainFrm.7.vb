@@ -98,22 +98,22 @@ Partial Class MainFrm
         Dim clsff As FileAssocation
         Dim CmdLnArgs As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Application.CommandLineArgs()
         If CmdLnArgs.Count >= 1 Then
-            Dim AC_Action As String = CommandLnLst(CommandLnItems.ClaRestoreAll)
-            Dim AC_Pack As String = CommandLnLst(CommandLnItems.ClaRestore)
+            Dim restoreAllSwitch As String = CommandLnLst(CommandLnItems.ClaRestoreAll)
+            Dim restoreSwitch As String = CommandLnLst(CommandLnItems.ClaRestore)
             ' Select Case True runs only the first matching branch, so /RestoreAll wins over
             ' /Restore when both are given. Settings are reset before the presets are
             ' rebuilt.
             Select Case True
-                Case CmdLnArgs.Contains(AC_Action)
+                Case CmdLnArgs.Contains(restoreAllSwitch)
                     clsff = New FileAssocation(".kdp", "", "", "", True)
                     My.Settings.Reset()
                     CreateNewPreset(PresetTypes.xmlStaticPresets)
                     CreateNewPreset(PresetTypes.xmlUserPresets)
-                    UpdateTitle(AC_Action)
-                Case CmdLnArgs.Contains(AC_Pack)
+                    UpdateTitle(restoreAllSwitch)
+                Case CmdLnArgs.Contains(restoreSwitch)
                     My.Settings.Reset()
                     CreateNewPreset(PresetTypes.xmlStaticPresets)
-                    UpdateTitle(AC_Pack)
+                    UpdateTitle(restoreSwitch)
             End Select
 
             ' This check runs whether or not either branch above matched.
@@ -167,9 +167,9 @@ Partial Class MainFrm
         ' other than "RunOne" or "RunAll" does nothing.
         Dim args() As String = CType(e.Argument, String())
         Dim path As String = args(0)
-        Dim zz As String = args(1)
+        Dim runMode As String = args(1)
 
-        Select Case zz
+        Select Case runMode
             Case "RunOne"
                 A_RunJob(path)
             Case "RunAll"

@@ -293,14 +293,14 @@ Partial Class MainFrm
 ' gains "-b 1000k", e.g. "5" gives "-qscale 5 -b 1000k". "1:1 Copy" is not matched here, so
 ' vBitRateArg keeps its pass-1 value.
 Jump:
-                    Dim aBofSQ As String = "-b 9000k"
-                    Dim aBofVQ As String = "-b 1000k"
+                    Dim sameQualityRate As String = "-b 9000k"
+                    Dim qscaleRate As String = "-b 1000k"
                     If vBitRate.Contains("Same Quality") Then
-                        vBitRateArg = String.Format("-sameq {0}", aBofSQ)
+                        vBitRateArg = String.Format("-sameq {0}", sameQualityRate)
                     Else
                         If IsNumeric(vBitRate) Then
                             If CDbl(vBitRate) >= 2 And CDbl(vBitRate) <= 31 Then
-                                vBitRateArg = String.Format("-qscale {0} {1}", vBitRate, aBofVQ)
+                                vBitRateArg = String.Format("-qscale {0} {1}", vBitRate, qscaleRate)
                             Else
                                 vBitRateArg = String.Format("-b {0}k", vBitRate)
                             End If

@@ -165,9 +165,9 @@ Public Module Methods
     Friend Function AspectRatioStrToDbl(ByVal AspectRatioAsString As String) As Double
         Dim aRatio As Double
         If Regex.IsMatch(AspectRatioAsString, "^\d+[:/]\d+$") Then
-            Dim op0 As Double = CDbl(Regex.Match(AspectRatioAsString, "^\d*(?=[:/]\d*$)").Value)
-            Dim op1 As Double = CDbl(Regex.Match(AspectRatioAsString, "(?<=^\d*[:/])\d*$").Value)
-            aRatio = op0 / op1
+            Dim numerator As Double = CDbl(Regex.Match(AspectRatioAsString, "^\d*(?=[:/]\d*$)").Value)
+            Dim denominator As Double = CDbl(Regex.Match(AspectRatioAsString, "(?<=^\d*[:/])\d*$").Value)
+            aRatio = numerator / denominator
             Return aRatio
         End If
         Return 0
@@ -872,10 +872,10 @@ Public Module Methods
     End Function
 
     Friend Function DiagnosticColsLst() As List(Of String)
-        Dim CropPadSize As String, _
-            FullPath As String, _
-            ClipDurInSecs As String, _
-            Options As String
+        Dim showAllSwitch As String, _
+            showCprSwitch As String, _
+            showJobTypeSwitch As String, _
+            showExtraOptionsSwitch As String
 
         Dim hiddenColsList As New List(Of String)
         Dim argsList As New ArrayList(My.Application.CommandLineArgs)
@@ -884,29 +884,29 @@ Public Module Methods
 
         hiddenColsList = New List(Of String)(defaultHiddenCols)
 
-        CropPadSize = MyConst.CommandLnLst(MyConst.CommandLnItems.ClaShowAllCols)
-        FullPath = MyConst.CommandLnLst(MyConst.CommandLnItems.ClaShowCPR)
-        Options = MyConst.CommandLnLst(MyConst.CommandLnItems.ClaShowExOptions)
-        ClipDurInSecs = MyConst.CommandLnLst(MyConst.CommandLnItems.ClaShowJobType)
+        showAllSwitch = MyConst.CommandLnLst(MyConst.CommandLnItems.ClaShowAllCols)
+        showCprSwitch = MyConst.CommandLnLst(MyConst.CommandLnItems.ClaShowCPR)
+        showExtraOptionsSwitch = MyConst.CommandLnLst(MyConst.CommandLnItems.ClaShowExOptions)
+        showJobTypeSwitch = MyConst.CommandLnLst(MyConst.CommandLnItems.ClaShowJobType)
 
-        If argsList.Contains(CropPadSize) Then
-            UpdateTitle(CropPadSize)
+        If argsList.Contains(showAllSwitch) Then
+            UpdateTitle(showAllSwitch)
             hiddenColsList.Clear()
             Return hiddenColsList
         End If
 
-        If argsList.Contains(FullPath) Then
-            UpdateTitle(FullPath)
+        If argsList.Contains(showCprSwitch) Then
+            UpdateTitle(showCprSwitch)
             hiddenColsList.Remove("CropPadSize")
         End If
 
-        If argsList.Contains(Options) Then
-            UpdateTitle(Options)
+        If argsList.Contains(showExtraOptionsSwitch) Then
+            UpdateTitle(showExtraOptionsSwitch)
             hiddenColsList.Remove("Options")
         End If
 
-        If argsList.Contains(ClipDurInSecs) Then
-            UpdateTitle(ClipDurInSecs)
+        If argsList.Contains(showJobTypeSwitch) Then
+            UpdateTitle(showJobTypeSwitch)
             hiddenColsList.Remove("JobType")
         End If
 
