@@ -129,10 +129,10 @@ Public Class ScriptWindow
         End Try
     End Sub
 
-    Private Function createTempDir(ByVal fname As String) As String
-        fname = rtnAppTmpDir(Path.GetFullPath(fname))
-        fname = Directory.CreateDirectory(fname).FullName
-        Return fname
+    Private Function createTempDir(ByVal dirPath As String) As String
+        dirPath = rtnAppTmpDir(Path.GetFullPath(dirPath))
+        dirPath = Directory.CreateDirectory(dirPath).FullName
+        Return dirPath
     End Function
     Private Function rtnAppTmpDir(ByVal dir As String) As String
 

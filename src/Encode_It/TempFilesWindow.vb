@@ -9,7 +9,7 @@ Public Class TempFilesWindow
     ''' </summary>
     Private SaveOnClose As Boolean = False
 
-    Private Sub ScriptWindow_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub TempFilesWindow_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If SaveOnClose = True Then
             My.Settings.sDefaultTempPath = txtTempPath.Text
             My.Settings.schkSystemTmp = rbSystemTemp.Checked
@@ -23,7 +23,7 @@ Public Class TempFilesWindow
         tempPathTxtBox.Focus()
     End Sub
 
-    Private Sub ScriptWindow_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub TempFilesWindow_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' The two radio buttons share a group, so checking one clears the other; the designer
         ' starts with the system default checked.
         rbUserDefinedTemp.Checked = Not My.Settings.schkSystemTmp
@@ -111,10 +111,10 @@ Public Class TempFilesWindow
         End Try
     End Sub
 
-    Private Function createTempDir(ByVal fname As String) As String
-        fname = rtnAppTmpDir(System.IO.Path.GetFullPath(fname))
-        fname = System.IO.Directory.CreateDirectory(fname).FullName
-        createTempDir = fname
+    Private Function createTempDir(ByVal dirPath As String) As String
+        dirPath = rtnAppTmpDir(System.IO.Path.GetFullPath(dirPath))
+        dirPath = System.IO.Directory.CreateDirectory(dirPath).FullName
+        createTempDir = dirPath
     End Function
 
     ''' <summary>
@@ -161,7 +161,7 @@ Public Class TempFilesWindow
     ''' KeyPreview lets Escape reach the form from any control; it restores the saved choice without
     ''' closing.
     ''' </summary>
-    Private Sub ScriptWindow_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub TempFilesWindow_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         If e.KeyChar = ChrW(Keys.Escape) Then
             rbSystemTemp.Checked = My.Settings.schkSystemTmp
             rbUserDefinedTemp.Checked = Not My.Settings.schkSystemTmp

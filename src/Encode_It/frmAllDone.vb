@@ -37,7 +37,7 @@ Public Class frmAllDone
       End If
    End Sub
 
-   Private Sub Label1_Click(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblBtnHolder.MouseClick
+   Private Sub lblBtnHolder_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblBtnHolder.MouseClick
       Methods.btnDonationClicked(e.Button)
    End Sub
 

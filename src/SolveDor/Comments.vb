@@ -99,12 +99,12 @@ Partial Public Class frmComments
 
     ' Set our text box to read...
     ' Characters remaining: XXX
-    Private Sub txtMessage_TextChanged(ByVal sender As Object, _
+    Private Sub txtDetails_TextChanged(ByVal sender As Object, _
     ByVal e As System.EventArgs) Handles txtDetails.TextChanged
         lblCharsLeft.Text = txtCharsLeft
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, _
+    Private Sub frmComments_Load(ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles MyBase.Load
         lblCharsLeft.Text = txtCharsLeft
 
@@ -130,7 +130,7 @@ Partial Public Class frmComments
 
     End Sub
 
-    Private Sub txtMessage_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtDetails.Validating
+    Private Sub txtDetails_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtDetails.Validating
         ' Moving to Close or a reason button skips the 20-character check, so the reason can be
         ' changed before the text is finished.
         Select Case ActiveControl.Name

@@ -438,21 +438,21 @@ Partial Friend Class MainFrm
         Try
             'General process is able to open the fileToOpen.
             'The processPath is the specific executable to run the fileToOpen
-            Dim fileTo_Open As New Process
+            Dim openProcess As New Process
             'In case processPath = "", the fileToOpen is opened by its associated program
             If processPath = "" Then
-                fileTo_Open.StartInfo = New ProcessStartInfo(fileToOpen)
+                openProcess.StartInfo = New ProcessStartInfo(fileToOpen)
             Else
-                fileTo_Open.StartInfo = New ProcessStartInfo(processPath, fileToOpen)
+                openProcess.StartInfo = New ProcessStartInfo(processPath, fileToOpen)
             End If
 
             ' Must be set before Start, otherwise Exited is never raised. With no
             ' SynchronizingObject, Exited arrives on a thread-pool thread.
-            fileTo_Open.EnableRaisingEvents = True
-            AddHandler fileTo_Open.Exited, AddressOf killProcess
-            fileTo_Open.Start()
+            openProcess.EnableRaisingEvents = True
+            AddHandler openProcess.Exited, AddressOf killProcess
+            openProcess.Start()
             ' Ids are kept until ClearAll empties the list at the next run.
-            processesRunning.Add(fileTo_Open.Id)
+            processesRunning.Add(openProcess.Id)
         Catch ex As ComponentModel.Win32Exception
             MsgBox(ex.Message)
             Methods.ErrorLogger(ex, "")
@@ -598,11 +598,11 @@ Partial Friend Class MainFrm
     Private Sub preProcessClear(Optional ByVal processStage As String = "")
         encodeSw.Stop() : demuxSw.Stop()
         ' Timers are created only by the stages that ran, so any of them may still be Nothing.
-        For Each intCount As System.Timers.Timer In New System.Timers.Timer() {demuxProgressTimer, comskipProgressTimer, encodeProgressTimer}
-            If intCount Is Nothing = False Then
-                intCount.Stop() : intCount.Close()
+        For Each progressTimer As System.Timers.Timer In New System.Timers.Timer() {demuxProgressTimer, comskipProgressTimer, encodeProgressTimer}
+            If progressTimer Is Nothing = False Then
+                progressTimer.Stop() : progressTimer.Close()
             End If
-        Next intCount
+        Next progressTimer
 
         PGB1.Value = 0
         lblTimeLeft.Visible = False

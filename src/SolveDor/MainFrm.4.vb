@@ -187,7 +187,7 @@ Partial Friend Class MainFrm
                 addQuotes(SrcFullPath)
 
             'destination log file
-            Dim logfile As String
+            Dim srcPathNoExt As String
 
             'comskip will always create the generated files from the actual file path
             'so obtain path and file-name from the current source path
@@ -202,14 +202,14 @@ Partial Friend Class MainFrm
                 System.IO.Path.GetPathRoot(SrcFullPath) Then
                 'path included is just (drive:\)..so don't add another slash
 
-                logfile = _
+                srcPathNoExt = _
                     SrcDir & _
                     SrcFilenameNoExt
-                'logfile add a slash
+                'srcPathNoExt add a slash
 
             Else
 
-                logfile = _
+                srcPathNoExt = _
                     SrcDir & _
                     "\" & _
                     SrcFilenameNoExt
@@ -219,7 +219,7 @@ Partial Friend Class MainFrm
             ' Any old log is removed before comskip runs so ConsoleData cannot read output from an
             ' earlier scan. File.Delete does nothing if the file is absent.
             System.IO.File.Delete _
-                (logfile & ".log")
+                (srcPathNoExt & ".log")
 
             lblStatus.Invoke(New process_Change_Invoker(AddressOf process_Change), New Object() {"C"})
             frmConsole.Invoke(New UpdateConsoleTitle_Invoker(AddressOf UpdateConsoleTitle), New Object() {MyProcess.StartInfo, ""})
@@ -232,7 +232,7 @@ Partial Friend Class MainFrm
 
                 'collect console output
                 'provide some hints as of where to search console output in the log file
-                ConsoleData.Start(MyProcess, logfile & ".log", System.IO.Path.Combine(MovieOutputDir, SrcFilenameNoExt & ".log"))
+                ConsoleData.Start(MyProcess, srcPathNoExt & ".log", System.IO.Path.Combine(MovieOutputDir, SrcFilenameNoExt & ".log"))
 
                 'add process id to processes running
                 processesRunning.Add(MyProcess.Id)
@@ -256,9 +256,9 @@ Partial Friend Class MainFrm
                 For x = 0 To ComskipFiles.GetUpperBound(0)
 
                     'move file
-                    If System.IO.File.Exists(logfile & ComskipFiles(x)) Then
+                    If System.IO.File.Exists(srcPathNoExt & ComskipFiles(x)) Then
 
-                        srcFrom = logfile & ComskipFiles(x)
+                        srcFrom = srcPathNoExt & ComskipFiles(x)
                         DestFileName = _
                             System.IO.Path.Combine _
                                 (MovieOutputDir, SrcFilenameNoExt & ComskipFiles(x))
@@ -280,7 +280,7 @@ Partial Friend Class MainFrm
                 End If
 
                 'if we made it here...
-                FixCutterManFiles(SrcFullPath, strFormat)
+                FixCuttermaranFiles(SrcFullPath, strFormat)
 
             End If
 
@@ -468,14 +468,14 @@ Partial Friend Class MainFrm
 
 #End Region
 
-#Region "Fix cutterman files"
+#Region "Fix Cuttermaran files"
 
     ''' <summary>
     ''' The first .cpf in MovieOutputDir whose name starts with the source name is rewritten in
     ''' place. Any error, including no matching .cpf, is shown to the user and not rethrown, so
     ''' comskip's caller carries on.
     ''' </summary>
-    Private Sub FixCutterManFiles(ByVal fileName As String, ByVal strFormat As String)
+    Private Sub FixCuttermaranFiles(ByVal fileName As String, ByVal strFormat As String)
 
         'This strips proper path from cpf file
         'changes from mp2 to ac3
@@ -483,14 +483,14 @@ Partial Friend Class MainFrm
         '	http://forum.doom9.org/showpost.php?p=882644&postcount=34
 
         Try
-            Dim isDirectory As FileInfo
+            Dim cpfFile As FileInfo
 
             'filename is without extension
             fileName = _
                 System.IO.Path.GetFileNameWithoutExtension(fileName)
 
             'expected file/path
-            Dim isDirectoryPath() As String _
+            Dim cpfPaths() As String _
                 = Directory.GetFiles( _
                     MovieOutputDir, _
                     String.Concat(fileName, "*.cpf"), _
@@ -498,7 +498,7 @@ Partial Friend Class MainFrm
 
             ' This throws IndexOutOfRangeException when no .cpf matches, and the Catch below
             ' reports it.
-            isDirectory = New FileInfo(isDirectoryPath(0))
+            cpfFile = New FileInfo(cpfPaths(0))
 
             'create a temporary file(CPF)
             Dim tempCPFPath As FileInfo = New System.IO.FileInfo(Path.GetTempFileName())
@@ -519,7 +519,7 @@ Partial Friend Class MainFrm
                 Case "ac3"
 
                     'get text
-                    Dim ac3Reader As StreamReader = isDirectory.OpenText()
+                    Dim ac3Reader As StreamReader = cpfFile.OpenText()
                     textCommandFile = ac3Reader.ReadToEnd()
 
                     'if we have one, change the mp2 file rep in cpf into ac3
@@ -537,7 +537,7 @@ Partial Friend Class MainFrm
                 Case "mp2"
 
                     'get text
-                    Dim mp2Reader As StreamReader = isDirectory.OpenText()
+                    Dim mp2Reader As StreamReader = cpfFile.OpenText()
                     textCommandFile = mp2Reader.ReadToEnd()
 
                     'change mp2 in cpf file to mpa
@@ -554,15 +554,15 @@ Partial Friend Class MainFrm
 
             End Select
 
-            Dim tempreader As System.IO.StreamWriter 'Use text writer to make text editable
-            tempreader = tempCPFPath.CreateText
-            tempreader.Write(textCommandFile)
-            tempreader.Close()
+            Dim tempWriter As System.IO.StreamWriter 'Use text writer to make text editable
+            tempWriter = tempCPFPath.CreateText
+            tempWriter.Write(textCommandFile)
+            tempWriter.Close()
             'now to write out the cpf file
-            isDirectory.Delete()
+            cpfFile.Delete()
             ' The new text is written to a temp file first. The original is then deleted and
             ' replaced by a copy of it.
-            tempCPFPath.CopyTo(isDirectory.FullName, True)
+            tempCPFPath.CopyTo(cpfFile.FullName, True)
 
             'delete temporary file(CPF)
             tempCPFPath.Delete()
@@ -595,9 +595,9 @@ Partial Friend Class MainFrm
                 postDeleteFilesPath = Directory.GetFiles(dirName, postDeleteFiles(i), SearchOption.TopDirectoryOnly)
 
                 For Each singlePath In postDeleteFilesPath
-                    Dim isDirectory As FileInfo
-                    isDirectory = New FileInfo(singlePath)
-                    isDirectory.Delete()
+                    Dim fileToDelete As FileInfo
+                    fileToDelete = New FileInfo(singlePath)
+                    fileToDelete.Delete()
                 Next
             End If
 

@@ -386,25 +386,25 @@ Partial Friend Class MainFrm
     Private Sub addToScriptDropDownItems_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim mnuMenuItem As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         Dim directoryPath As String = Methods.GetTempDirectory(TempDirType.UserDefined, True)
-        Dim newFile, dstFullFile As String
-        Dim dirExtractPath As String
+        Dim newFile, scriptFileName As String
+        Dim srcFullPath As String
         Dim readTextFile As String
         Dim details As String
         Dim currItem As ListViewItem
         For Each currItem In LstFileNames.SelectedItems
             ' Entries that are already .avs scripts are skipped.
             If currItem.SubItems(1).Text.EndsWith(".avs") Then Continue For
-            dirExtractPath = IO.Path.GetFullPath(currItem.SubItems(1).Text)
+            srcFullPath = IO.Path.GetFullPath(currItem.SubItems(1).Text)
             newFile = IO.Path.GetFullPath("Scripts\" & mnuMenuItem.Text)
             readTextFile = ReadFile(newFile)
             ' Every %SourceFile% in the template becomes the quoted full path of the source file.
-            details = readTextFile.Replace("%SourceFile%", addQuotes(dirExtractPath))
+            details = readTextFile.Replace("%SourceFile%", addQuotes(srcFullPath))
             ' The script is named after the source with an .avs extension, so "clip.mpg" gives
             ' "clip.avs" in the temp directory.
-            dstFullFile = IO.Path.GetFileName(changeFileExt(dirExtractPath, ".avs"))
-            newFile = IO.Path.GetFullPath(directoryPath & "\" & dstFullFile)
+            scriptFileName = IO.Path.GetFileName(changeFileExt(srcFullPath, ".avs"))
+            newFile = IO.Path.GetFullPath(directoryPath & "\" & scriptFileName)
             WriteFile(newFile, details)
-            ItemsAdder(dstFullFile, newFile)
+            ItemsAdder(scriptFileName, newFile)
         Next
         EndWait()
     End Sub
@@ -479,7 +479,7 @@ Partial Friend Class MainFrm
         End If
     End Sub
 
-    Private Sub txtAsync_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkCopyTs.MouseHover, txtAsync.MouseHover, txtOffset.MouseHover
+    Private Sub helpCtrl_MouseHover(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkCopyTs.MouseHover, txtAsync.MouseHover, txtOffset.MouseHover
         ' Each hovered control must hold its help text in Tag.
         ToolTipText.Text = CType(sender, Control).Tag.ToString
     End Sub
@@ -586,25 +586,25 @@ Partial Friend Class MainFrm
     End Sub
 
     Private Sub btnAddPreset_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddPreset.Click, tsMnuPresetAddNew.Click
-        Dim FrmPresetName As New frmNewPreset
-        FrmPresetName.SelectedIndex = CByte(ActivePresetIndex)
-        FrmPresetName.tpSettings = grpProcessing
-        FrmPresetName.PreSetList = New ArrayList(cmbPresets.Items)
+        Dim presetForm As New frmNewPreset
+        presetForm.SelectedIndex = CByte(ActivePresetIndex)
+        presetForm.tpSettings = grpProcessing
+        presetForm.PreSetList = New ArrayList(cmbPresets.Items)
         ' These controls are taken off the pages before the pages are handed to the dialog, and
         ' are put back once it closes.
         tpAudio.Controls.Remove(ToolTipText)
         tpVideoA.Controls.Remove(cmbPresets)
         tpVideoA.Controls.Remove(txtVideoCodec)
         tpVideoA.Controls.Remove(txtVideoFmt)
-        FrmPresetName.tpAudio = tpAudio
-        FrmPresetName.tpVideo = tpVideoA
-        FrmPresetName.ShowDialog(Me)
+        presetForm.tpAudio = tpAudio
+        presetForm.tpVideo = tpVideoA
+        presetForm.ShowDialog(Me)
 
         tpAudio.Controls.Add(ToolTipText)
         tpVideoA.Controls.Add(cmbPresets)
         tpVideoA.Controls.Add(txtVideoCodec)
         tpVideoA.Controls.Add(txtVideoFmt)
-        AddPresetToList(FrmPresetName.PresetAdded)
+        AddPresetToList(presetForm.PresetAdded)
     End Sub
 
     Private Sub AddPresetToList(ByVal PreSetAdded As String)

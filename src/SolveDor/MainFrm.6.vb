@@ -695,12 +695,12 @@ ShowMsg:
         End Try
     End Sub
 
-#Region " Sqlite3 Data "
+#Region " Data Items "
     Private Function GetValue(ByVal reader As DataReader, ByVal Item As DataItem.ItemIDs) As String
         Return reader.GetDataItem(Item).Value
     End Function
 
-#End Region 'Sqlite3 Data
+#End Region 'Data Items
 
 #End Region
 

@@ -54,7 +54,7 @@ Partial Class MainFrm
 
 #Region "FFMPEG Job Setup Declarations"
     Private Sub A_RunJob(ByVal arguments As String)
-        Dim ffmpegLogFileName As String
+        Dim passNum As String
         Dim IsLocalDir As Boolean
         Dim IsLocalDev As Boolean
         Dim IsUploadYou As Boolean
@@ -257,7 +257,7 @@ Partial Class MainFrm
                         vDeinterlace = " -flags +ilme+ildct -deinterlace -top 0 "
                     End If
 
-                    ffmpegLogFileName = ""
+                    passNum = ""
                     outFileFullpath = addQuotes(Path.Combine(MovieOutputDir, sFilename))
 
                     If vPasses = "False" Then
@@ -267,7 +267,7 @@ Partial Class MainFrm
                         ' The pass log file name is the already quoted output path, so it must not
                         ' be quoted again.
                         vPasses = " -pass 1 -passlogfile " & outFileFullpath & Space(1)
-                        ffmpegLogFileName = "P1"
+                        passNum = "P1"
                     End If
 
                     If vBitRate.Contains("Same Quality") Then
@@ -337,7 +337,7 @@ Cont:
                             ffmpeg_Audio = aCodec & aBitRate & aKhz & aChs & sArgs & " -y "
                             ' For a two-pass job the DVD info is built only on the second pass
                             ' ("P2"); single-pass jobs build it at once.
-                            If ffmpegLogFileName = "" OrElse ffmpegLogFileName = "P2" Then
+                            If passNum = "" OrElse passNum = "P2" Then
                                 ' The last argument is the TV standard, "NTSC" or "PAL".
                                 PassVideoInfo = New DvdAuthorFw(sFilename, vResolution, vAspect, If(vTarget = "-target pal-dvd", "PAL", "NTSC"))
                             End If
@@ -417,7 +417,7 @@ Cont:
                     End If
 
                     'Initialize progression to 0% reporting in the status bar
-                    DG1.Invoke(New prgStatus_Invoker(AddressOf prgStatus), drow, ffmpegLogFileName)
+                    DG1.Invoke(New prgStatus_Invoker(AddressOf prgStatus), drow, passNum)
 
                     'Start processing the file, send the first pass to be analyzed for the Dvd creation project.
                     If Not File.Exists(sFullFileName) Then Throw New FileNotFoundException
@@ -473,7 +473,7 @@ Cont:
                             If vPasses = " -pass 1 -passlogfile " & outFileFullpath & Space(1) Then
                                 vPasses = " -pass 2 -passlogfile " & outFileFullpath & Space(1)
                                 SecondPass = True
-                                ffmpegLogFileName = "P2"
+                                passNum = "P2"
                                 GoTo Jump
                             End If
 
@@ -503,7 +503,7 @@ Cont:
                             If vPasses = " -pass 1 -passlogfile " & outFileFullpath & Space(1) Then
                                 vPasses = " -pass 2 -passlogfile " & outFileFullpath & Space(1)
                                 SecondPass = True
-                                ffmpegLogFileName = "P2"
+                                passNum = "P2"
                                 GoTo Jump
                             End If
                             DG1.Invoke(New prgStatus_Invoker(AddressOf prgStatus), drow, "")
@@ -524,7 +524,7 @@ Cont:
                             If vPasses = " -pass 1 -passlogfile " & outFileFullpath & Space(1) Then
                                 vPasses = " -pass 2 -passlogfile " & outFileFullpath & Space(1)
                                 SecondPass = True
-                                ffmpegLogFileName = "P2"
+                                passNum = "P2"
                                 GoTo Jump
                             End If
                             Dim reencoded As String = Path.Combine(MovieOutputDir, Methods.changeFileNameExt(sFilename, ".mpg"))

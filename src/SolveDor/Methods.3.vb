@@ -666,11 +666,11 @@ Public Module Methods
 
     Friend Sub ShowInExplorer(ByVal ipath As String)
         ' Combine the base folder with your specific folder....
-        Dim specificFolder As String = Path.Combine(System.Environment.GetEnvironmentVariable("windir"), "explorer.exe")
+        Dim explorerPath As String = Path.Combine(System.Environment.GetEnvironmentVariable("windir"), "explorer.exe")
 
         Dim args As String = "/select," & ipath
 
-        ProcessStarter(specificFolder, args)
+        ProcessStarter(explorerPath, args)
 
     End Sub
 
@@ -1021,42 +1021,42 @@ Public Module Methods
     Friend Sub DG1_RowAdded(ByVal sender As Object, ByVal e As DataGridViewRowsAddedEventArgs)
 
         Dim dg As DataGridView = sender
-        Dim RowsPresnt As Boolean = Not IsNothing(dg.Parent)
+        Dim gridShown As Boolean = Not IsNothing(dg.Parent)
         If dg.Tag Is "CancelEvent" Then Exit Sub 'Do nothing
-        Dim rndex As Integer = e.RowIndex
+        Dim rowIndex As Integer = e.RowIndex
 
-        If RowsPresnt Then
-            GoToLastRow(dg, rndex)
+        If gridShown Then
+            GoToLastRow(dg, rowIndex)
             MainFrm.tsBtnSaveJob.Enabled = True
         End If
 
-        dg.Item("Clip", rndex).Tag = "CancelEvent"
-        dg.Item("Comments", rndex).Tag = "CancelEvent"
+        dg.Item("Clip", rowIndex).Tag = "CancelEvent"
+        dg.Item("Comments", rowIndex).Tag = "CancelEvent"
         '====================================================================================
 
-        Select Case CType(CByte(dg.Item("JobType", rndex).Value.ToString), Methods.frameJobType)
+        Select Case CType(CByte(dg.Item("JobType", rowIndex).Value.ToString), Methods.frameJobType)
 
             Case frameJobType.A_NTSC_Wide, frameJobType.B_NTSC_Full, frameJobType.C_PAL_Wide, frameJobType.D_PAL_Full
                 For Each col As String In New String() {"Resolution", "AR", "FPS", "DUR"}
-                    dg.Item(col, rndex).Tag = "CancelEvent"
+                    dg.Item(col, rowIndex).Tag = "CancelEvent"
                 Next
             Case frameJobType.E_MPEG2
                 For Each col As String In New String() {"Encode", "- Ad(s)", "Demux", "DUR"}
-                    dg.Item(col, rndex).Tag = "CancelEvent"
+                    dg.Item(col, rowIndex).Tag = "CancelEvent"
                 Next
             Case frameJobType.F_MPEG4
                 For Each col As String In New String() {"Encode", "- Ad(s)", "Demux", "DIL", "GOP", "AR", "DUR"}
-                    dg.Item(col, rndex).Tag = "CancelEvent"
+                    dg.Item(col, rowIndex).Tag = "CancelEvent"
                 Next
             Case frameJobType.J_FLV, frameJobType.N_GIF
                 For Each col As String In New String() {"Encode", "- Ad(s)", "Demux", "Codec", "DIL", "GOP", "AR", "2-Pass", "Hi-Q", "DUR"}
-                    dg.Item(col, rndex).Tag = "CancelEvent"
+                    dg.Item(col, rowIndex).Tag = "CancelEvent"
                 Next
             Case frameJobType.O_MP3, frameJobType.P_AAC
                 For Each col As String In New String() {"Encode", "- Ad(s)", "FPS", "Demux", _
                                                         " - | +", "Hi-Q", "Resolution", "DIL", _
                                                         "GOP", "AR", "2-Pass", "DUR"}
-                    Dim cell As DataGridViewCell = dg.Item(col, rndex)
+                    Dim cell As DataGridViewCell = dg.Item(col, rowIndex)
                     cell.Tag = "CancelEvent"
                     If TypeOf cell Is DataGridViewTextBoxCell AndAlso _
                     cell.OwningColumn.Name <> "DUR" Then
@@ -1064,18 +1064,18 @@ Public Module Methods
                     End If
                 Next
             Case frameJobType.Q_Demutiplex 'demux
-                For Each cell As DataGridViewCell In dg.Rows(rndex).Cells
+                For Each cell As DataGridViewCell In dg.Rows(rowIndex).Cells
                     If cell.OwningColumn.Name <> "Filename" Then
                         cell.Tag = "CancelEvent"
                     End If
                 Next
             Case Else
                 For Each col As String In New String() {"Encode", "- Ad(s)", "Demux", "GOP", "AR", "DUR"}
-                    dg.Item(col, rndex).Tag = "CancelEvent"
+                    dg.Item(col, rowIndex).Tag = "CancelEvent"
                 Next
         End Select
 
-        If RowsPresnt AndAlso _
+        If gridShown AndAlso _
             MainFrm.tsmiProjects.DropDownItems.Count = 0 Then
 
             Dim prjEvents As New KissProject

@@ -8,12 +8,12 @@ Public Class ProcessConsole
     ''' </summary>
     Private Delegate Sub UpdateConsole_Invoker(ByVal OuputData As String)
 
-    Private Sub frmProcessViewer_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub ProcessConsole_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Subscribed on Load and removed only on close; hiding the form keeps it receiving output.
         RemoveHandler ConsoleData.DataRecieved, AddressOf CallUpdate
     End Sub
 
-    Private Sub frmProcessViewer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ProcessConsole_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AddHandler ConsoleData.DataRecieved, AddressOf CallUpdate
     End Sub
 

@@ -51,7 +51,7 @@ Public Class Settings
         tempPathTxtBox.Focus()
     End Sub
 
-    Private Sub ScriptWindow_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub Settings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Temp
         rbUserDefinedTemp.Checked = Not My.Settings.schkSystemTmp
         ' Extra Files
@@ -344,7 +344,7 @@ Public Class Settings
         End If
     End Sub
 
-    Private Sub ScriptWindow_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Settings_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If SaveOnClose Then
             SaveSettings()
             ' This only confirms the close; the form is never kept open here.

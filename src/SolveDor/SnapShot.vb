@@ -27,7 +27,7 @@ Namespace Encode_It
         Protected iSecondsRamaining As Integer
         Protected MyHandle As Integer = System.Diagnostics.Process.GetCurrentProcess.MainWindowHandle.ToInt32
         'screenshot image compression
-        Protected iCompression As Integer = 75
+        Protected iQuality As Integer = 75
         Protected iHiQualityOn As Boolean
         Protected epParameters As New EncoderParameters(1)
         Protected Shared iFilename As String
@@ -269,7 +269,7 @@ Namespace Encode_It
 
         Public Property ImageQuality() As Integer
             Get
-                Return Me.iCompression
+                Return Me.iQuality
             End Get
             Set(ByVal value As Integer)
                 If value >= 75 Then
@@ -281,7 +281,7 @@ Namespace Encode_It
                 Dim qualityParam As New EncoderParameter(System.Drawing.Imaging.Encoder.Quality, CType(value, Int64))
                 Dim jpegCodec As ImageCodecInfo() = System.Drawing.Imaging.ImageCodecInfo.GetImageEncoders()
                 Me.epParameters.Param(0) = qualityParam
-                Me.iCompression = value
+                Me.iQuality = value
             End Set
         End Property
 
@@ -343,7 +343,7 @@ Namespace Encode_It
                         Dim dir As String = OutputDirectory()
 
                         SnapShot.iFilename = NewName(dir, FilePrefix & ".jpg")
-                        If Me.epParameters.Param(0) Is Nothing Then Me.epParameters.Param(0) = New EncoderParameter(System.Drawing.Imaging.Encoder.Quality, CType(Me.iCompression, Int64))
+                        If Me.epParameters.Param(0) Is Nothing Then Me.epParameters.Param(0) = New EncoderParameter(System.Drawing.Imaging.Encoder.Quality, CType(Me.iQuality, Int64))
                         ResizedSnap.Save(SnapShot.iFilename, GetCodec("image/jpeg"), Me.epParameters)
                     End Using
                 End Using

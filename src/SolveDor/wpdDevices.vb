@@ -133,8 +133,8 @@ Module wpdDevices
     End Function
 
     Public Sub FillMscSearchPath(ByVal txtMscPath As TextBox)
-        Using mscpath As New FolderBrowserDialog
-            With mscpath
+        Using folderDialog As New FolderBrowserDialog
+            With folderDialog
                 .Description = "Browse to desired ouput directory."
                 .RootFolder = System.Environment.SpecialFolder.MyComputer
                 .ShowDialog()
