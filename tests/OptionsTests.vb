@@ -167,11 +167,15 @@ Public Class OptionsTests
                                   s.txtTempPath.Text = temp
                                   OnDialog(Sub(box) box.Controls.OfType(Of Button).Single(Function(b) b.Text = "Yes").PerformClick(), 1)
                                   s.btnClear.PerformClick()
+                                  ' A box closed without an answer clears nothing, also after an earlier Yes.
+                                  File.WriteAllText(Path.Combine(temp, "kept.tmp"), "x")
+                                  OnDialog(Sub(box) box.Close(), 1)
+                                  s.btnClear.PerformClick()
                                   OnDialog(Sub(box) viewed = TextOf(box), 1)
                                   s.btnViewTemp.PerformClick()
                               End Sub)
                      frm.saveTempFilesTsmi.PerformClick()
-                     Assert.Empty(Directory.GetFileSystemEntries(temp))
+                     Assert.Equal({Path.Combine(temp, "kept.tmp")}, Directory.GetFileSystemEntries(temp))
                      ' Mono's opener starts programs only; ProcessStarter shows its refusal (see README).
                      Assert.Contains("Cannot find the specified file", viewed)
                  End Sub, "sDefaultTempPath", "schkSystemTmp")
