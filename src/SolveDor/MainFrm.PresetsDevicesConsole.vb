@@ -22,7 +22,7 @@ Partial Class MainFrm
     Private Sub Read_XML_Settings(ByVal PresetName As String)
         Dim PresetData As New XmlDocument
         PresetData.LoadXml(Presets.GetPresetXml(PresetName))
-        Dim PresetNodes As XmlNodeList = PresetData.SelectSingleNode("//Preset[@name=" & XPathLiteral(PresetName) & "]").ChildNodes
+        Dim PresetNodes As XmlNodeList = Presets.FindNamedNode(PresetData.SelectNodes("//Preset"), PresetName).ChildNodes
 
         Dim tabSettings As Control.ControlCollection
         ' Each group node maps to one control container: Audio, Video, Settings (processing group)
@@ -111,12 +111,6 @@ Partial Class MainFrm
             Next
         Next
     End Sub
-
-    Private Shared Function XPathLiteral(ByVal s As String) As String
-        If Not s.Contains("'") Then Return "'" & s & "'"
-        If Not s.Contains(ControlChars.Quote) Then Return ControlChars.Quote & s & ControlChars.Quote
-        Return "concat('" & s.Replace("'", "',""'"",'") & "')"
-    End Function
 
     Private Sub cmbPresets_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbPresets.KeyDown
         Dim PresetName As String = ActivePreset

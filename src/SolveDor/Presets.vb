@@ -137,7 +137,7 @@ Module Presets
     ''' The first node whose name matches wins, so with duplicate names the earlier node is found.
     ''' Nodes with no name attribute are skipped. Returns Nothing when there is no match.
     ''' </summary>
-    Private Function FindNamedNode(ByVal nodes As XmlNodeList, ByVal name As String) As XmlNode
+    Friend Function FindNamedNode(ByVal nodes As XmlNodeList, ByVal name As String) As XmlNode
         For Each node As XmlNode In nodes
             Dim nameAttr As XmlAttribute = node.Attributes("name")
             If nameAttr IsNot Nothing AndAlso nameAttr.Value = name Then Return node

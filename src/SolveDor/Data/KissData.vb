@@ -17,13 +17,6 @@ Public Class KissData
     Protected Shared UsersNode As XmlElement
     Private Shared LoadFailed As Boolean
 
-    Private Shared Function XPathLiteral(ByVal value As String) As String
-        If value Is Nothing Then value = ""
-        If Not value.Contains("'") Then Return "'" & value & "'"
-        If Not value.Contains("""") Then Return """" & value & """"
-        Return "concat('" & value.Replace("'", "',""'"",'") & "')"
-    End Function
-
     Private Const cAppDataNode As String = "//AppData"
     Private Const cSettingsNode As String = "//AppData/Settings"
     Private Const cSettingNode As String = "//AppData/Settings/Setting"
@@ -414,7 +407,7 @@ Public Class KissData
         Public Sub DeleteUser(ByVal UserName As String)
             'Delete the specified user...
             Dim delNode As XmlNode = xDoc.SelectSingleNode(cUsersNode)
-            Dim userElem As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name={1}]", cUserNode, XPathLiteral(UserName)))
+            Dim userElem As XmlNode = Presets.FindNamedNode(xDoc.SelectNodes(cUserNode), UserName)
             ' The user must exist, otherwise RemoveChild receives Nothing and throws.
             delNode.RemoveChild(userElem)
             RaiseEvent UserDeleted(UserName)
@@ -430,7 +423,7 @@ Public Class KissData
         Default Public ReadOnly Property GetUser(ByVal UserName As String) As User
             Get
                 'Retrieve the target user out of the list.
-                Dim userelem As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name={1}]", cUserNode, XPathLiteral(UserName)))
+                Dim userelem As XmlNode = Presets.FindNamedNode(xDoc.SelectNodes(cUserNode), UserName)
                 ' The user must exist, otherwise userelem is Nothing and this line throws.
                 Return New User(userelem.Attributes(attribUsername).Value)
             End Get
@@ -492,7 +485,7 @@ Public Class KissData
 
             Private Function GetValue(ByVal usersetting As String) As String
                 'Retrieve the target user.
-                Dim usernode As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name={1}]", cUserNode, XPathLiteral(Username)))
+                Dim usernode As XmlNode = Presets.FindNamedNode(xDoc.SelectNodes(cUserNode), Username)
                 'Retrieve the target value.
                 Dim targval As XmlNode = usernode.SelectSingleNode(usersetting)
                 If Not targval Is Nothing Then Return usernode.SelectSingleNode(usersetting).InnerText
@@ -505,7 +498,7 @@ Public Class KissData
                 Dim usernode As XmlNode = xDoc.SelectSingleNode(cUserNode)
                 ' The user must exist. Each assignment replaces the child element and saves the
                 ' file.
-                Dim targSetting As XmlNode = xDoc.SelectSingleNode(String.Format("{0}[@name={1}]", cUserNode, XPathLiteral(iusername)))
+                Dim targSetting As XmlNode = Presets.FindNamedNode(xDoc.SelectNodes(cUserNode), iusername)
                 Dim SetElem As XmlElement = xDoc.CreateElement(SettingName)
                 SetElem.InnerText = SettingValue
                 If targSetting.SelectSingleNode(SettingName) Is Nothing Then
