@@ -111,6 +111,8 @@ Public Class OptionsTests
                                   s.nUpDnDelay.Value = 7
                                   s.ChkPlayer.Checked = True
                                   s.txtPlayerPath.Text = player
+                                  ' Unticked and ticked again, the box shows the chosen player again.
+                                  s.ChkPlayer.Checked = False : s.ChkPlayer.Checked = True
                                   OnDialog(Sub(types)
                                                CType(types, frmFiles).chkLstBx.SetItemChecked(1, True)
                                                CType(types, frmFiles).cmdOk.PerformClick()

@@ -150,8 +150,8 @@ Public Class Settings
             If value Then
                 txtPlayerPath.Text = iPlayer
             Else
-                ' This text flows back into pPlayer through tbox_TextChanged. SaveSettings then
-                ' matches it against DefaultText and stores an empty path.
+                ' The box is disabled first, so tbox_TextChanged keeps the path in pPlayer for a
+                ' later tick. SaveSettings stores an empty path while the box is unticked.
                 txtPlayerPath.Text = DefaultText
             End If
         End Set
@@ -165,8 +165,8 @@ Public Class Settings
             If value Then
                 txtEditorPath.Text = iEditor
             Else
-                ' This text flows back into pEditor through tbox_TextChanged. SaveSettings then
-                ' matches it against DefaultText and stores an empty path.
+                ' The box is disabled first, so tbox_TextChanged keeps the path in pEditor for a
+                ' later tick. SaveSettings stores an empty path while the box is unticked.
                 txtEditorPath.Text = DefaultText
             End If
         End Set
@@ -331,13 +331,13 @@ Public Class Settings
         '' Snapshots
         My.Settings.sScreenShotQuality = dUpDnQuality.SelectedItem.ToString
 
-        If pEditor = DefaultText Then
+        If Not ChkEditor.Checked Then
             My.Settings.sScriptEditor = ""
         Else
             My.Settings.sScriptEditor = pEditor
         End If
 
-        If pPlayer = DefaultText Then
+        If Not ChkPlayer.Checked Then
             My.Settings.sFilePlayer = ""
         Else
             My.Settings.sFilePlayer = pPlayer
@@ -427,6 +427,8 @@ Public Class Settings
     Private CancelEvent As Boolean = False
     Private Sub tbox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEditorPath.TextChanged, txtPlayerPath.TextChanged
         Dim tb = DirectCast(sender, TextBox)
+        ' A disabled box shows DefaultText in place of the path, which is kept.
+        If Not tb.Enabled Then Exit Sub
         Select Case tb.Name
             Case txtEditorPath.Name
                 pEditor = tb.Text
