@@ -165,6 +165,18 @@ Public Class PresetTests
                  End Sub)
     End Sub
 
+    ''' <summary>Pad Before Resize keeps its own setting and leaves the crop choice as it was.</summary>
+    <Fact>
+    Public Sub PadBeforeResizeLeavesTheCropChoice()
+        WithForm(Sub(frm)
+                     Dim crop As Boolean = My.Settings.cCropFirst
+                     Dim before As Boolean = frm.CheckBox1.Checked
+                     frm.CheckBox1.Checked = Not before
+                     Assert.Equal({crop, Not before}, {My.Settings.cCropFirst, My.Settings.cPadBeforeResize})
+                     frm.CheckBox1.Checked = before
+                 End Sub)
+    End Sub
+
     ''' <summary>Crop and pad sizes must be even: an odd one shows an error, goes back to 0 and keeps the focus.</summary>
     <Theory>
     <InlineData("upDnCropTop", 7, "Crop Error")>
