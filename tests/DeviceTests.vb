@@ -93,8 +93,8 @@ Public Class DeviceTests
         Raise(list, "OnSelectionChangeCommitted", EventArgs.Empty)
     End Sub
 
-    ''' <summary>The New Folder box: an empty name first (refused with a message), then the name, then OK.</summary>
-    Private Shared Sub TypeNewFolder(ByVal name As String, ByVal seen As List(Of String))
+    ''' <summary>The New Folder box: an empty name first (refused with a message), then the name, then OK (or the box's close).</summary>
+    Private Shared Sub TypeNewFolder(ByVal name As String, ByVal seen As List(Of String), Optional ByVal ok As Boolean = True)
         OnDialog("New Folder Name", Sub(f)
                                         Dim box As MyInputBox = CType(f, MyInputBox)
                                         For Each text As String In {"", name}
@@ -104,7 +104,7 @@ Public Class DeviceTests
                                             Raise(box.txtNewWpdFolder, "OnValidating", e)
                                             seen.Add(text & ":" & e.Cancel)
                                         Next
-                                        box.cmdOk.PerformClick()
+                                        If ok Then box.cmdOk.PerformClick() Else box.Close()
                                     End Sub)
     End Sub
 
@@ -150,18 +150,21 @@ Public Class DeviceTests
                     End Sub)
     End Sub
 
-    <Fact>
-    Public Sub NewFolderRefusesAnEmptyNameThenMakesTheFolderOnTheDevice()
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub NewFolderRefusesAnEmptyNameThenMakesTheFolderOnTheDevice(ByVal ok As Boolean)
         WithDevices(Sub(frm, devs)
                         frm.chkSendToWpd.Checked = True
                         frm.rbMtp.Checked = True
                         PickDevice(frm.btnMtpSetup, frm.cmbDeviceList, "1: Portable Player")
                         Dim seen As New List(Of String)
-                        TypeNewFolder("Clips", seen)
+                        TypeNewFolder("Clips", seen, ok)
                         frm.btnNewMtpFolder.PerformClick()
                         Assert.Equal({"Error", ":True", "Clips:False"}, seen)
-                        Assert.True(Directory.Exists(Path.Combine(devs, "Portable Player", "Clips")))
-                        Assert.Equal("Clips", frm.cmbDevDir.SelectedItem)
+                        ' A box closed after its name passed makes no folder.
+                        Assert.Equal(ok, Directory.Exists(Path.Combine(devs, "Portable Player", "Clips")))
+                        Assert.Equal(If(ok, "Clips", Nothing), frm.cmbDevDir.SelectedItem)
                     End Sub)
     End Sub
 

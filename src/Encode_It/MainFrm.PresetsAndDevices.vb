@@ -620,6 +620,11 @@ EndIt:
     Private Sub OkClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim btn As Button = CType(sender, Button)
         Dim frm As Form = CType(btn.Parent, Form)
+        ' The folder is made only on OK, with the name that passed validation. A box closed with
+        ' its X makes nothing.
+        Dim FolderName As String = CType(frm, InputBox).txtNewWpdFolder.Text
+        cmbDevDir.Items.Add(wpdDevices.makeWpdDir(DevID, FolderName))
+        cmbDevDir.SelectedItem = FolderName
         frm.Close()
     End Sub
 

@@ -545,12 +545,16 @@ Public Class frmNewPreset
     Private Sub OkClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim btn As Button = CType(sender, Button)
         Dim sFrm As Form = CType(btn.Parent, Form)
+        ' The folder is made only on OK, with the name that passed validation. A box closed with
+        ' its X makes nothing.
+        Dim folderName As String = CType(sFrm, MyInputBox).txtNewWpdFolder.Text
+        cmbDevDir.Items.Add(wpdDevices.makeWpdDir(Me.DevID, folderName)) : cmbDevDir.SelectedItem = folderName
         sFrm.Close()
     End Sub
 
     ''' <summary>
     ''' Runs when focus leaves the box, such as on clicking OK. Setting e.Cancel keeps focus in the
-    ''' box, so OK's Click does not fire until a name passes.
+    ''' box, so OK's Click, which makes the folder, does not fire until a name passes.
     ''' </summary>
     Private Sub tbox_validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
         Dim tbox As TextBox = CType(sender, TextBox)
@@ -570,7 +574,7 @@ Public Class frmNewPreset
                     MessageBox.Show(String.Format("Folder '{0}' already exists!", folderName), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     tbox.SelectAll()
                     e.Cancel = True
-                Else : cmbDevDir.Items.Add(wpdDevices.makeWpdDir(Me.DevID, folderName)) : cmbDevDir.SelectedItem = folderName : e.Cancel = False
+                Else : e.Cancel = False
                 End If
         End Select
     End Sub

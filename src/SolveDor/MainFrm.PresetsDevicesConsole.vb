@@ -468,6 +468,12 @@ ShowMsg:
     Private Sub OkClicked(ByVal sender As Object, ByVal e As EventArgs)
         Dim ok As Button = CType(sender, Button)
         Dim InputBox As Form = CType(ok.Parent, Form)
+        ' The folder is made only on OK, with the name that passed validation. A box closed with
+        ' its X makes nothing.
+        Dim FolderName As String = CType(InputBox, MyInputBox).txtNewWpdFolder.Text
+        cmbDevDir.Items.Add(wpdDevices.makeWpdDir(DevID, FolderName))
+        ' This selects an entry only if makeWpdDir returned the same text as FolderName.
+        cmbDevDir.SelectedItem = FolderName
         InputBox.Close()
     End Sub
 
@@ -483,10 +489,6 @@ ShowMsg:
                 e.Cancel = True
             Case Else
                 If Not Methods.IsInArrayLst(FolderName, New ArrayList(cmbDevDir.Items)) Then
-                    cmbDevDir.Items.Add(wpdDevices.makeWpdDir(DevID, FolderName))
-                    ' This selects an entry only if makeWpdDir returned the same text as
-                    ' FolderName.
-                    cmbDevDir.SelectedItem = FolderName
                     e.Cancel = False
                 Else
                     MessageBox.Show(String.Format("Folder '{0}' already exists!", FolderName), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
