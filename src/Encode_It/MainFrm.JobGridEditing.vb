@@ -466,11 +466,11 @@ Partial Friend Class MainFrm
                         Case Is > frameJobType.D_PAL_Full 'don't change resolution
                             row.Cells(dgColName).Value = CSng(tb)
                         Case Else
-                            ' newValue comes from cmbItem1, not from the frame rate text box.
-                            Select Case newValue
-                                Case "PAL"
+                            ' The typed rate picks the standard: 25 is PAL, 29.97 and 23.976 are NTSC.
+                            Select Case Val(tb)
+                                Case 25
                                     If intNTSC > -1 Then row.Cells("Resolution").Value = PAL_Resolutions()(intNTSC)
-                                Case "NTSC"
+                                Case 29.97, 23.976
                                     If intPAL > -1 Then row.Cells("Resolution").Value = NTSC_Resolutions()(intPAL)
                             End Select
                     End Select
