@@ -48,10 +48,10 @@ Public Class RunJobsTests
         Next
     End Sub
 
-    ''' <summary>A test clip made by Debian's ffmpeg: colour bars and a tone, MPEG-1 video and MP2 audio in an MPEG-PS file.</summary>
-    Private Shared Function Clip(ByVal dir As String, ByVal name As String, Optional ByVal seconds As Integer = 2, Optional ByVal size As String = "320x240") As String
+    ''' <summary>A test clip made by Debian's ffmpeg: colour bars and a tone (or no sound), MPEG-1 video and MP2 audio in an MPEG-PS file.</summary>
+    Private Shared Function Clip(ByVal dir As String, ByVal name As String, Optional ByVal seconds As Integer = 2, Optional ByVal size As String = "320x240", Optional ByVal sound As Boolean = True) As String
         Dim f As String = Path.Combine(dir, name)
-        Dim args As String = String.Format("-loglevel error -y -f lavfi -i testsrc=duration={0}:size={2}:rate=25 -f lavfi -i sine=duration={0} -shortest ""{1}""", seconds, f, size)
+        Dim args As String = String.Format("-loglevel error -y -f lavfi -i testsrc=duration={0}:size={2}:rate=25 {3}""{1}""", seconds, f, size, If(sound, "-f lavfi -i sine=duration=" & seconds & " -shortest ", ""))
         Using p As Process = Process.Start(New ProcessStartInfo("/usr/bin/ffmpeg", args) With {.UseShellExecute = False})
             p.WaitForExit()
         End Using
@@ -256,6 +256,17 @@ Public Class RunJobsTests
                  End Sub)
     End Sub
 
+    ''' <summary>A clip without sound keeps comskip's Cuttermaran project as comskip wrote it.</summary>
+    <Fact>
+    Public Sub AdScanOfAClipWithoutSoundKeepsTheProject()
+        WithForm(Sub(frm, dir)
+                     Dim row As DataGridViewRow = AddRow(frm, "Ad Scan Only", Clip(dir, "clip.mpg", sound:=False))
+                     Run(frm.cmdGo)
+                     Assert.StartsWith("Comskip Done! ", Comment(row))
+                     Assert.Contains("<CurrentFiles refVideoFiles=""0"" />", File.ReadAllText(Path.Combine(RowDir(dir, row), "clip.cpf")))
+                 End Sub)
+    End Sub
+
     ''' <summary>
     ''' The scan's log reaches the output folder also when the next process is handed to the console,
     ''' as the demultiplex step hands it, before comskip has ended, and replaces the log of an earlier scan.
@@ -405,6 +416,33 @@ Public Class RunJobsTests
                  End Sub)
     End Sub
 
+    ''' <summary>Closing the window during a run asks first; No keeps the window, whose source list still adds a clip on a double-click.</summary>
+    <Fact>
+    Public Sub CloseDuringARunAsksAndNoKeepsTheWindowWorking()
+        WithForm(Sub(frm, dir)
+                     Dim rows As DataGridViewRowCollection = AddRow(frm, "MPEG-4", Clip(dir, "clip.mpg")).DataGridView.Rows
+                     Dim asked As String = ""
+                     Run(frm.cmdGo, Sub(f)
+                                        If TypeOf f Is frmAllDone Then Exit Sub
+                                        asked = f.Text
+                                        Answer(f, DialogResult.No)
+                                    End Sub,
+                         Function()
+                             frm.Close()
+                             Return True
+                         End Function)
+                     Assert.Equal("Close?", asked)
+                     Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                     frm.CmbSrcPath.Items.Insert(0, dir)
+                     frm.CmbSrcPath.SelectedIndex = 0
+                     GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", flags).Invoke(frm.CmbSrcPath, {EventArgs.Empty})
+                     Dim list As ListView = frm.grpBox1.Controls.OfType(Of MyListView)().First()
+                     list.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "clip.mpg").Selected = True
+                     GetType(Control).GetMethod("OnDoubleClick", flags).Invoke(list, {EventArgs.Empty})
+                     Assert.Equal(2, rows.Count)
+                 End Sub)
+    End Sub
+
     ' ---- Process priority ----
 
     ''' <summary>Options > Process Priority > High is given to the encoder the run starts (nice below 0).</summary>
@@ -547,9 +585,10 @@ Public Class RunJobsTests
                  End Sub, New Dictionary(Of String, Object) From {{"sOverWrite", overwrite}})
     End Sub
 
-    ''' <summary>A row that cannot run says why in red, the batch goes on, and the summary counts it.</summary>
+    ''' <summary>A row that cannot run says why in red, the batch goes on with the next row's own output name, and the summary counts it.</summary>
     <Theory>
     <InlineData("Demultiplex Only", "clip.mp4", "", "", "^Incorrect file type - ")>
+    <InlineData("Ad Scan Only", "clip.mp4", "", "", "^Incorrect file type - ")>
     <InlineData("MPEG-4", "gone.mpg", "", "", "^Unable to find the specified file\.$")>
     <InlineData("MPEG-4", "clip.mpg", "FPS", "abc", "^ffmpeg: file write error\. Check options$")>
     Public Sub ErrorRowsSayWhatWentWrong(ByVal preset As String, ByVal source As String, ByVal cell As String, ByVal value As String, ByVal pattern As String)
@@ -564,6 +603,7 @@ Public Class RunJobsTests
                      Assert.Matches(pattern, Comment(bad))
                      Assert.Equal(Color.Red, bad.DefaultCellStyle.ForeColor)
                      Assert.StartsWith("Re-encode Done! ", Comment(good))
+                     Assert.Equal("good_New.mp4", Names(RowDir(dir, good)))
                      Assert.Contains("Number of errors thrown: 1", message)
                  End Sub)
     End Sub

@@ -178,6 +178,8 @@ Partial Class MainFrm
 
         SaveHiddenColsMemoryStr(False)
 
+        ' A cancelled close keeps the window, so its file list keeps its handlers.
+        If e.Cancel Then Exit Sub
         RemoveHandler lstFileNames.MouseDown, AddressOf Me.lstFileNames_MouseDown
         RemoveHandler lstFileNames.ItemSelectionChanged, AddressOf Me.lstFileNames_ItemSelectionChanged
         RemoveHandler lstFileNames.DoubleClick, AddressOf Me.DG_AddItem

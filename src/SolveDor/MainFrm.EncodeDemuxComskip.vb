@@ -552,6 +552,11 @@ Partial Friend Class MainFrm
                     'close stream reader
                     mp2Reader.Close()
 
+                Case Else
+                    ' Other audio formats, and a clip without audio, keep the project as comskip
+                    ' wrote it.
+                    textCommandFile = File.ReadAllText(cpfFile.FullName)
+
             End Select
 
             Dim tempWriter As System.IO.StreamWriter 'Use text writer to make text editable
@@ -951,17 +956,21 @@ Partial Friend Class MainFrm
             Threading.Thread.Sleep(5)
         Loop 'Gmi_asyncresult
 
-        gmi.EndInvoke(threadId, GetMediaInfo_asyncResult)
+        ' Whatever the worker threw, the wait ends and a later lookup may start.
+        Try
+            gmi.EndInvoke(threadId, GetMediaInfo_asyncResult)
+        Finally
 
-        ' Close asyncwaithandle
-        GetMediaInfo_asyncResult.AsyncWaitHandle.Close()
+            ' Close asyncwaithandle
+            GetMediaInfo_asyncResult.AsyncWaitHandle.Close()
 
-        EndWait()
+            EndWait()
 
-        ' The selection is kept: clearing it would blank the labels again at once, since
-        ' lstFileNames_ItemSelectionChanged clears them on every change of selection.
+            ' The selection is kept: clearing it would blank the labels again at once, since
+            ' lstFileNames_ItemSelectionChanged clears them on every change of selection.
 
-        RetrievingInfo = False
+            RetrievingInfo = False
+        End Try
 
     End Sub
 

@@ -441,13 +441,16 @@ Cont:
                         Case JobEnct.C_Comskip_Only, JobEnct.D_Comskip_Demux     '(2), (3)
                             Dim saveAppend = appendStr
                             ' appendStr is blanked only around the Comskip run and restored before
-                            ' demux.
+                            ' demux, also when the file type is refused or the run throws.
                             appendStr = ""
                             If FileTypeOk(sFullFileName, ComskipFileTypes) Then
                                 MakeSubDir(sFilename, False)
                                 ' The Cuttermaran project names the audio the demux below writes.
-                                runComSkip(sFullFileName, outputIFrmAcodec)
-                                appendStr = saveAppend
+                                Try
+                                    runComSkip(sFullFileName, outputIFrmAcodec)
+                                Finally
+                                    appendStr = saveAppend
+                                End Try
 
                                 'AutoDemux under Comskip option
                                 runDemux(sFullFileName, outputIFrmAcodec, "")
@@ -455,6 +458,7 @@ Cont:
                                 DG1.Invoke(New DG_CommentsOK_Invoker(AddressOf DG_CommentsOK), "Comskip", drow)
                                 Continue For
                             Else
+                                appendStr = saveAppend
                                 DG1.Invoke(New DG_CommentsNG_Invoker(AddressOf DG_CommentsNG), "Comskip", drow)
                                 Continue For
                             End If
